@@ -1,0 +1,5 @@
+using Licensing;
+
+namespace GARRATOR.Base
+{
+}

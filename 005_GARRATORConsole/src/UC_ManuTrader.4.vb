@@ -1,0 +1,156 @@
+Imports MetaTraderApi
+Imports GARRATOR.Base
+
+Partial Public Class UC_ManuTrader
+	Inherits System.Windows.Forms.UserControl
+
+	Private ejgHNAYJQ As String
+	Private ei3W5roZX As Double
+	Private e6hCNLuH2 As Boolean
+
+	Sub Feed(ByVal Bid As Double, ByVal Ask As Double, ByVal High As Double, ByVal Low As Double, ByVal Spread As Double)
+		' A zero bid, ask or spread counts as missing prices, so the panel is greyed out and the
+		' buy and sell buttons show no text.
+		If Bid = 0 Or Ask = 0 Or Spread = 0 Then
+			radlblSymbol.Text = Symbol & ""
+			radbtnBuy.Text = ""
+			radbtnSell.Text = ""
+			radlblSpread.Enabled = False
+			txtLotSize.Enabled = False
+			lblSizeLabel.Enabled = False
+			RadLabel1.Enabled = False
+			' While this is False, the buy and sell clicks open no order.
+			e6hCNLuH2 = False
+			Exit Sub
+		End If
+		radlblSymbol.Text = Symbol
+		radlblSpread.Enabled = True
+		txtLotSize.Enabled = True
+
+		' The size labels are enabled only when CubeSize is 1.
+		lblSizeLabel.Enabled = CType(Settings, GARRATOR.Base.Settings).CubeSize = 1
+		RadLabel1.Enabled = CType(Settings, GARRATOR.Base.Settings).CubeSize = 1
+
+		' Buying fills at the ask and selling at the bid, so each button shows its own side's
+		' price.
+		radbtnBuy.Text = Ask.ToString
+		radbtnSell.Text = Bid.ToString
+		' The spread is shown with one decimal, for example 2.37 becomes "2.4".
+		radlblSpread.Text = FormatNumber(Spread.ToString, 1)
+		' Set only after all three values are nonzero.
+		e6hCNLuH2 = True
+	End Sub
+
+	Sub New(ByVal Symbol As String, ByVal DefaultLotSize As Double)
+		' Stored before InitializeComponent and copied into the lot-size box on Load. The
+		' parameterless constructor leaves it at 0.
+		ei3W5roZX = DefaultLotSize
+
+		' This call is required by the Windows Form Designer.
+		InitializeComponent()
+
+		' Add any initialization after the InitializeComponent() call.
+		Me.ejgHNAYJQ = Replace(Symbol, "", "")
+
+		radlblSymbol.Text = ejgHNAYJQ
+	End Sub
+
+	Public Sub New()
+		InitializeComponent()
+	End Sub
+
+	Private Sub _OnSellClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+		If e6hCNLuH2 Then
+			_OpenNewPosition(Op.OP_SELL)
+		End If
+	End Sub
+	Private Sub _OnBuyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+		If e6hCNLuH2 Then
+			_OpenNewPosition(Op.OP_BUY)
+		End If
+	End Sub
+
+	Private Sub _InvokeUpdate(ByVal code As Integer, ByVal message As String, ByVal value1 As Double, ByVal value2 As Double)
+		If Me.InvokeRequired Then
+			Me.Invoke(New e1ftNtjSWULT7egfGo(AddressOf _InvokeUpdate), code, message, value1, value2)
+		End If
+	End Sub
+
+	Private Sub _InvokeUpdateCode(ByVal code As Integer)
+		If Me.InvokeRequired Then
+			Me.Invoke(New e1ftNtjSWULT7egfGo(AddressOf _InvokeUpdate), code)
+		End If
+	End Sub
+
+	Private Sub _OpenNewPosition( _
+	 ByVal tradeType As Op)
+
+		Dim order As GARRATOR.Base.Order
+
+		Dim lots As Double
+		Try
+			' CDbl uses the current culture. Text that is not a number shows a message and raises
+			' no order.
+			lots = CDbl(txtLotSize.Text)
+
+		Catch ex As Exception
+			MessageBox.Show("Lot size is invalid", "Invalid Lot Size", MessageBoxButtons.OK, MessageBoxIcon.Information)
+			Exit Sub
+		End Try
+		order = New GARRATOR.Base.Order
+
+		order.Lots = lots
+		order.OrderComment = ""
+		If tradeType = Op.OP_BUY Then
+			order.Symbol = ejgHNAYJQ
+			order.TradeType = Op.OP_BUY
+			RaiseEvent OpenNewPosition(order)
+		ElseIf tradeType = Op.OP_SELL Then
+			order.Symbol = ejgHNAYJQ
+			order.TradeType = Op.OP_SELL
+			RaiseEvent OpenNewPosition(order)
+		End If
+
+	End Sub
+
+	Private Sub UC_ManuTrader_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+		txtLotSize.Text = ei3W5roZX.ToString
+	End Sub
+
+	Private Function _GetLotSize() As Double
+		Dim lots As Double = 0
+		Try
+			lots = CDbl(txtLotSize.Text)
+
+		Catch ex As Exception
+		End Try
+		' Returns 0 when the lot-size text cannot be parsed.
+		Return lots
+	End Function
+
+	Private Sub _OnPlusLeftClick(sender As Object, e As EventArgs)
+		Dim form As New frmNewTrade
+		' Attached before Show so that closing the dialog is always observed.
+		AddHandler form.FormClosing, AddressOf _OnNewTradeClosing
+		form.Init(Symbol, Me.Symbol, Op.OP_SELL, CType(Settings, GARRATOR.Base.Settings).DefaultTPPips, CType(Settings, GARRATOR.Base.Settings).DefaultSLPips)
+		form.Show(Me)
+	End Sub
+
+	Private Sub _OnPlusRightClick(sender As Object, e As EventArgs)
+		Dim form As New frmNewTrade
+		form.Init(Symbol, Me.Symbol, Op.OP_BUY, CType(Settings, GARRATOR.Base.Settings).DefaultTPPips, CType(Settings, GARRATOR.Base.Settings).DefaultSLPips)
+		AddHandler form.FormClosing, AddressOf _OnNewTradeClosing
+
+		form.Show(Me)
+	End Sub
+
+	Private Sub _OnNewTradeClosing(sender As Object, e As FormClosingEventArgs)
+		Dim form As frmNewTrade = CType(sender, frmNewTrade)
+		Dim result As DialogResult = form.DialogResult
+		' Only a Yes result raises OpenNewPosition. Any other close discards the dialog's order.
+		If result = DialogResult.Yes Then
+			Dim order As Order = form.NewOrder
+			RaiseEvent OpenNewPosition(order)
+		End If
+	End Sub
+End Class

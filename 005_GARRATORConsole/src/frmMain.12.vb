@@ -1,0 +1,203 @@
+Imports GARRATOR.Base
+Imports lg = GARRATOR.Console.My.Resources
+
+
+Partial Public Class frmMain
+    Inherits Telerik.WinControls.UI.RadForm
+    Implements GARRATOR.P2P.Server.IServerEvents
+
+#Region "P2P Server Event Handlers"
+
+    Public Sub BuddyStatusChanged(Username As String, Status As Integer) Implements GARRATOR.P2P.Server.IServerEvents.BuddyStatusChanged
+        Try
+            UpdateBuddyStatus(Username, Status)
+        Catch ex As Exception
+            ExceptionManager.Instance.Notify(ex, "", "Buddy status changed: " & Username)
+        End Try
+    End Sub
+
+    Private Delegate Sub NewTradeSignal_Delegate(ByVal P2PSignalID As Integer, Order As GARRATOR.P2P.Server.Ticket, Manager As GARRATOR.P2P.Server.TradeManager, SignalMode As Integer, AccountRisk As Decimal, ReceiveTradeMode As Integer)
+    Public Sub NewTradeSignal(P2PSignalID As Integer, Order As GARRATOR.P2P.Server.Ticket, Manager As GARRATOR.P2P.Server.TradeManager, SignalMode As Integer, AccountRisk As Decimal, ReceiveTradeMode As Integer) Implements GARRATOR.P2P.Server.IServerEvents.NewTradeSignal
+        Dim LogMessage As String = String.Empty
+        Dim LogText As String
+        Dim frmP2PNewTrade As frmP2PNewTrade
+        Dim NewOrder As GARRATOR.Base.Order
+
+
+        Try
+
+            If InvokeRequired Then
+                Dim d As New NewTradeSignal_Delegate(AddressOf NewTradeSignal)
+                Me.Invoke(d, (New Object() {P2PSignalID, Order, Manager, SignalMode, AccountRisk, ReceiveTradeMode}))
+            Else
+
+                If SettingsManager.Instance.Settings.AutoTradingEnabled = True Then
+
+                    If SignalMode = 1 Then
+
+                        NotifyIcon1.ShowBalloonTip(5000, "P2P Trade Signal", Order.Comment & " Type: " & Order.TradeType.ToString & " Symbol: " & Order.Symbol & " TP: " & CStr(Order.TP), ToolTipIcon.Info)
+
+                        LogMessage = String.Format(DateTime.Now.ToShortTimeString & " " & Order.TradeType.ToString & " " & Order.Symbol & " " & Order.Comment & " " & CStr(Order.TP))
+                        Logger.Notify(LogItemType.Message, LogMessage)
+                        RadNewsTicker.Items.Insert(0, LogMessage)
+
+                    ElseIf SignalMode = 2 Then
+
+                        Select Case ReceiveTradeMode
+                            Case 3
+                                NewOrder = New GARRATOR.Base.Order
+
+                                With NewOrder
+                                    .P2PSignalID = P2PSignalID
+
+                                    Select Case Order.TradeType
+                                        Case GARRATOR.P2P.Server.enTradeType.Buy
+                                            .TradeType = MetaTraderApi.Op.OP_BUY
+                                        Case GARRATOR.P2P.Server.enTradeType.Sell
+                                            .TradeType = MetaTraderApi.Op.OP_SELL
+                                        Case GARRATOR.P2P.Server.enTradeType.BuyLimit
+                                            .TradeType = MetaTraderApi.Op.OP_BUYLIMIT
+                                        Case GARRATOR.P2P.Server.enTradeType.SellLimit
+                                            .TradeType = MetaTraderApi.Op.OP_SELLLIMIT
+                                        Case GARRATOR.P2P.Server.enTradeType.BuyStop
+                                            .TradeType = MetaTraderApi.Op.OP_BUYSTOP
+                                        Case GARRATOR.P2P.Server.enTradeType.SellStop
+                                            .TradeType = MetaTraderApi.Op.OP_SELLSTOP
+                                    End Select
+
+                                    .Symbol = Order.Symbol
+                                    .Lots = CalculatePositionSize(Order.Symbol, AccountRisk / 100, CInt(Order.SL))
+                                    .OrderComment = Order.Comment
+                                    .MagicNumber = CInt(Order.MagicNumber)
+                                    .SLPrice = Order.SLPrice
+                                    .TPPrice = Order.TPPrice
+                                End With
+
+                                MarketOrders.Instance.Execute(New GARRATOR.Base.TradeActions.OpenTradeAction(RootManager.Instance.DataManager.MT4, NewOrder))
+
+                            Case 2
+                                frmP2PNewTrade = New frmP2PNewTrade
+                                AddHandler frmP2PNewTrade.FormClosing, AddressOf frmP2PNewTrade_FormClosing
+
+                                With frmP2PNewTrade
+                                    .P2PSignalID = P2PSignalID
+                                    .Symbol = Order.Symbol
+                                    .Ticket = CInt(Order.Ticket)
+                                    .SL = CInt(Order.SL)
+                                    .TPPrice = Order.TPPrice
+                                    .SLPrice = Order.SLPrice
+                                    .TP = CInt(Order.TP)
+                                    .AccountRisk = AccountRisk
+                                    .Lots = CalculatePositionSize(Order.Symbol, AccountRisk / 100, CInt(Order.SL))
+                                    .TradeType = Order.TradeType.ToString
+                                    .Comment = Order.Comment
+                                    .Show()
+                                End With
+
+                                LogText = String.Format("P2P trade window opened for {0} ({1} lots)", Order.Symbol, frmP2PNewTrade.Lots)
+                                Logger.Notify(LogItemType.UserAction, LogText)
+
+                            Case 1
+                                NotifyIcon1.ShowBalloonTip(60000, "P2P Trade Signal", Order.Comment & " Type: " & Order.TradeType.ToString & " Symbol: " & Order.Symbol & " TP: " & CStr(Order.TP), ToolTipIcon.Info)
+
+                                LogMessage = String.Format(DateTime.Now.ToShortTimeString & " " & Order.TradeType.ToString & " " & Order.Symbol & " " & Order.Comment & " " & CStr(Order.TP))
+                                Logger.Notify(LogItemType.Message, LogMessage)
+                                RadNewsTicker.Items.Insert(0, LogMessage)
+                        End Select
+                    End If
+                End If
+
+            End If
+
+
+        Catch ex As Exception
+            ExceptionManager.Instance.Notify(ex, "NewTradeSignal raised from P2P Server", _
+                               "Log message: " & LogMessage & " SignalMode: " & SignalMode)
+
+        End Try
+
+    End Sub
+
+    Private Function CalculatePositionSize(ByVal Symbol As String, ByVal riskPercent As Double, ByVal stopInPips As Double) As Double
+        Try
+
+            Dim acc As Double = RootManager.Instance.DataManager.MT4.AccountBalance
+            Dim margin As Double = RootManager.Instance.DataManager.MT4.MarketInfo(Symbol, MetaTraderApi.InfoMode.MODE_TICKVALUE)
+            Dim psize As Double = (acc * riskPercent) / stopInPips * 0.1 / margin
+
+            Dim point As Double = RootManager.Instance.DataManager.MT4.MarketInfo(Symbol, MetaTraderApi.InfoMode.MODE_LOTSTEP)
+            If point = 0.1 Then
+                psize = Math.Round(psize, 1)
+            ElseIf point = 0.01 Then
+                psize = Math.Round(psize, 2)
+            End If
+
+            Return psize
+
+        Catch ex As GARRATOR.Base.MT4DisconnectedException
+            Logger.Notify(LogItemType.Error, "Cannot calculate position size for P2P order as MT4 is disconnected. A SYSTEM LOGOUT should be in the event log")
+        Catch ex As Exception
+            ExceptionManager.Instance.Notify(ex)
+        End Try
+    End Function
+
+    Public Sub CloseAllTickets(AccountNumber As Long) Implements GARRATOR.P2P.Server.IServerEvents.CloseAllTickets
+        Try
+
+
+        Catch ex As Exception
+            ExceptionManager.Instance.Notify(ex)
+        End Try
+    End Sub
+
+    Public Sub CloseTicket(AccountNumber As Integer, TicketNumber As Integer) Implements GARRATOR.P2P.Server.IServerEvents.CloseTicket
+        Dim p2pTrade As Trade = Nothing
+        Dim Den As GARRATOR.Base.DataManager
+
+        If SettingsManager.Instance.Settings.AutoTradingEnabled Then
+
+            If AccountNumber = CurrentAccount.AccountNumber Then
+
+                Den = RootManager.Instance.DataManager
+
+                'get trade based on ticket number
+                For Each DT As Trade In Den.OpenTrades
+
+                    If DT.Ticket = TicketNumber Then
+                        p2pTrade = DT
+                        Exit For
+                    End If
+
+                Next
+
+                If Not p2pTrade Is Nothing Then
+                    MarketOrders.Instance.Execute(New GARRATOR.Base.TradeActions.CloseTradeAction(Den.MT4, p2pTrade))
+                End If
+
+                Den = Nothing
+            End If
+        End If
+    End Sub
+
+    Public Sub NewMessage(MessageTypeID As Long, Title As String, Message As String) Implements GARRATOR.P2P.Server.IServerEvents.NewMessage
+        If TRIAL = True Then
+            Exit Sub
+        End If
+
+        Try
+            If Me.InvokeRequired Then
+                Dim d As New NewMessage_Delegate(AddressOf NewMessage)
+                Me.Invoke(d, (New Object() {MessageTypeID, Title, Message}))
+            Else
+                NotifyIcon1.ShowBalloonTip(5000, Title, Message, ToolTipIcon.Info)
+                Logger.Notify(LogItemType.Message, Message & " - " & Title & ".")
+                RadNewsTicker.Items.Add(Message & " - " & Title & ".")
+            End If
+        Catch ex As Exception
+            ExceptionManager.Instance.Notify(ex)
+        End Try
+    End Sub
+
+#End Region
+
+End Class

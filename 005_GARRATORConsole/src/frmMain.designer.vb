@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits Telerik.WinControls.UI.RadForm
+
+    Friend WithEvents RadRibbonFormBehavior1 As Telerik.WinControls.UI.RadRibbonFormBehavior
+    Friend WithEvents UC_AccountSummary1 As UC_AccountSummary
+    Friend WithEvents UC_LogGrid1 As UC_LogGrid
+    Friend WithEvents pnlNews As System.Windows.Forms.Panel
+    Friend WithEvents UC_Websites1 As UC_Websites
+    Friend WithEvents webHelp As System.Windows.Forms.WebBrowser
+    Friend WithEvents pnlTradeManager As System.Windows.Forms.Panel
+    Friend WithEvents UC_TradeManagers1 As GARRATOR.Console.UC_TradeManagers
+    Friend WithEvents RadRibbonBarGroup2 As Telerik.WinControls.UI.RadRibbonBarGroup
+    Friend WithEvents RadRibbonBarButtonGroup2 As Telerik.WinControls.UI.RadRibbonBarButtonGroup
+    Friend WithEvents UC_ManualTrading1 As GARRATOR.Console.UC_ManualTrading
+    Friend WithEvents pnlMYMYFX As System.Windows.Forms.Panel
+    Friend WithEvents webGARRATOR As System.Windows.Forms.WebBrowser
+    Friend WithEvents nfiGARRATOR As System.Windows.Forms.NotifyIcon
+    Friend WithEvents P2PServerEvents As RemObjects.SDK.EventReceiver
+    Friend WithEvents tableFriends As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ilFriends As System.Windows.Forms.ImageList
+    Friend WithEvents tableBroadcast As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents pnlSendBroadcast As System.Windows.Forms.Panel
+    Friend WithEvents tableSendBroadcast As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lstBroadcastMessages As System.Windows.Forms.ListBox
+    Friend WithEvents UC_AccountGrid1 As GARRATOR.Console.UC_AccountGrid
+    Friend WithEvents theme_Aqua As Telerik.WinControls.Themes.AquaTheme
+    Friend WithEvents theme_Breeze As Telerik.WinControls.Themes.BreezeTheme
+    Friend WithEvents theme_Desert As Telerik.WinControls.Themes.DesertTheme
+    Friend WithEvents theme_Office2007Black As Telerik.WinControls.Themes.Office2007BlackTheme
+    Friend WithEvents theme_Office2007Silver As Telerik.WinControls.Themes.Office2007SilverTheme
+    Friend WithEvents theme_Telerik As Telerik.WinControls.Themes.TelerikTheme
+    Friend WithEvents theme_Win7 As Telerik.WinControls.Themes.Windows7Theme
+    Friend WithEvents pnlHome As System.Windows.Forms.Panel
+    Friend WithEvents webHome As System.Windows.Forms.WebBrowser
+    Private WithEvents ribbonMain As Telerik.WinControls.UI.RadRibbonBar
+    Private WithEvents ribtabManualTrading As Telerik.WinControls.UI.RibbonTab
+    Private WithEvents splitLeftRight As Telerik.WinControls.UI.RadSplitContainer
+    Private WithEvents statusstripFooter As Telerik.WinControls.UI.RadStatusStrip
+    Private WithEvents splitTopBottom As Telerik.WinControls.UI.RadSplitContainer
+    Private WithEvents ribtabLog As Telerik.WinControls.UI.RibbonTab
+    Private WithEvents ribtabNews As Telerik.WinControls.UI.RibbonTab
+    Private WithEvents groupNewsConfigureNews As Telerik.WinControls.UI.RadRibbonBarGroup
+    Private WithEvents ribtabHelp As Telerik.WinControls.UI.RibbonTab
+    Private WithEvents ribtabTradeManager As Telerik.WinControls.UI.RibbonTab
+    Private WithEvents ribtabSettings As Telerik.WinControls.UI.RibbonTab
+    Private WithEvents groupOneClickTrading As Telerik.WinControls.UI.RadRibbonBarGroup
+    Private WithEvents imgConnectedStatus As Telerik.WinControls.UI.RadImageButtonElement
+    Private WithEvents lblConnectionStatus As Telerik.WinControls.UI.RadLabelElement
+End Class
