@@ -62,7 +62,7 @@ namespace GARRATOR.Base {
         /// Log off from the trade server.
         /// </summary>
         private void OnMT4Logoff(int ServerHandle, int Status) {
-            Log.Instance.LogMessage(LogItemType.Info, string.Format(GARRATOR.Base.ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18632), ServerHandle, Status));
+            Log.Instance.LogMessage(LogItemType.Info, string.Format(ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18632), ServerHandle, Status));
             // The trade collection is synced before the second list is cleared, so the sync still
             // runs against the pre-logoff state.
             this.eqsZwK7WV.SyncCollection();
@@ -77,7 +77,7 @@ namespace GARRATOR.Base {
             OrderCancelsOrder RemoveOrderCancelsOrder;
             bool Found;
 
-            Log.Instance.LogMessage(LogItemType.Info, string.Format(GARRATOR.Base.ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18712), ClosedTrade.Ticket, ClosePrice));
+            Log.Instance.LogMessage(LogItemType.Info, string.Format(ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18712), ClosedTrade.Ticket, ClosePrice));
             RemoveOrderCancelsOrder = new OrderCancelsOrder();
             Found = false;
             // The loop only enqueues close actions. The pair is removed after the loop, because
@@ -169,7 +169,7 @@ namespace GARRATOR.Base {
                     // the loop waits and retries.
                     if (this.eSr9iuyWm.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.ByTicket)) {
                         if (this.eNmhVA0uBy != null)
-                            ((SyncManager)SyncManager.Instance).BeginInvoke(this.eNmhVA0uBy, new object[] { MT4TradeTicket, this.eSr9iuyWm.OrderType(), GARRATOR.Base.ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
+                            ((SyncManager)SyncManager.Instance).BeginInvoke(this.eNmhVA0uBy, new object[] { MT4TradeTicket, this.eSr9iuyWm.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
                         // The take-profit currently on the order is passed back unchanged, so only
                         // the stop-loss moves.
                         Success = this.eSr9iuyWm.ModifyOrder(SendOrder.Ticket, this.eSr9iuyWm.OrderOpenPrice(), SendOrder.SLPrice, this.eSr9iuyWm.OrderTakeProfit(), DateTime.Now);
@@ -190,7 +190,7 @@ namespace GARRATOR.Base {
                     CurrentRetries += 1;
                     if (this.eSr9iuyWm.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.ByTicket)) {
                         if (this.eNmhVA0uBy != null)
-                            ((SyncManager)SyncManager.Instance).BeginInvoke(this.eNmhVA0uBy, new object[] { MT4TradeTicket, this.eSr9iuyWm.OrderType(), GARRATOR.Base.ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
+                            ((SyncManager)SyncManager.Instance).BeginInvoke(this.eNmhVA0uBy, new object[] { MT4TradeTicket, this.eSr9iuyWm.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
                         // The stop-loss currently on the order is passed back unchanged, so only
                         // the take-profit moves.
                         Success = this.eSr9iuyWm.ModifyOrder(SendOrder.Ticket, this.eSr9iuyWm.OrderOpenPrice(), this.eSr9iuyWm.OrderStopLoss(), SendOrder.TPPrice, DateTime.Now);
