@@ -24,7 +24,7 @@ namespace GARRATOR.APIClient
 
         private static string URL()
         {
-            return "https://api.tradeconsole.example/services/rest/";
+            return System.Configuration.ConfigurationManager.AppSettings["RestApiUrl"] ?? "https://api.tradeconsole.example/services/rest/";
 
         }
 

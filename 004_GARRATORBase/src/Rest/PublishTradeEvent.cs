@@ -45,7 +45,7 @@ namespace GARRATOR.Base.Rest
                 // from the trade.
                 with_1.modifiedDateTime = DateTime.Now;
                 with_1.symbol = Convert.ToString(_Trade.Symbol);
-                with_1.orderType = Convert.ToString(_Trade.OrderProfit);
+                with_1.orderType = _Trade.Direction.ToString().ToLowerInvariant();
                 with_1.openPrice = _Trade.OrderOpenPrice;
                 with_1.stopLoss = _Trade.OrderStopLoss;
                 with_1.takeProfit = _Trade.OrderTakeProfit;

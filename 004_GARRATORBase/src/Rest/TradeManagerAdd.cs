@@ -29,7 +29,7 @@ namespace GARRATOR.Base.Rest
 		{
 			// The user name is read from Settings at publish time, not at construction, so a
 			// change made after creation is what gets sent.
-			GARRATOR.APIClient.GARRATOR_Rest_API.CallTradeManagerAdd(Settings.Instance.Username, _om.ProfileName, _om.TP1PipsUpTrigger, _om.TP2PipsUpTrigger, _om.TP3PipsUpTrigger, _om.TP4PipsUpTrigger, _om.BEAtPips, _om.StopMoveSetStopLoss1, _om.StopMoveTrigger1);
+			GARRATOR.APIClient.GARRATOR_Rest_API.CallTradeManagerAdd(Settings.Instance.Username, _om.ProfileName, _om.TP1PipsUpTrigger, _om.TP2PipsUpTrigger, _om.TP3PipsUpTrigger, _om.TP4PipsUpTrigger, _om.BEAtPips, _om.StopMoveSetStopLoss1, _om.TrailingStop);
 		}
 		private TradeManager _om;
 	}
