@@ -24,7 +24,7 @@ namespace GARRATOR.APIClient
 
         private static string URL()
         {
-            return System.Configuration.ConfigurationManager.AppSettings["RestApiUrl"] ?? "https://api.tradeconsole.example/services/rest/";
+            return System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.None).AppSettings.Settings["RestApiUrl"]?.Value ?? "https://api.tradeconsole.example/services/rest/";
 
         }
 
@@ -74,9 +74,11 @@ namespace GARRATOR.APIClient
 
             System.Xml.XmlDocument doc = new XmlDocument();
 
-            var reader = JsonReaderWriterFactory.CreateJsonReader(request.GetResponse().GetResponseStream(), XmlDictionaryReaderQuotas.Max);
+            var response = request.GetResponse();
+            var reader = JsonReaderWriterFactory.CreateJsonReader(response.GetResponseStream(), XmlDictionaryReaderQuotas.Max);
             reader.Read();
             doc.LoadXml(reader.ReadOuterXml());
+            response.Close(); // releases the connection: the pool holds two per host
 
             return doc;
         }
@@ -213,9 +215,11 @@ namespace GARRATOR.APIClient
                 System.Xml.XmlDocument doc = new XmlDocument();
 
 
-                var reader = JsonReaderWriterFactory.CreateJsonReader(request.GetResponse().GetResponseStream(), XmlDictionaryReaderQuotas.Max);
+                var response = request.GetResponse();
+                var reader = JsonReaderWriterFactory.CreateJsonReader(response.GetResponseStream(), XmlDictionaryReaderQuotas.Max);
                 reader.Read();
                 doc.LoadXml(reader.ReadOuterXml());
+                response.Close(); // releases the connection: the pool holds two per host
 
                 string response_stat = "";
                 string response_code = "";
