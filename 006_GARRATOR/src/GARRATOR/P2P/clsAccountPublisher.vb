@@ -69,7 +69,7 @@ Public Class clsAccountPublisher
                                                  m_Margin, _
                                                  m_FreeMargin, _
                                                  m_Profit, _
-                                                 CInt(m_AccountNumber), _
+                                                 CLng(m_AccountNumber), _
                                                  m_BrokerName, _
                                                  m_OpenPositions.Count, _
                                                  m_FloatingAccountPercent, _
@@ -79,7 +79,7 @@ Public Class clsAccountPublisher
                                                  Nothing, _
                                                  Nothing)
 
-            Dim trades(m_OpenPositions.Count) As Trade
+            Dim trades(m_OpenPositions.Count - 1) As Trade
             ' The trades are copied into an array first, so the loop reads a fixed set even if the
             ' bound list changes while tickets are built.
             m_OpenPositions.CopyTo(trades, 0)
@@ -111,17 +111,17 @@ Public Class clsAccountPublisher
                         .SLPips = t.StopInPips
                         ' A direction not listed here leaves OrderType at its default value.
                         Select Case t.Direction
-                            Case TradeDirection.eBuy
+                            Case TradeDirection.Buy
                                 .OrderType = enTradeType.Buy
-                            Case TradeDirection.eSell
+                            Case TradeDirection.Sell
                                 .OrderType = enTradeType.Sell
-                            Case TradeDirection.eBuyLimit
+                            Case TradeDirection.BuyLimit
                                 .OrderType = enTradeType.BuyLimit
-                            Case TradeDirection.eSellLimit
+                            Case TradeDirection.SellLimit
                                 .OrderType = enTradeType.SellLimit
-                            Case TradeDirection.eBuyStop
+                            Case TradeDirection.BuyStop
                                 .OrderType = enTradeType.BuyStop
-                            Case TradeDirection.eSellStop
+                            Case TradeDirection.SellStop
                                 .OrderType = enTradeType.SellStop
                         End Select
                         .SLPips = t.StopInPips

@@ -82,7 +82,7 @@ Partial Public Class clsClosedTradePublisher
     ''' </summary>
     Public Sub Publish()
 
-        If 0 <> 0 Then
+        If Me._closePositions.Count <> 0 Then
 
             Try
 

@@ -37,7 +37,7 @@ Partial Public Class clsSendEmailNotifier
     ''' </summary>
     Sub Send()
         Try
-            o_Server.BeginSendEmail(Settings.Instance.Username, Settings.Instance.ConnectionEventEmailAddress, Subject, Body, AddressOf SendEmailComplete, Nothing)
+            o_Server.BeginSendEmail(Settings.Instance.Username, ToAddress, Subject, Body, AddressOf SendEmailComplete, Nothing)
         Catch SuperChannelException As SuperChannelException
             i_SendAttempts += 1
             Thread.Sleep(5000)

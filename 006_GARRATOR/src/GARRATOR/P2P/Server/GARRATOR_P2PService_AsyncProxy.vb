@@ -20,6 +20,10 @@ Namespace GARRATOR.P2P.Server
   Public Class GARRATOR_P2PService_AsyncProxy
     Inherits RemObjects.SDK.AsyncProxy
     Implements IMYFX_P2PService_Async
+
+    Public Sub New(aMessage As RemObjects.SDK.IMessage, aClientChannel As RemObjects.SDK.IClientChannel)
+      MyBase.New(aMessage, aClientChannel)
+    End Sub
   
     #Region "Async Implementation"
     Protected Overrides Function __GetInterfaceName() As String
@@ -39,7 +43,7 @@ Namespace GARRATOR.P2P.Server
       __Message = __GetMessage()
       ' The method name string must match the server operation exactly, since it is not checked
       ' against this method's name. A typo here only shows up as a failure at run time.
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "SendTradeSignal", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "SendTradeSignal")
       ' Parameters must be written in the same order and with the same wire types the server
       ' declares. Reordering, adding or retyping a write breaks decoding of the whole request, not
       ' just that field.
@@ -81,7 +85,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginSignalFollow(Username As String, P2PSignalID As Integer, Ticket As Integer, OpenPrice As Decimal, BrokerName As String, AccountNumber As Integer, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginSignalFollow
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "SignalFollow", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "SignalFollow")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteInt32("P2PSignalID", P2PSignalID)
       __Message.WriteInt32("Ticket", Ticket)
@@ -108,7 +112,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginAcceptFriend(UserPeerID As Integer, Username As String, Result As Integer, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginAcceptFriend
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "AcceptFriend", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "AcceptFriend")
       __Message.WriteInt32("UserPeerID", UserPeerID)
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteInt32("Result", Result)
@@ -125,7 +129,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginRequestPeer(Username As String, PeerEmailAddress As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginRequestPeer
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "RequestPeer", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "RequestPeer")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("PeerEmailAddress", PeerEmailAddress)
       __Message.FinalizeMessage()
@@ -147,7 +151,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginGetOnlinePeers(Username As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginGetOnlinePeers
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "GetOnlinePeers", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "GetOnlinePeers")
       __Message.WriteAnsiString("Username", Username)
       __Message.FinalizeMessage()
       Return DirectCast(__ClientChannel, RemObjects.SDK.IClientChannel).AsyncDispatch(__Message, __Callback, __UserData)
@@ -169,7 +173,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginGetOfflinePeers(Username As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginGetOfflinePeers
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "GetOfflinePeers", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "GetOfflinePeers")
       __Message.WriteAnsiString("Username", Username)
       __Message.FinalizeMessage()
       Return DirectCast(__ClientChannel, RemObjects.SDK.IClientChannel).AsyncDispatch(__Message, __Callback, __UserData)
@@ -195,7 +199,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginTradeModificationSignal(Username As String, AccountNumber As Integer, TicketNumber As Integer, StopLoss As Double, TakeProfit As Double, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginTradeModificationSignal
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "TradeModificationSignal", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "TradeModificationSignal")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteInt32("AccountNumber", AccountNumber)
       __Message.WriteInt32("TicketNumber", TicketNumber)
@@ -221,7 +225,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginCloseTradeSignal(Username As String, AccountNumber As Integer, Ticket As Integer, ClosePrice As Double, Message As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginCloseTradeSignal
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "CloseTradeSignal", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "CloseTradeSignal")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteInt32("AccountNumber", AccountNumber)
       __Message.WriteInt32("Ticket", Ticket)
@@ -243,7 +247,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginRemoveFriend(Username As String, FriendEmail As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginRemoveFriend
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "RemoveFriend", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "RemoveFriend")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("FriendEmail", FriendEmail)
       __Message.FinalizeMessage()
@@ -259,7 +263,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginGetPendingPeers(Username As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginGetPendingPeers
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "GetPendingPeers", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "GetPendingPeers")
       __Message.WriteAnsiString("Username", Username)
       __Message.FinalizeMessage()
       Return DirectCast(__ClientChannel, RemObjects.SDK.IClientChannel).AsyncDispatch(__Message, __Callback, __UserData)
@@ -285,7 +289,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginSendMessage(Username As String, Message As String, ToUsername As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginSendMessage
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "SendMessage", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "SendMessage")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("Message", Message)
       __Message.WriteAnsiString("ToUsername", ToUsername)
@@ -302,7 +306,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginSendBroadcast(Username As String, Message As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginSendBroadcast
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "SendBroadcast", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "SendBroadcast")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("Message", Message)
       __Message.FinalizeMessage()
@@ -318,7 +322,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginSendEmail(Username As String, ToAddress As String, Subject As String, Body As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginSendEmail
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "SendEmail", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "SendEmail")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("ToAddress", ToAddress)
       __Message.WriteAnsiString("Subject", Subject)
@@ -340,7 +344,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginGenerateLicense(HardwareID As String, Username As String, IsLicenseUpgrade As Boolean, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginGenerateLicense
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "GenerateLicense", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "GenerateLicense")
       __Message.WriteAnsiString("HardwareID", HardwareID)
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteBoolean("IsLicenseUpgrade", IsLicenseUpgrade)
@@ -364,7 +368,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginIsUpdateAvailable(Username As String, Version As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginIsUpdateAvailable
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "IsUpdateAvailable", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "IsUpdateAvailable")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("Version", Version)
       __Message.FinalizeMessage()
@@ -384,7 +388,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginTouch(Username As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginTouch
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "Touch", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "Touch")
       __Message.WriteAnsiString("Username", Username)
       __Message.FinalizeMessage()
       Return DirectCast(__ClientChannel, RemObjects.SDK.IClientChannel).AsyncDispatch(__Message, __Callback, __UserData)
@@ -403,7 +407,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginAccountConnected(BrokerName As String, AccountNumber As String, IsDemo As Boolean, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginAccountConnected
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "AccountConnected", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "AccountConnected")
       __Message.WriteAnsiString("BrokerName", BrokerName)
       __Message.WriteAnsiString("AccountNumber", AccountNumber)
       __Message.WriteBoolean("IsDemo", IsDemo)
@@ -430,7 +434,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginReportLogFile(CreationDateTime As Date, Message As String, Version As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginReportLogFile
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "ReportLogFile", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "ReportLogFile")
       __Message.WriteDateTime("CreationDateTime", CreationDateTime)
       __Message.WriteAnsiString("Message", Message)
       __Message.WriteAnsiString("Version", Version)
@@ -447,7 +451,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginGetBrokerLogo(Username As String, BrokerName As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginGetBrokerLogo
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "GetBrokerLogo", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "GetBrokerLogo")
       __Message.WriteAnsiString("Username", Username)
       __Message.WriteAnsiString("BrokerName", BrokerName)
       __Message.FinalizeMessage()
@@ -473,7 +477,7 @@ Namespace GARRATOR.P2P.Server
     Public Overridable Function BeginAdvertisementTracker(UserName As String, AdNumber As String, __Callback As System.AsyncCallback, __UserData As Object) As System.IAsyncResult Implements IMYFX_P2PService_Async.BeginAdvertisementTracker
       Dim __Message As RemObjects.SDK.IMessage
       __Message = __GetMessage()
-      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), "AdvertisementTracker", __GetActiveInterfaceName())
+      __Message.InitializeRequestMessage(__ClientChannel, __GetInterfaceName(), __GetActiveInterfaceName(), "AdvertisementTracker")
       __Message.WriteAnsiString("UserName", UserName)
       __Message.WriteAnsiString("AdNumber", AdNumber)
       __Message.FinalizeMessage()

@@ -21,6 +21,10 @@ Public Class P2P_PublicationService_AsyncProxy
 	Inherits RemObjects.SDK.AsyncProxy
 	Implements IP2P_PublicationService_Async
 
+Public Sub New(aMessage As RemObjects.SDK.IMessage, aClientChannel As RemObjects.SDK.IClientChannel)
+  MyBase.New(aMessage, aClientChannel)
+End Sub
+
 Protected Overrides Function __GetInterfaceName() As String
   ' The server resolves calls by this service name, so it must match the name the service is
   ' registered under there.

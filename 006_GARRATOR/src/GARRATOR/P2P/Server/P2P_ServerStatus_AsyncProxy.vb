@@ -11,6 +11,10 @@ Namespace GARRATOR.P2P.Server
         Inherits RemObjects.SDK.AsyncProxy
         Implements IP2P_ServerStatus_Async
 
+        Public Sub New(aMessage As RemObjects.SDK.IMessage, aClientChannel As RemObjects.SDK.IClientChannel)
+          MyBase.New(aMessage, aClientChannel)
+        End Sub
+
         '  Message calls
 
 #Region " --- Async Methods"
