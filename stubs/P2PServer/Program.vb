@@ -91,7 +91,7 @@ Public Class ClientConnection
         Send(mServer.Handle(Me, request))
       Loop
     Catch ex As IOException
-    Catch ex As InvalidDataException
+    Catch ex As Exception
       Console.WriteLine("Dropped a connection: {0}", ex.Message)
     Finally
       mServer.Disconnected(Me)

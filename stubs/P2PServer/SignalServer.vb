@@ -164,7 +164,7 @@ Public Class SignalServer
     Select Case key
       Case "LoginService.Authenticate"
         Dim account As UserRecord = Nothing
-        Dim success = mUsers.TryGetValue(CStr(a(0)), account) AndAlso account.Password = CStr(a(1))
+        Dim success = mUsers.TryGetValue(If(CStr(a(0)), ""), account) AndAlso account.Password = CStr(a(1))
         If success Then
           EndSession(aConnection)
           If mOnline.ContainsKey(account.Email) Then EndSession(mOnline(account.Email))
