@@ -126,7 +126,7 @@ namespace MetaTraderApi.Internal
 
 		public void setResponse(object obj)
 		{
-			Log.debug("Setting response = " + obj.ToString());
+			Log.debug("Setting response = " + obj);
 			ServerData.setResponse(obj);
 		}
 		public void setVoidResponse()
@@ -160,15 +160,25 @@ namespace MetaTraderApi.Internal
 			setResponse(quote);
 		}
 
+		/// <summary>
+		/// 0 is MetaTrader's "no time" (e.g. an open order's close time) and becomes DateTime.MinValue.
+		/// </summary>
 		public static DateTime toNetTime(int time)
 		{
+			if (time == 0)
+				return DateTime.MinValue;
 			DateTime first = new DateTime(1970, 1, 1);
 			return new DateTime(first.Ticks + time * 10000000L);
 		}
 
+		/// <summary>
+		/// MetaTrader colors are 0x00BBGGRR; CLR_NONE (-1) becomes Color.Empty.
+		/// </summary>
 		public static Color toNetColor(int color)
 		{
-			return Color.FromArgb(color);
+			if (color == -1)
+				return Color.Empty;
+			return Color.FromArgb(255, color & 0xff, (color >> 8) & 0xff, (color >> 16) & 0xff);
 		}
 	}
 }

@@ -128,6 +128,7 @@ namespace MetaTraderApi
 	
 	            Object = new ObjectGroup(MtServer);
 	            TimeDate = new TimeDateGroup(MtServer);
+	            Window = new WindowGroup(MtServer);
 	            Terminal = new TerminalGroup(MtServer);
             }
         }
@@ -285,10 +286,14 @@ namespace MetaTraderApi
         #region MT DataTypes Conversion
         
         /// <summary>
-        /// Converts a time from .NET DateTime to the MetaTrader time_t.
+        /// Converts a time from .NET DateTime to the MetaTrader time_t. DateTime.MinValue ("no
+        /// time") becomes 0, which MetaTrader reads the same way.
         /// </summary>
         public static int toMtTime(DateTime time)
         {
+            if(time==DateTime.MinValue)
+                return 0;
+
             // The epoch is built with DateTimeKind.Unspecified, and time.Kind is never looked at.
             // A local or UTC DateTime is converted by its raw ticks, with no time zone shift.
             DateTime unixBase=new DateTime(1970, 1, 1);
@@ -299,7 +304,6 @@ namespace MetaTraderApi
             long delta = time.Ticks - unixBase.Ticks;            
             // The result must fit an int. Times before 1901-12-13 or after 2038-01-19 03:14:07
             // fall outside that range, and the unchecked cast keeps only the low 32 bits.
-            // DateTime.MinValue and similar defaults fall in that range too.
             return (int)(delta/10000000);
         }
 
@@ -308,18 +312,26 @@ namespace MetaTraderApi
         /// </summary>
         public static int toMtColor(Color color)
         {
-            // ToArgb gives 0xAARRGGBB. The mask keeps only the low 24 bits and drops alpha. For
-            // example, Color.Red is 0xFFFF0000, which becomes 0x00FF0000.
-            return color.ToArgb()&0xffffff;
+            // Color.Empty means "no color", which MetaTrader calls CLR_NONE (-1).
+            if(color.IsEmpty)
+                return -1;
+
+            // MetaTrader colors are 0x00BBGGRR and alpha is dropped. For example, Color.Red
+            // becomes 0x000000FF.
+            return color.R|(color.G<<8)|(color.B<<16);
         }
         
         /// <summary>
-        /// Converts a time from the MetaTrader time_t to .NET DateTime.
+        /// Converts a time from the MetaTrader time_t to .NET DateTime. 0 ("no time", e.g. the
+        /// close time of an open order) becomes DateTime.MinValue.
         /// </summary>
         public static DateTime toNetTime(int datetime)
         {
+            if(datetime==0)
+                return DateTime.MinValue;
+
             // This is the same epoch as toMtTime, so the two functions undo each other to the
-            // second for times in the int range.
+            // second for times in the int range, 0 and DateTime.MinValue included.
             DateTime unixBase=new DateTime(1970, 1, 1);
 
             // The cast to long comes before the multiply, so the tick count cannot overflow int.
@@ -332,9 +344,11 @@ namespace MetaTraderApi
         /// </summary>
         public static Color toNetColor(int color)
         {
-            // FromArgb reads the int as 0xAARRGGBB. A value with no bits above 0xFFFFFF gives
-            // alpha 0. The low three bytes are read as R, G and B in that order.
-            return Color.FromArgb(color);
+            // CLR_NONE (-1) is "no color". Otherwise the low three bytes are R, G and B from the
+            // lowest up (0x00BBGGRR), and the color is opaque.
+            if(color==-1)
+                return Color.Empty;
+            return Color.FromArgb(255, color&0xff, (color>>8)&0xff, (color>>16)&0xff);
         }     
         
         #endregion        
@@ -1078,8 +1092,7 @@ namespace MetaTraderApi
         ///</summary>
         public bool OrderModify(int ticket, double price, double stoploss, double takeprofit, DateTime expiration, Color arrow_color)
         {
-            // Expiration goes through toMtTime. DateTime.MinValue and similar defaults fall
-            // outside the int range that function can represent.
+            // Expiration goes through toMtTime, which sends DateTime.MinValue as 0 (none).
             return MtServer.OrderModify(ticket, price, stoploss, takeprofit, toMtTime(expiration), toMtColor(arrow_color));
         }
 
