@@ -40,7 +40,7 @@ namespace GARRATOR.Base
                             // selected last. If any ticket cannot be selected, the whole pass
                             // returns and the thread ends. The do/while loop is not re-entered
                             // after that, so monitoring stops for good.
-                            if (!this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET)) return;
+                            if (!this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET)) return;
                             // A close time other than DateTime.MinValue marks the order as closed.
                             // The close time and close price are copied onto the Trade, and the
                             // loop then breaks, so the trades after this one in TradeList are not
@@ -65,17 +65,17 @@ namespace GARRATOR.Base
                                 // that same distance, not at the open price itself. Example: open
                                 // 1.2000 with a distance of 0.0020 triggers above 1.2020 and sets
                                 // the stop to 1.2020.
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + breakEvenPips)
-                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + breakEvenPips)
+                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                 {
                                     // Validate correct Stop Loss setup for buy trades
-                                    if (t.StopLoss == 0 || t.StopLoss <= t.OpenPrice)
+                                    if (t.OrderStopLoss == 0 || t.OrderStopLoss <= t.OrderOpenPrice)
                                     {
                                         // The order is selected again before the modify, because
                                         // StringToPrice and MarketInfo calls come between the
                                         // earlier select and this point.
-                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                         {
                                             // The return value of OrderModify is not checked, and
                                             // nothing marks breakeven as done. The condition is
@@ -89,14 +89,14 @@ namespace GARRATOR.Base
                                         }
                                     }
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - breakEvenPips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - breakEvenPips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     // Validate correct Stop Loss setup for sell trades
-                                    if (t.StopLoss == 0 || t.StopLoss >= t.OpenPrice)
+                                    if (t.OrderStopLoss == 0 || t.OrderStopLoss >= t.OrderOpenPrice)
                                     {
-                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                         {
                                             this.MetaTrader.OrderModify(
                                                     t.Ticket,
@@ -132,14 +132,14 @@ namespace GARRATOR.Base
                                 // The buy branch here reads the bid through OrderSymbol(), the
                                 // currently selected order, rather than t.Symbol. This relies on
                                 // the select at the top of the loop still being current.
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + stopMovePips)
-                                    < this.MetaTrader.StringToPrice(this.MetaTrader.OrderSymbol(), this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + stopMovePips)
+                                    < this.MetaTrader.StringToPrice(this.MetaTrader.OrderSymbol(), this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID)))
                                 {
                                     // Validate correct Stop Loss setup for buy trades
-                                    if (t.StopLoss == 0 || t.StopLoss <= t.OpenPrice)
+                                    if (t.OrderStopLoss == 0 || t.OrderStopLoss <= t.OrderOpenPrice)
                                     {
-                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                         {
                                             this.MetaTrader.OrderModify(
                                                     t.Ticket,
@@ -154,14 +154,14 @@ namespace GARRATOR.Base
                                         t.Manager.StopMove1Executed = true;
                                     }
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - stopMovePips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - stopMovePips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     // Validate correct Stop Loss setup for sell trades
-                                    if (t.StopLoss == 0 || t.StopLoss >= t.OpenPrice)
+                                    if (t.OrderStopLoss == 0 || t.OrderStopLoss >= t.OrderOpenPrice)
                                     {
-                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                         {
                                             this.MetaTrader.OrderModify(
                                                     t.Ticket,
@@ -193,14 +193,14 @@ namespace GARRATOR.Base
                                 else
                                     stopMovePips = t.StopPipsSecondaryFromMarket;
 
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + stopMovePips)
-                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + stopMovePips)
+                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                 {
                                     // Validate correct Stop Loss setup for buy trades
-                                    if (t.StopLoss == 0 || t.StopLoss <= t.OpenPrice)
+                                    if (t.OrderStopLoss == 0 || t.OrderStopLoss <= t.OrderOpenPrice)
                                     {
-                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                         {
                                             this.MetaTrader.OrderModify(
                                                     t.Ticket,
@@ -214,14 +214,14 @@ namespace GARRATOR.Base
                                         t.Manager.StopMove2Executed = true;
                                     }
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - stopMovePips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - stopMovePips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     // Validate correct Stop Loss setup for sell trades
-                                    if (t.StopLoss == 0 || t.StopLoss >= t.OpenPrice)
+                                    if (t.OrderStopLoss == 0 || t.OrderStopLoss >= t.OrderOpenPrice)
                                     {
-                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                        if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                         {
                                             this.MetaTrader.OrderModify(
                                                     t.Ticket,
@@ -246,9 +246,9 @@ namespace GARRATOR.Base
                             if ((t.Manager.UseTP4 && !t.Manager.TP4Executed && t.Manager.TP4LotSize > 0 && t.Manager.TP4LotSize < t.LotSize))
                             {
                                 double tp4Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP4PipsUpTrigger);
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + tp4Pips)
-                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + tp4Pips)
+                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                 {
                                     // TP4Executing is set for the duration of the close attempts.
                                     // The TP1–TP3 blocks test their own Executing flags, not this
@@ -263,7 +263,7 @@ namespace GARRATOR.Base
                                     {
                                         // A buy is closed at the bid. The 4 passed here is the
                                         // slippage argument of OrderClose.
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP4LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_BID), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP4LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -277,23 +277,23 @@ namespace GARRATOR.Base
 
                                     // Remove one rows from TP
                                     if (t.TP_1 == 0)
-                                        t.TP_1 = t.TP;
+                                        t.TP_1 = t.OrderTakeProfit;
                                     else if (t.TP_2 == 0)
-                                        t.TP_2 = t.TP;
+                                        t.TP_2 = t.OrderTakeProfit;
                                     else if (t.TP_3 == 0)
-                                        t.TP_3 = t.TP;
+                                        t.TP_3 = t.OrderTakeProfit;
                                     else if (t.TP_4 == 0)
-                                        t.TP_4 = t.TP;
+                                        t.TP_4 = t.OrderTakeProfit;
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - tp4Pips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - tp4Pips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     t.Manager.TP4Executing = true;
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP4LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_ASK), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP4LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -313,9 +313,9 @@ namespace GARRATOR.Base
                             if ((t.Manager.UseTP3 && !t.Manager.TP3Executing))
                             {
                                 double tp3Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP3PipsUpTrigger);
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + tp3Pips)
-                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + tp3Pips)
+                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                 {
                                     // Uses the same retry rule as TP4: retries only on
                                     // ERR_SERVER_BUSY, at most 5 attempts 100 ms apart.
@@ -323,7 +323,7 @@ namespace GARRATOR.Base
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP3LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_BID), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP3LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -337,15 +337,15 @@ namespace GARRATOR.Base
 
                                     // Remove one rows from TP
                                     if (t.TP_1 == 0)
-                                        t.TP_1 = t.TP;
+                                        t.TP_1 = t.OrderTakeProfit;
                                     else if (t.TP_2 == 0)
-                                        t.TP_2 = t.TP;
+                                        t.TP_2 = t.OrderTakeProfit;
                                     else if (t.TP_3 == 0)
-                                        t.TP_3 = t.TP;
+                                        t.TP_3 = t.OrderTakeProfit;
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - tp3Pips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - tp3Pips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     // Sell side: closes TP3LotSize at the ask, with the same retry
                                     // rule. Unlike the buy side, no TP slot is filled here.
@@ -353,7 +353,7 @@ namespace GARRATOR.Base
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP3LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_ASK), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP3LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -369,16 +369,16 @@ namespace GARRATOR.Base
                             if ((t.Manager.UseTP2 && !t.Manager.TP2Executing))
                             {
                                 double tp2Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP2PipsUpTrigger);
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + tp2Pips)
-                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + tp2Pips)
+                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                 {
                                     // Uses the same retry rule as the other take-profit closes.
                                     t.Manager.TP2Executing = true;
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP2LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_BID), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP2LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -391,20 +391,20 @@ namespace GARRATOR.Base
 
                                     // Remove one rows from TP
                                     if (t.TP_1 == 0)
-                                        t.TP_1 = t.TP;
+                                        t.TP_1 = t.OrderTakeProfit;
                                     else if (t.TP_2 == 0)
-                                        t.TP_2 = t.TP;
+                                        t.TP_2 = t.OrderTakeProfit;
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - tp2Pips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - tp2Pips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     // Sell side: closes at the ask. No TP slot is recorded.
                                     t.Manager.TP2Executing = true;
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP2LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_ASK), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP2LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -422,16 +422,16 @@ namespace GARRATOR.Base
                             if ((t.Manager.UseTP1 && !t.Manager.TP1Executing))
                             {
                                 double tp1Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP1PipsUpTrigger);
-                                if (t.OrderType == MTTransactionType.ttBuy
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + tp1Pips)
-                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                if (t.Direction == TradeDirection.Buy
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + tp1Pips)
+                                    < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                 {
                                     // Uses the same retry rule as the other take-profit closes.
                                     t.Manager.TP1Executing = true;
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP1LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_BID), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP1LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -440,15 +440,15 @@ namespace GARRATOR.Base
                                     } while (this.MetaTrader.GetLastError() == MetaTraderErrorCode.ERR_SERVER_BUSY && sleepCount < 5);
                                     t.Manager.TP1Executing = false;
                                 }
-                                else if (t.OrderType == MTTransactionType.ttSell
-                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - tp1Pips)
-                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                else if (t.Direction == TradeDirection.Sell
+                                    && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - tp1Pips)
+                                    > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                 {
                                     t.Manager.TP1Executing = true;
                                     int sleepCount = 0;
                                     do
                                     {
-                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.SELECT_BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP1LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), MarketInfoModeType.MODE_ASK), 4, Globals.CloseArrow))
+                                        if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP1LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
                                             break;
                                         }
@@ -465,7 +465,7 @@ namespace GARRATOR.Base
                             // skipped while the Trade's recorded stop loss is 0.
                             if (t.Manager.UseTrail && (t.Manager.TrailTrigger > 0 && t.Manager.TrailingStop > 0))
                             {
-                                if (t.StopLoss != 0)
+                                if (t.OrderStopLoss != 0)
                                 {
                                     double trailTrigger = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TrailTrigger);
                                     double trailingStop = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TrailingStop);
@@ -474,19 +474,19 @@ namespace GARRATOR.Base
                                     // must be more than the trigger plus one point above the
                                     // current stop. Example: a stop at 1.2000, a trigger of 0.0015
                                     // and a point of 0.00001 need a bid above 1.20151.
-                                    if (t.OrderType == MTTransactionType.ttBuy
-                                        && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) + trailTrigger)
-                                        < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID))
-                                        && (this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.OrderStopLoss()) + trailTrigger + Globals.InstrumentInfo(this.MetaTrader, t.Symbol, enInstrumentInfo.MODE_POINT))
-                                            < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_BID)))
+                                    if (t.Direction == TradeDirection.Buy
+                                        && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) + trailTrigger)
+                                        < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID))
+                                        && (this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.OrderStopLoss()) + trailTrigger + this.MetaTrader.MarketInfo(t.Symbol, InfoMode.POINT))
+                                            < this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.BID)))
                                     {
                                         // Validate correct Stop Loss setup for buy trades
-                                        if (this.MetaTrader.StringToPrice(t.Symbol, t.StopLoss) <= t.OpenPrice)
+                                        if (this.MetaTrader.StringToPrice(t.Symbol, t.OrderStopLoss) <= t.OrderOpenPrice)
                                         {
                                             // Each qualifying pass moves the stop by one
                                             // trailingStop step from the order's current stop, not
                                             // to a fixed distance from the price.
-                                            if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                            if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                             {
                                                 double orderStoploss = this.MetaTrader.OrderStopLoss();
                                                 bool success1 = this.MetaTrader.OrderModify(
@@ -509,18 +509,18 @@ namespace GARRATOR.Base
                                             }
                                         }
                                     }
-                                    else if (t.OrderType == MTTransactionType.ttSell
-                                        && (this.MetaTrader.StringToPrice(t.Symbol, t.OpenPrice) - trailTrigger)
-                                        > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK))
-                                        && (this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.OrderStopLoss()) - trailTrigger - Globals.InstrumentInfo(this.MetaTrader, t.Symbol, enInstrumentInfo.MODE_POINT))
-                                          > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, MarketInfoModeType.MODE_ASK)))
+                                    else if (t.Direction == TradeDirection.Sell
+                                        && (this.MetaTrader.StringToPrice(t.Symbol, t.OrderOpenPrice) - trailTrigger)
+                                        > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK))
+                                        && (this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.OrderStopLoss()) - trailTrigger - this.MetaTrader.MarketInfo(t.Symbol, InfoMode.POINT))
+                                          > this.MetaTrader.StringToPrice(t.Symbol, this.MetaTrader.MarketInfo(t.Symbol, InfoMode.ASK)))
                                     {
                                         // Validate correct Stop Loss setup for sell trades
-                                        if (this.MetaTrader.StringToPrice(t.Symbol, t.StopLoss) >= t.OpenPrice)
+                                        if (this.MetaTrader.StringToPrice(t.Symbol, t.OrderStopLoss) >= t.OrderOpenPrice)
                                         {
                                             // Moves the stop down by one trailing step from the
                                             // order's current stop.
-                                            if (this.MetaTrader.OrderSelect(ticket, SelectMode.SELECT_BY_TICKET))
+                                            if (this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET))
                                             {
                                                 double orderStoploss = this.MetaTrader.OrderStopLoss();
                                                 bool success1 = this.MetaTrader.OrderModify(
@@ -563,24 +563,24 @@ namespace GARRATOR.Base
             // Only tickets that can be selected and that have a close time are removed. An open or
             // unknown ticket leaves every collection untouched. The method always returns true,
             // and resetOnDelete is not used.
-            if (this.MetaTrader.OrderSelect(ticketNumber, SelectMode.SELECT_BY_TICKET))
+            if (this.MetaTrader.OrderSelect(ticketNumber, SelectMode.BY_TICKET))
             {
                 DateTime dtClosed = this.MetaTrader.OrderCloseTime();
                 if (dtClosed != DateTime.MinValue)
                 {
                     // The trade is removed from three collections in turn: the per-symbol ticket
                     // index, TradeList, and the symbol summary keyed by symbol and open price.
-                    Trade t = ((Trade)this.TradeList[ticketNumber]);
+                    Trade t = this.GetTradeByTicket(ticketNumber);
                     if (t != null)
                     {
                         // Remove TicketBySymbolListCollection
-                        this.TicketBySymbolListCollection.RemoveItemByTicket(t);
+                        this._TicketsBySymbol.RemoveItemByTicket(t);
 
                         // Remove by Ticket Number
-                        this.TradeList.RemoveItemByTicket(ticketNumber, t.Symbol);
+                        this.TradeList.RemoveItemByTicket(ticketNumber, "the order is closed");
                         
                         // Remove SymbolSummary
-                        this.SymbolSummaryCollection.Remove(t.Symbol, t.OpenPrice);
+                        this._SymbolSummaries.Remove(t.Symbol, t.OrderOpenPrice);
                     }
                 }
             }
@@ -599,7 +599,7 @@ namespace GARRATOR.Base
         /// </summary>
         public void Open(int magicNumber,
             string symbol,
-            MTUtils.OrderType orderType,
+            Op orderType,
             double lotSize,
             double openPrice,
             double stopLoss,
@@ -623,13 +623,13 @@ namespace GARRATOR.Base
         /// </summary>
         public void Open(int magicNumber,
             string symbol,
-            MTUtils.OrderType orderType,
+            Op orderType,
             double lotSize,
             double openPrice,
             double stopLoss,
             double takeProfit,
             bool useTradeManager,
-            TradeManagerSettings tradeManagerSettings)
+            TradeManager tradeManagerSettings)
         {
             if (openPrice == 0)
                 openPrice = this.MetaTrader.MarketInfo(symbol, this.MetaTrader.GetOpenPriceMode(orderType));
@@ -643,7 +643,7 @@ namespace GARRATOR.Base
         #region Open One Order With Magic Number
         public void Open(int magicNumber,
             string symbol,
-            MTUtils.OrderType orderType,
+            Op orderType,
             double lotSize,
             double openPrice,
             double stopLoss,
@@ -696,19 +696,19 @@ namespace GARRATOR.Base
 
         /// <summary>
         /// The completion handler is attached before the action is performed, so a completion
-        /// raised during PerformAction still reaches Completed.
+        /// raised during RaiseCompleted still reaches Completed.
         /// </summary>
         private void PerformTradeAction(TradeActions.TradeAction tradeAction, bool checkTradeContext)
         {
             tradeAction.Completed += new TradeActions.TradeActionCompletedEventHandler(this.TradeAction_Completed);
-            tradeAction.PerformAction(checkTradeContext);
+            tradeAction.RaiseCompleted();
         }
         #endregion
 
         #region TradeAction_Completed
-        private void TradeAction_Completed(object sender, TradeActions.TradeActionCompletedEventArgs e)
+        private void TradeAction_Completed(TradeActions.TradeAction sender, Exception exception)
         {
-            this.OnCompleted(e);
+            this.OnCompleted(new TradeActions.TradeActionCompletedEventArgs(sender, exception));
         }
         #endregion
 
@@ -764,17 +764,17 @@ namespace GARRATOR.Base
         /// </summary>
         public DataManager(MetaTraderApi.MetaTrader metaTrader)
         {
-            this.MetaTrader = metaTrader;
+            this._MetaTrader = metaTrader;
 
-            this.MetaTraderProcessID = this.MetaTrader.ClientPid();
-            this.MetaTrader.SetMT4State(this.MetaTraderProcessID);
-            this.MetaTrader.SetClientPid(this.MetaTraderProcessID);
+            this.metaTraderProcessID = this.MetaTrader.GetClientPid();
+            this.MetaTrader.SetMT4State(this.metaTraderProcessID);
+            this.MetaTrader.SetClientPid(this.metaTraderProcessID);
 
             // The collections must exist before the monitor thread starts, because the thread
             // iterates TradeList straight away.
             this.TradeList = new TradeList();
-            this.TicketBySymbolListCollection = new TicketBySymbolListCollection();
-            this.SymbolSummaryCollection = new SymbolSummaryCollection();
+            this._TicketsBySymbol = new TicketBySymbolListCollection();
+            this._SymbolSummaries = new SymbolSummaryCollection();
 
             // Begin monitoring open tickets
             Thread th = new Thread(this.MonitorOpenTicketsThread);
@@ -802,7 +802,7 @@ namespace GARRATOR.Base
             // that can be selected and have no close time.
             for (int i = this.MetaTrader.OrdersTotal() - 1; i >= 0; i--)
             {
-                if (this.MetaTrader.OrderSelect(i, SelectMode.SELECT_BY_POS, TradePool.MODE_TRADES)
+                if (this.MetaTrader.OrderSelect(i, SelectMode.BY_POS, PoolMode.TRADES)
                     && this.MetaTrader.OrderCloseTime() == DateTime.MinValue)
                 {
                     tickets.Add(this.MetaTrader.OrderTicket());
@@ -816,7 +816,7 @@ namespace GARRATOR.Base
 
         #region ManagedOrderList
         #region ManagedOrderList Member
-        public TradeList TradeList { get; set; }
+        public TradeList TradeList { get { return this._ActiveTickets; } set { this._ActiveTickets = value; } }
         #endregion
 
         #region GetManagedOrder
@@ -999,7 +999,7 @@ namespace GARRATOR.Base
                     // and everything is written in one SubmitChanges at the end.
                     for (int i = this.MetaTrader.OrdersHistoryTotal() - 1; i >= 0; i--)
                     {
-                        if (this.MetaTrader.OrderSelect(i, SelectMode.SELECT_BY_POS, TradePool.MODE_HISTORY))
+                        if (this.MetaTrader.OrderSelect(i, SelectMode.BY_POS, PoolMode.HISTORY))
                         {
                             // Tickets already in the database are skipped. The check is a linear
                             // scan per history entry.

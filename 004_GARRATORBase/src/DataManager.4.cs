@@ -18,12 +18,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return e0vNxm3Qd;
+				return _State;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				e0vNxm3Qd = value;
+				_State = value;
 			}
 		}
 
@@ -32,12 +32,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eqbiW9mor;
+				return bAuthenticated;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				eqbiW9mor = value;
+				bAuthenticated = value;
 			}
 		}
 
@@ -46,12 +46,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return exuwkiEi4;
+				return _TicketsBySymbol;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				exuwkiEi4 = value;
+				_TicketsBySymbol = value;
 			}
 		}
 
@@ -64,7 +64,7 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eqsZwK7WV.Mirror;
+				return _ActiveTickets.Mirror;
 			}
 		}
 
@@ -77,12 +77,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eaNv2E4Qo.List;
+				return _SymbolSummaries.List;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				eaNv2E4Qo.List = value;
+				_SymbolSummaries.List = value;
 			}
 		}
 
@@ -91,12 +91,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eELj15KPi;
+				return _OCOList;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				eELj15KPi = value;
+				_OCOList = value;
 			}
 		}
 
@@ -108,20 +108,20 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return ef7l81EeU;
+				return dtServerTime;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
 				// Listeners are only notified when the clock actually changes, so setting the same
 				// time repeatedly raises nothing.
-				if (ef7l81EeU != value)
+				if (dtServerTime != value)
 				{
-					ef7l81EeU = value;
+					dtServerTime = value;
 					// With no subscriber nothing is queued.
-					if (esYhtgakBe != null)
+					if (ServerTimeChanged != null)
 					{
-						((SyncManager)GetSyncManager()).BeginInvoke(esYhtgakBe, new object[] { value });
+						((SyncManager)GetSyncManager()).BeginInvoke(ServerTimeChanged, new object[] { value });
 					}
 				}
 			}
@@ -132,7 +132,7 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eqsZwK7WV.Count;
+				return _ActiveTickets.Count;
 			}
 		}
 
@@ -150,7 +150,7 @@ namespace GARRATOR.Base
 				// fallback.
 				do
 				{
-					val = (string)eSr9iuyWm.GetAccountCurrency();
+					val = (string)_MetaTrader.AccountCurrency();
 					// A null code falls through to NotSet.
 					if (val == null)
 					{
@@ -187,7 +187,7 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return ergF9KsUp;
+				return _Account;
 			}
 		}
 
@@ -196,12 +196,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eLeHF6fgI;
+				return bRunning;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				eLeHF6fgI = value;
+				bRunning = value;
 			}
 		}
 
@@ -210,12 +210,12 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return e8Rb9MBDb;
+				return bAuthorisedBroker;
 			}
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			set
 			{
-				e8Rb9MBDb = value;
+				bAuthorisedBroker = value;
 			}
 		}
 
@@ -232,7 +232,7 @@ namespace GARRATOR.Base
 			[MethodImpl(MethodImplOptions.NoInlining)]
 			get
 			{
-				return eu9EDkYtc;
+				return bConnected;
 			}
 		}
 
@@ -248,7 +248,7 @@ namespace GARRATOR.Base
 			add
 			{
 				DataRefreshedEventHandler current, previous, updated;
-				current = erExbBn4G;
+				current = _DataRefreshed;
 				do
 				{
 					previous = current;
@@ -256,7 +256,7 @@ namespace GARRATOR.Base
 					// CompareExchange returns the field's value before the swap; if it is not the
 					// delegate we combined from, another thread got in first and the loop runs
 					// again.
-					current = Interlocked.CompareExchange<DataRefreshedEventHandler>(ref erExbBn4G, updated, previous);
+					current = Interlocked.CompareExchange<DataRefreshedEventHandler>(ref _DataRefreshed, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -264,14 +264,14 @@ namespace GARRATOR.Base
 			remove
 			{
 				DataRefreshedEventHandler current, previous, updated;
-				current = erExbBn4G;
+				current = _DataRefreshed;
 				do
 				{
 					previous = current;
 					// Removing a handler that was never added leaves the delegate unchanged, so
 					// the exchange succeeds and the loop ends after one pass.
 					updated = (DataRefreshedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<DataRefreshedEventHandler>(ref erExbBn4G, updated, previous);
+					current = Interlocked.CompareExchange<DataRefreshedEventHandler>(ref _DataRefreshed, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -283,12 +283,12 @@ namespace GARRATOR.Base
 			add
 			{
 				ClosedTradesLoadedEventHandler current, previous, updated;
-				current = edCWP9Nyt;
+				current = _ClosedTradesLoaded;
 				do
 				{
 					previous = current;
 					updated = (ClosedTradesLoadedEventHandler)Delegate.Combine(previous, value);
-					current = Interlocked.CompareExchange<ClosedTradesLoadedEventHandler>(ref edCWP9Nyt, updated, previous);
+					current = Interlocked.CompareExchange<ClosedTradesLoadedEventHandler>(ref _ClosedTradesLoaded, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -296,12 +296,12 @@ namespace GARRATOR.Base
 			remove
 			{
 				ClosedTradesLoadedEventHandler current, previous, updated;
-				current = edCWP9Nyt;
+				current = _ClosedTradesLoaded;
 				do
 				{
 					previous = current;
 					updated = (ClosedTradesLoadedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<ClosedTradesLoadedEventHandler>(ref edCWP9Nyt, updated, previous);
+					current = Interlocked.CompareExchange<ClosedTradesLoadedEventHandler>(ref _ClosedTradesLoaded, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -313,12 +313,12 @@ namespace GARRATOR.Base
 			add
 			{
 				SignalTradeFollowedEventHandler current, previous, updated;
-				current = ewBSLBey4;
+				current = _SignalTradeFollowed;
 				do
 				{
 					previous = current;
 					updated = (SignalTradeFollowedEventHandler)Delegate.Combine(previous, value);
-					current = Interlocked.CompareExchange<SignalTradeFollowedEventHandler>(ref ewBSLBey4, updated, previous);
+					current = Interlocked.CompareExchange<SignalTradeFollowedEventHandler>(ref _SignalTradeFollowed, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -326,12 +326,12 @@ namespace GARRATOR.Base
 			remove
 			{
 				SignalTradeFollowedEventHandler current, previous, updated;
-				current = ewBSLBey4;
+				current = _SignalTradeFollowed;
 				do
 				{
 					previous = current;
 					updated = (SignalTradeFollowedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<SignalTradeFollowedEventHandler>(ref ewBSLBey4, updated, previous);
+					current = Interlocked.CompareExchange<SignalTradeFollowedEventHandler>(ref _SignalTradeFollowed, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -343,12 +343,12 @@ namespace GARRATOR.Base
 			add
 			{
 				BalanceChangedEventHandler current, previous, updated;
-				current = e1nuRimW1;
+				current = _BalanceChanged;
 				do
 				{
 					previous = current;
 					updated = (BalanceChangedEventHandler)Delegate.Combine(previous, value);
-					current = Interlocked.CompareExchange<BalanceChangedEventHandler>(ref e1nuRimW1, updated, previous);
+					current = Interlocked.CompareExchange<BalanceChangedEventHandler>(ref _BalanceChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -356,12 +356,12 @@ namespace GARRATOR.Base
 			remove
 			{
 				BalanceChangedEventHandler current, previous, updated;
-				current = e1nuRimW1;
+				current = _BalanceChanged;
 				do
 				{
 					previous = current;
 					updated = (BalanceChangedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<BalanceChangedEventHandler>(ref e1nuRimW1, updated, previous);
+					current = Interlocked.CompareExchange<BalanceChangedEventHandler>(ref _BalanceChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -373,12 +373,12 @@ namespace GARRATOR.Base
 			add
 			{
 				ProfitChangedEventHandler current, previous, updated;
-				current = eshLGBah6;
+				current = _ProfitChanged;
 				do
 				{
 					previous = current;
 					updated = (ProfitChangedEventHandler)Delegate.Combine(previous, value);
-					current = Interlocked.CompareExchange<ProfitChangedEventHandler>(ref eshLGBah6, updated, previous);
+					current = Interlocked.CompareExchange<ProfitChangedEventHandler>(ref _ProfitChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -386,12 +386,12 @@ namespace GARRATOR.Base
 			remove
 			{
 				ProfitChangedEventHandler current, previous, updated;
-				current = eshLGBah6;
+				current = _ProfitChanged;
 				do
 				{
 					previous = current;
 					updated = (ProfitChangedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<ProfitChangedEventHandler>(ref eshLGBah6, updated, previous);
+					current = Interlocked.CompareExchange<ProfitChangedEventHandler>(ref _ProfitChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -403,12 +403,12 @@ namespace GARRATOR.Base
 			add
 			{
 				AccountMarginChangedEventHandler current, previous, updated;
-				current = eV5pibgsH;
+				current = _AccountMarginChanged;
 				do
 				{
 					previous = current;
 					updated = (AccountMarginChangedEventHandler)Delegate.Combine(previous, value);
-					current = Interlocked.CompareExchange<AccountMarginChangedEventHandler>(ref eV5pibgsH, updated, previous);
+					current = Interlocked.CompareExchange<AccountMarginChangedEventHandler>(ref _AccountMarginChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -416,12 +416,12 @@ namespace GARRATOR.Base
 			remove
 			{
 				AccountMarginChangedEventHandler current, previous, updated;
-				current = eV5pibgsH;
+				current = _AccountMarginChanged;
 				do
 				{
 					previous = current;
 					updated = (AccountMarginChangedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<AccountMarginChangedEventHandler>(ref eV5pibgsH, updated, previous);
+					current = Interlocked.CompareExchange<AccountMarginChangedEventHandler>(ref _AccountMarginChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -433,12 +433,12 @@ namespace GARRATOR.Base
 			add
 			{
 				FreeMarginChangedEventHandler current, previous, updated;
-				current = eS1zeMpfR;
+				current = _FreeMarginChanged;
 				do
 				{
 					previous = current;
 					updated = (FreeMarginChangedEventHandler)Delegate.Combine(previous, value);
-					current = Interlocked.CompareExchange<FreeMarginChangedEventHandler>(ref eS1zeMpfR, updated, previous);
+					current = Interlocked.CompareExchange<FreeMarginChangedEventHandler>(ref _FreeMarginChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}
@@ -446,12 +446,12 @@ namespace GARRATOR.Base
 			remove
 			{
 				FreeMarginChangedEventHandler current, previous, updated;
-				current = eS1zeMpfR;
+				current = _FreeMarginChanged;
 				do
 				{
 					previous = current;
 					updated = (FreeMarginChangedEventHandler)Delegate.Remove(previous, value);
-					current = Interlocked.CompareExchange<FreeMarginChangedEventHandler>(ref eS1zeMpfR, updated, previous);
+					current = Interlocked.CompareExchange<FreeMarginChangedEventHandler>(ref _FreeMarginChanged, updated, previous);
 				}
 				while ((object)current != previous);
 			}

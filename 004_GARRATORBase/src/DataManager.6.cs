@@ -10,32 +10,32 @@ namespace GARRATOR.Base
     {
         public event TradeTakeProfitSetEventHandler TradeTakeProfitSet
         {
-            add { AddEventHandler(ref this.e4dhM4eI13, value); }
-            remove { RemoveEventHandler(ref this.e4dhM4eI13, value); }
+            add { AddEventHandler(ref this._TradeTakeProfitSet, value); }
+            remove { RemoveEventHandler(ref this._TradeTakeProfitSet, value); }
         }
 
         public event TradeClosedEventHandler TradeClosed
         {
-            add { AddEventHandler(ref this.elbhUvJowg, value); }
-            remove { RemoveEventHandler(ref this.elbhUvJowg, value); }
+            add { AddEventHandler(ref this._TradeClosed, value); }
+            remove { RemoveEventHandler(ref this._TradeClosed, value); }
         }
 
         public event TradeOpenedEventHandler TradeOpened
         {
-            add { AddEventHandler(ref this.efxhT3ImTe, value); }
-            remove { RemoveEventHandler(ref this.efxhT3ImTe, value); }
+            add { AddEventHandler(ref this._TradeOpened, value); }
+            remove { RemoveEventHandler(ref this._TradeOpened, value); }
         }
 
         public event TradeAddedEventHandler TradeAdded
         {
-            add { AddEventHandler(ref this.eqdhKB2XBM, value); }
-            remove { RemoveEventHandler(ref this.eqdhKB2XBM, value); }
+            add { AddEventHandler(ref this._TradeAdded, value); }
+            remove { RemoveEventHandler(ref this._TradeAdded, value); }
         }
 
         public event OrderSelectedEventHandler OrderSelected
         {
-            add { AddEventHandler(ref this.eNmhVA0uBy, value); }
-            remove { RemoveEventHandler(ref this.eNmhVA0uBy, value); }
+            add { AddEventHandler(ref this._OrderSelected, value); }
+            remove { RemoveEventHandler(ref this._OrderSelected, value); }
         }
 
         /// <summary>
@@ -84,7 +84,7 @@ namespace GARRATOR.Base
                 dataContext.SubmitChanges();
                 // Reset only after SubmitChanges returns, so a failed delete leaves this field as
                 // it was.
-                this.e4RPI4cYG = 0;
+                this.iClosedTradesCounter = 0;
             }
         }
 

@@ -12,10 +12,6 @@ using System.Net.NetworkInformation;
 
 namespace GARRATOR.Base
 {
-    /// <summary>
-    /// Receives the terminal's history order total when all closed trades have been loaded.
-    /// </summary>
-    public delegate void ClosedTradesLoadedEventHandler(int symbolNr);
     public partial class DataManager
     {
         #region Methods
@@ -23,7 +19,7 @@ namespace GARRATOR.Base
         
         /// <summary>
         /// Copies at most one closed order per call, taken from the terminal history at position
-        /// this.e4RPI4cYG. Callers are expected to call repeatedly until the completion event
+        /// this.iClosedTradesCounter. Callers are expected to call repeatedly until the completion event
         /// fires.
         /// </summary>
         private void SaveClosedTrade()
@@ -47,72 +43,73 @@ namespace GARRATOR.Base
 
             // Without a terminal connection there is nothing to read, and the completion event is
             // not raised.
-            if (this.eSr9iuyWm == null)
+            if (this._MetaTrader == null)
             {
                 return;
             }
             // Once the terminal's history total matches the stored count, loading is complete.
             // From then on every call raises the event with that total through the sync manager
             // and returns without reading an order.
-            this.eLO6GlTwM = this.eSr9iuyWm.OrdersHistoryTotal();
-            if (this.eLO6GlTwM == this.GetHistoryOrdersCount())
+            this.iHistoryOrdersTotal = this._MetaTrader.OrdersHistoryTotal();
+            if (this.iHistoryOrdersTotal == this.GetTradeHistoryCount())
             {
-                if (this.edCWP9Nyt != null)
+                if (this._ClosedTradesLoaded != null)
                 {
-                    Globals.SyncManager.BeginInvoke(this.edCWP9Nyt, new object[] { this.eLO6GlTwM });
+                    SyncManager.Instance.BeginInvoke(this._ClosedTradesLoaded, new object[] { this.iHistoryOrdersTotal });
                 }
                 return;
             }
-            this.eSr9iuyWm.RefreshRates();
+            this._MetaTrader.RefreshRates();
 
-            orderSelected = this.eSr9iuyWm.SelectOrderByPosition(this.e4RPI4cYG, MetaTraderApi.SelectMode.SELECT_BY_POS, MetaTraderApi.PoolMode.MODE_HISTORY);
+            orderSelected = this._MetaTrader.OrderSelect(this.iClosedTradesCounter, MetaTraderApi.SelectMode.BY_POS, MetaTraderApi.PoolMode.HISTORY);
             if (!orderSelected)
             {
                 return;
             }
 
-            comment = eSr9iuyWm.OrderComment();
-            ticket = eSr9iuyWm.OrderTicket();
-            lots = eSr9iuyWm.OrderLots();
-            openDateTime = eSr9iuyWm.OrderOpenTime();
-            closeDateTime = eSr9iuyWm.OrderCloseTime();
-            profit = eSr9iuyWm.OrderProfit();
-            closePrice = eSr9iuyWm.OrderClosePrice();
-            symbol = eSr9iuyWm.OrderSymbol();
-            stopLoss = eSr9iuyWm.OrderStopLoss();
-            epSignalProviderId = eSr9iuyWm.OrderMagicNumber();
-            takeProfit = eSr9iuyWm.OrderTakeProfit();
-            commission = eSr9iuyWm.OrderCommission();
-            opCode = (Op)eSr9iuyWm.OrderType();
+            comment = _MetaTrader.OrderComment();
+            ticket = _MetaTrader.OrderTicket();
+            lots = _MetaTrader.OrderLots();
+            openDateTime = _MetaTrader.OrderOpenTime();
+            closeDateTime = _MetaTrader.OrderCloseTime();
+            openPrice = _MetaTrader.OrderOpenPrice();
+            profit = _MetaTrader.OrderProfit();
+            closePrice = _MetaTrader.OrderClosePrice();
+            symbol = _MetaTrader.OrderSymbol();
+            stopLoss = _MetaTrader.OrderStopLoss();
+            epSignalProviderId = _MetaTrader.OrderMagicNumber();
+            takeProfit = _MetaTrader.OrderTakeProfit();
+            commission = _MetaTrader.OrderCommission();
+            opCode = (Op)_MetaTrader.OrderType();
 
             switch (opCode)
             {
-                case Op.Buy:
+                case Op.BUY:
                     {
                         tradeDirection = TradeDirection.Buy;
                         break;
                     }
-                case Op.Sell:
+                case Op.SELL:
                     {
                         tradeDirection = TradeDirection.Sell;
                         break;
                     }
-                case Op.BuyLimit:
+                case Op.BUYLIMIT:
                     {
                         tradeDirection = TradeDirection.BuyLimit;
                         break;
                     }
-                case Op.SellLimit:
+                case Op.SELLLIMIT:
                     {
                         tradeDirection = TradeDirection.SellLimit;
                         break;
                     }
-                case Op.BuyStop:
+                case Op.BUYSTOP:
                     {
                         tradeDirection = TradeDirection.BuyStop;
                         break;
                     }
-                case Op.SellStop:
+                case Op.SELLSTOP:
                     {
                         tradeDirection = TradeDirection.SellStop;
                         break;
@@ -129,14 +126,14 @@ namespace GARRATOR.Base
 
             // Duplicates are detected by ticket within the connected account, so the same ticket
             // under another account is still saved.
-            if (!this.HistoryOrderExists(ticket, Globals.Settings.ConnectedAccountID))
+            if (!this.TradeHistoryExists(ticket, Settings.Instance.ConnectedAccountID))
             {
-                SaveHistoryOrder(ticket, comment, lots, openDateTime, closeDateTime, openPrice, closePrice, symbol, stopLoss, epSignalProviderId, takeProfit, commission, tradeDirection, profit);
+                AddTradeHistory(ticket, symbol, profit, openDateTime, closeDateTime, commission, closePrice, comment, lots, epSignalProviderId, stopLoss, takeProfit, tradeDirection, openPrice);
             }
             // The position advances only after a successful selection. A failed selection leaves
             // it unchanged, so the next call retries the same order. An order already stored for
             // this account still advances the position, so loading never stalls on duplicates.
-            this.e4RPI4cYG++;
+            this.iClosedTradesCounter++;
         }
 
         private bool AccountEntityExists(int accountNr, string brokerName, bool demo)
@@ -169,7 +166,7 @@ namespace GARRATOR.Base
             accountEntity = new AccountEntity();
             accountEntity.AccountNumber = accountNr;
             accountEntity.BrokerName = brokerName;
-            accountEntity.CreationDateTime = Globals.ServerDateTime;
+            accountEntity.CreationDateTime = this.ServerTime;
             accountEntity.IsDemo = demo;
             garratorDataContext.AccountEntities.InsertOnSubmit(accountEntity);
             garratorDataContext.SubmitChanges();
@@ -205,9 +202,9 @@ namespace GARRATOR.Base
             System.IO.FileInfo[] symFiles = null;
             string symPath = string.Empty;
 
-            p = this.eSr9iuyWm.TerminalPath();
+            p = this._MetaTrader.TerminalPath();
             path = p + Consts.Mt4SymsFolder;
-            s = path + this.eSr9iuyWm.AccountServer();
+            s = path + this._MetaTrader.AccountServer();
 
             // Looks first in the folder named after the current account server.
             if (Directory.Exists(path) && File.Exists(s + "\\symbols.sel"))

@@ -11,8 +11,8 @@ namespace GARRATOR.Base
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		public bool ValidateSymbol(string Symbol) {
 			int res = 0;
-			MetaTraderApi.MetaTrader.MarketInfo(this.eSr9iuyWm, Symbol, MetaTraderApi.InfoMode.MODE_SPREAD);
-			res = MetaTraderApi.MetaTrader.GetLastError(this.eSr9iuyWm);
+			this._MetaTrader.MarketInfo(Symbol, MetaTraderApi.InfoMode.SPREAD);
+			res = this._MetaTrader.GetLastError();
 			
 			// Only this one error code marks the symbol invalid. Any other result, including other
 			// failures, returns true, so the MarketInfo call above is made only to set the last
@@ -26,7 +26,7 @@ namespace GARRATOR.Base
 		public void ResetDefaultTPSLFlag()
 		{
 			Trade trd;
-			foreach (Trade trd_loopVariable in this.eqsZwK7WV)
+			foreach (Trade trd_loopVariable in this._ActiveTickets)
 			{
 				trd = trd_loopVariable;
 				SetUseDefaultTPSLFlag(trd, false);
@@ -40,8 +40,8 @@ namespace GARRATOR.Base
 			int x;
         
 			// If the list is empty, the loop does not run and the total is 0.
-			for (x = 0; x <= this.eqsZwK7WV.Count - 1; x++) {
-				TotalRisk += GetTradeRisk(this.eqsZwK7WV[x]);
+			for (x = 0; x <= this._ActiveTickets.Count - 1; x++) {
+				TotalRisk += this._ActiveTickets[x].AccountRiskPercentDouble;
 			}
         
 			// The summed risk is capped at 1. For example, trade risks of 0.6 and 0.7 add up to
@@ -58,15 +58,15 @@ namespace GARRATOR.Base
 		bool enablePending(TradeDirection cmd, string Symbol) {
 			bool res = false;
 			int z;
-			for (z = 0; z <= this.eqsZwK7WV.Count - 1; z++) {
-				if (!(this.eqsZwK7WV[z].Symbol == Symbol))
+			for (z = 0; z <= this._ActiveTickets.Count - 1; z++) {
+				if (!(this._ActiveTickets[z].Symbol == Symbol))
 					continue;
 				
 				if (cmd == TradeDirection.BuyLimit || cmd == TradeDirection.BuyStop) {
-					if (this.eqsZwK7WV[z].TradeDirection == TradeDirection.Buy)
+					if (this._ActiveTickets[z].Direction == TradeDirection.Buy)
 						res = true;
 				} else if (cmd == TradeDirection.SellLimit || cmd == TradeDirection.SellStop) {
-					if (this.eqsZwK7WV[z].TradeDirection == TradeDirection.Sell)
+					if (this._ActiveTickets[z].Direction == TradeDirection.Sell)
 						res = true;
 				}
 			}
@@ -82,15 +82,15 @@ namespace GARRATOR.Base
 		bool disablePending(TradeDirection cmd, string Symbol) {
 			bool res = false;
 			int z;
-			for (z = 0; z <= this.eqsZwK7WV.Count - 1; z++) {
-				if (!(this.eqsZwK7WV[z].Symbol == Symbol))
+			for (z = 0; z <= this._ActiveTickets.Count - 1; z++) {
+				if (!(this._ActiveTickets[z].Symbol == Symbol))
 					continue;
 				
 				if (cmd == TradeDirection.BuyLimit || cmd == TradeDirection.BuyStop) {
-					if (this.eqsZwK7WV[z].TradeDirection == TradeDirection.Sell)
+					if (this._ActiveTickets[z].Direction == TradeDirection.Sell)
 						res = true;
 				} else if (cmd == TradeDirection.SellLimit || cmd == TradeDirection.SellStop) {
-					if (this.eqsZwK7WV[z].TradeDirection == TradeDirection.Buy)
+					if (this._ActiveTickets[z].Direction == TradeDirection.Buy)
 						res = true;
 				}
 			}
@@ -106,13 +106,13 @@ namespace GARRATOR.Base
 
 			// The loop stops after the first removal, so at most one group is removed per call. A
 			// trade in either order slot counts as a match.
-			for (i = 0; i <= this.eELj15KPi.Count - 1; i++) {
-				if (this.eELj15KPi[i].Order1Trade == trade) {
-					this.eELj15KPi.RemoveAt(i);
+			for (i = 0; i <= this._OCOList.Count - 1; i++) {
+				if (this._OCOList[i].Order1Trade == trade) {
+					this._OCOList.RemoveAt(i);
 					break;
 				}
-				if (this.eELj15KPi[i].Order2Trade == trade) {
-					this.eELj15KPi.RemoveAt(i);
+				if (this._OCOList[i].Order2Trade == trade) {
+					this._OCOList.RemoveAt(i);
 					break;
 				}
 			}
@@ -125,10 +125,10 @@ namespace GARRATOR.Base
 
 			// Removing an item shifts the later items down by one while i still advances, so the
 			// item that moves into slot i is not checked in this pass.
-			for (i = 0; i <= this.eELj15KPi.Count - 1; i++) {
-				if (this.eELj15KPi[i].Order1Trade == trade1) {
-					if (this.eELj15KPi[i].Order2Trade == trade2 && this.eELj15KPi[i].Symbol == Symbol)
-						this.eELj15KPi.RemoveAt(i);
+			for (i = 0; i <= this._OCOList.Count - 1; i++) {
+				if (this._OCOList[i].Order1Trade == trade1) {
+					if (this._OCOList[i].Order2Trade == trade2 && this._OCOList[i].Symbol == Symbol)
+						this._OCOList.RemoveAt(i);
 				}
 			}
 		}
@@ -136,20 +136,20 @@ namespace GARRATOR.Base
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		protected void _ActiveTickets_Log(LogItemType Type, string Message)
 		{
-			Log(NullLogger, Type, Message);
+			LogMessage(Log.Instance, Type, Message);
 		}
 
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		protected void _ActiveTickets_ErrorOccurred(string Location, Exception Ex, string AddittionalInfo)
 		{
-			Log(NullLogger, LogItemType.Error, "Location: " + Location + "\r\nException: " + Ex.ToString() + "\r\nAddittional Info: " + AddittionalInfo);
+			LogMessage(Log.Instance, LogItemType.Error, "Location: " + Location + "\r\nException: " + Ex.ToString() + "\r\nAddittional Info: " + AddittionalInfo);
 		}
         
 		[MethodImpl(MethodImplOptions.NoInlining)]
 		protected void _ActiveTickets_PossibleOCO(string symbol, Trade trade1, Trade trade2)
 		{
-			if (this.eEGhdwOfW7 != null) {
-				SyncManager.BeginInvoke(this.eEGhdwOfW7, new object[] { symbol, trade1, trade2 });
+			if (this.PossibleOCO != null) {
+				SyncManager.Instance.BeginInvoke(this.PossibleOCO, new object[] { symbol, trade1, trade2 });
 			}
 		}
 
@@ -161,12 +161,12 @@ namespace GARRATOR.Base
 			// group.
 			bool result;
 			int x;
-			for (x = 0; x <= this.eELj15KPi.Count - 1; x++) {
-				if ((this.eELj15KPi[x].Order1Trade == e)) {
+			for (x = 0; x <= this._OCOList.Count - 1; x++) {
+				if ((this._OCOList[x].Order1Trade == e)) {
 					result = true;
                     return result;
 				}
-				if ((this.eELj15KPi[x].Order2Trade == e)) {
+				if ((this._OCOList[x].Order2Trade == e)) {
 					result = true;
                     return result;
 				}
@@ -178,7 +178,7 @@ namespace GARRATOR.Base
 		[MethodImpl(MethodImplOptions.NoInlining)]//adds a new OCO to the list
 		public void AddOCO(OrderCancelsOrder NewOCO)
         {
-            this.eELj15KPi.Add(NewOCO);
+            this._OCOList.Add(NewOCO);
 		}
 
 		[MethodImpl(MethodImplOptions.NoInlining)]
@@ -187,61 +187,61 @@ namespace GARRATOR.Base
 			// An account number of 0 resets every display to zero and clears the currency text,
 			// without querying the terminal.
 			if (acct.AccountNumber == 0) {
-				if (!(this.e1nuRimW1 == null))
-					SyncManager.BeginInvoke(this.e1nuRimW1, new object[] { 0 });
+				if (!(this._BalanceChanged == null))
+					SyncManager.Instance.BeginInvoke(this._BalanceChanged, new object[] { 0 });
 				
-				if (!(this.eshLGBah6 == null))
-					SyncManager.BeginInvoke(this.eshLGBah6, new object[] { 0, "" });
+				if (!(this._ProfitChanged == null))
+					SyncManager.Instance.BeginInvoke(this._ProfitChanged, new object[] { 0, "" });
 				
-				if (!(this.eKThYCxFG6 == null))
-					SyncManager.BeginInvoke(this.eKThYCxFG6, new object[] { 0 });
+				if (!(this.OpenPositionsCountChanged == null))
+					SyncManager.Instance.BeginInvoke(this.OpenPositionsCountChanged, new object[] { 0 });
 				
-				if (!(this.eV5pibgsH == null))
-					SyncManager.BeginInvoke(this.eV5pibgsH, new object[] { 0 });
+				if (!(this._AccountMarginChanged == null))
+					SyncManager.Instance.BeginInvoke(this._AccountMarginChanged, new object[] { 0 });
 				
-				if (!(this.edVhebDa7u == null))
-					SyncManager.BeginInvoke(this.edVhebDa7u, new object[] { 0, 0 });
+				if (!(this.EquityChanged == null))
+					SyncManager.Instance.BeginInvoke(this.EquityChanged, new object[] { 0, 0 });
 				
-				if (!(this.eS1zeMpfR == null))
-					SyncManager.BeginInvoke(this.eS1zeMpfR, new object[] { 0 });
+				if (!(this._FreeMarginChanged == null))
+					SyncManager.Instance.BeginInvoke(this._FreeMarginChanged, new object[] { 0 });
 			} else {
 				// The change handler is raised only when the terminal reports a different account
 				// number from the one passed in.
-				if (acct.AccountNumber != MT4v1.AccountNumber(this.eSr9iuyWm))
-					this.OnAccountChanged(acct.AccountNumber, acct.AccountNumber);
+				if (acct.AccountNumber != this._MetaTrader.AccountNumber())
+					this.OnAccountChanged(acct.AccountNumber, this._MetaTrader.AccountNumber());
 				
-				if (!(this.e1nuRimW1 == null))
-					SyncManager.BeginInvoke(this.e1nuRimW1, new object[] { MT4v1.AccountBalance(this.eSr9iuyWm) });
+				if (!(this._BalanceChanged == null))
+					SyncManager.Instance.BeginInvoke(this._BalanceChanged, new object[] { this._MetaTrader.AccountBalance() });
 				
-				if (!(this.eshLGBah6 == null))
-					SyncManager.BeginInvoke(this.eshLGBah6, new object[] { MT4v1.AccountProfit(this.eSr9iuyWm), this.ergF9KsUp.Currency });
+				if (!(this._ProfitChanged == null))
+					SyncManager.Instance.BeginInvoke(this._ProfitChanged, new object[] { this._MetaTrader.AccountProfit(), this._Account.AccountCurrency });
 				
-				if (!(this.eKThYCxFG6 == null))
-					SyncManager.BeginInvoke(this.eKThYCxFG6, new object[] { this.eqsZwK7WV.Count });
+				if (!(this.OpenPositionsCountChanged == null))
+					SyncManager.Instance.BeginInvoke(this.OpenPositionsCountChanged, new object[] { this._ActiveTickets.Count });
 				
-				if (!(this.eV5pibgsH == null))
-					SyncManager.BeginInvoke(this.eV5pibgsH, new object[] { MT4v1.AccountMargin(this.eSr9iuyWm) });
+				if (!(this._AccountMarginChanged == null))
+					SyncManager.Instance.BeginInvoke(this._AccountMarginChanged, new object[] { this._MetaTrader.AccountMargin() });
 				
-				if (!(this.edVhebDa7u == null))
-					SyncManager.BeginInvoke(this.edVhebDa7u, new object[] { MT4v1.AccountEquity(this.eSr9iuyWm), MT4v1.AccountFreeMargin(this.eSr9iuyWm) });
+				if (!(this.EquityChanged == null))
+					SyncManager.Instance.BeginInvoke(this.EquityChanged, new object[] { this._MetaTrader.AccountEquity(), this._MetaTrader.AccountFreeMargin() });
 				
-				if (!(this.eS1zeMpfR == null))
-					SyncManager.BeginInvoke(this.eS1zeMpfR, new object[] { MT4v1.AccountFreeMargin(this.eSr9iuyWm) });
+				if (!(this._FreeMarginChanged == null))
+					SyncManager.Instance.BeginInvoke(this._FreeMarginChanged, new object[] { this._MetaTrader.AccountFreeMargin() });
 			}
 			
 			// The account is registered before its ID is looked up, so the lookup on the next line
 			// can find it.
-			if (!this.IsKnownAccount(acct.AccountNumber, acct.AccountCompany, acct.IsDemo))
-				this.RegisterAccount(acct.AccountNumber, acct.AccountCompany, acct.IsDemo);
+			if (!this.AccountEntityExists(acct.AccountNumber, acct.AccountCompany, acct.IsDemo))
+				this.SaveAccountEntity(acct.AccountNumber, acct.AccountCompany, acct.IsDemo);
 			
-			My.Settings.ConnectedAccountID = this.ConnectedAccountID(acct.AccountNumber, acct.AccountCompany, acct.IsDemo);
+			Settings.Instance.ConnectedAccountID = this.GetAccountEntityID(acct.AccountNumber, acct.AccountCompany, acct.IsDemo);
 			
-			if (!(this.eH9hD5TtnH == null))
-				SyncManager.BeginInvoke(this.eH9hD5TtnH, new object[] {acct});
+			if (!(this.AccountConnected == null))
+				SyncManager.Instance.BeginInvoke(this.AccountConnected, new object[] {acct});
 				
 			// Total risk is sent last, after the account itself has been published.
-			if (!(this.efNhhGmU7A == null))
-				SyncManager.BeginInvoke(this.efNhhGmU7A, new object[] {this.GetTotalRisk()});
+			if (!(this.TotalRiskPercentChanged == null))
+				SyncManager.Instance.BeginInvoke(this.TotalRiskPercentChanged, new object[] {this.GetTotalRisk()});
 		}
 		
 		[MethodImpl(MethodImplOptions.NoInlining)]
@@ -254,40 +254,40 @@ namespace GARRATOR.Base
 			
 			MT4Account acct;
 			try {
-				MT4v1.EnableNews(this.eSr9iuyWm, 1);
-				MT4v1.StartTimer(this.eSr9iuyWm, My.Settings.TimerInterval);
+				this._MetaTrader.EnableNews(1);
+				this._MetaTrader.StartTimer(Settings.Instance.TimerRefresh);
 				// The state is set to Connected before the link is checked, so it stays Connected
 				// even when IsConnected returns false below.
 				this.State = MT4State.Connected;
 				
 				// These values are pushed once before the connection check. fireAccountChange then
 				// pushes them again when connected.
-				if (!(this.e1nuRimW1 == null))
-					SyncManager.BeginInvoke(this.e1nuRimW1, new object[] { MT4v1.AccountBalance(this.eSr9iuyWm) });
+				if (!(this._BalanceChanged == null))
+					SyncManager.Instance.BeginInvoke(this._BalanceChanged, new object[] { this._MetaTrader.AccountBalance() });
 				
-				if (!(this.eshLGBah6 == null))
-					SyncManager.BeginInvoke(this.eshLGBah6, new object[] { MT4v1.AccountProfit(this.eSr9iuyWm), this.ergF9KsUp.Currency });
+				if (!(this._ProfitChanged == null))
+					SyncManager.Instance.BeginInvoke(this._ProfitChanged, new object[] { this._MetaTrader.AccountProfit(), this._Account.AccountCurrency });
 				
-				if (!(this.eKThYCxFG6 == null))
-					SyncManager.BeginInvoke(this.eKThYCxFG6, new object[] { this.eqsZwK7WV.Count });
+				if (!(this.OpenPositionsCountChanged == null))
+					SyncManager.Instance.BeginInvoke(this.OpenPositionsCountChanged, new object[] { this._ActiveTickets.Count });
 				
-				if (!(this.eV5pibgsH == null))
-					SyncManager.BeginInvoke(this.eV5pibgsH, new object[] { MT4v1.AccountMargin(this.eSr9iuyWm) });
+				if (!(this._AccountMarginChanged == null))
+					SyncManager.Instance.BeginInvoke(this._AccountMarginChanged, new object[] { this._MetaTrader.AccountMargin() });
 				
-				if (!(this.edVhebDa7u == null))
-					SyncManager.BeginInvoke(this.edVhebDa7u, new object[] { MT4v1.AccountEquity(this.eSr9iuyWm), MT4v1.AccountFreeMargin(this.eSr9iuyWm) });
+				if (!(this.EquityChanged == null))
+					SyncManager.Instance.BeginInvoke(this.EquityChanged, new object[] { this._MetaTrader.AccountEquity(), this._MetaTrader.AccountFreeMargin() });
 				
-				if (!(this.eS1zeMpfR == null))
-					SyncManager.BeginInvoke(this.eS1zeMpfR, new object[] { MT4v1.AccountFreeMargin(this.eSr9iuyWm) });
+				if (!(this._FreeMarginChanged == null))
+					SyncManager.Instance.BeginInvoke(this._FreeMarginChanged, new object[] { this._MetaTrader.AccountFreeMargin() });
 				
-				if (MT4v1.IsConnected(this.eSr9iuyWm)) {
-					string serverInfo = MT4v1.AccountServer(this.eSr9iuyWm) + "\r\nData Server: " + MT4v1.DataServer(this.eSr9iuyWm);
+				if (this._MetaTrader.IsConnected()) {
+					string serverInfo = this._MetaTrader.AccountServer() + "\r\nData Server: " + this._MetaTrader.AccountServer();
 					this.SetConnectionStatus("", true);
-					acct = new MT4Account(MT4v1.AccountCompany(this.eSr9iuyWm), 
-						MT4v1.AccountNumber(this.eSr9iuyWm), 
-						MT4v1.AccountLeverage(this.eSr9iuyWm), 
-						MT4v1.AccountName(this.eSr9iuyWm), 
-						Convert.ToBoolean(MT4v1.IsDemo(this.eSr9iuyWm)));
+					acct = new MT4Account(this._MetaTrader.AccountName(), 
+						this._MetaTrader.AccountNumber(), 
+						Convert.ToBoolean(this._MetaTrader.IsDemo()), 
+						this._MetaTrader.AccountCompany(), 
+						Globals.GetCurrencyByCurrencyString(this._MetaTrader.AccountCurrency()));
 					this.fireAccountChange(acct);
 				} else {
 					this.SetConnectionStatus("Not connected on this login? err: ", false);

@@ -37,23 +37,23 @@ namespace GARRATOR.Base {
             EventStatus = Status;
             switch (EventStatus) {
                 case enConnectionStatus.NotConnected:
-                    if (this.ewUhImanBP != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.ewUhImanBP, new object[] { enConnectionStatus.NotConnected });
+                    if (this.MT4ConnectionStatusChanged != null)
+                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.MT4ConnectionStatusChanged, new object[] { enConnectionStatus.NotConnected });
                     break;
 
                 case enConnectionStatus.Connected:
                     ThisAccountEquity = 0.0;
                     ThisFreeMargin = 0.0;
-                    // Account balance is what gets reported as equity. Both values are read here,
-                    // on the calling thread, before the interface callbacks are queued.
-                    ThisAccountEquity = this.eSr9iuyWm.GetAccountBalance();
-                    ThisFreeMargin = this.eSr9iuyWm.GetFreeMargin();
-                    if (this.ewUhImanBP != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.ewUhImanBP, new object[] { enConnectionStatus.Connected });
-                    if (this.edVhebDa7u != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.edVhebDa7u, new object[] { ThisAccountEquity, ThisFreeMargin });
-                    if (this.eS1zeMpfR != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.eS1zeMpfR, new object[] { ThisFreeMargin });
+                    // Both values are read here, on the calling thread, before the interface
+                    // callbacks are queued.
+                    ThisAccountEquity = this._MetaTrader.AccountEquity();
+                    ThisFreeMargin = this._MetaTrader.AccountFreeMargin();
+                    if (this.MT4ConnectionStatusChanged != null)
+                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.MT4ConnectionStatusChanged, new object[] { enConnectionStatus.Connected });
+                    if (this.EquityChanged != null)
+                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.EquityChanged, new object[] { ThisAccountEquity, ThisFreeMargin });
+                    if (this._FreeMarginChanged != null)
+                        ((SyncManager)SyncManager.Instance).BeginInvoke(this._FreeMarginChanged, new object[] { ThisFreeMargin });
                     break;
             } // switch
         } // OnMT4ConnectionStatusChanged
@@ -65,8 +65,8 @@ namespace GARRATOR.Base {
             Log.Instance.LogMessage(LogItemType.Info, string.Format(ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18632), ServerHandle, Status));
             // The trade collection is synced before the second list is cleared, so the sync still
             // runs against the pre-logoff state.
-            this.eqsZwK7WV.SyncCollection();
-            this.eaNv2E4Qo.List.Clear();
+            this._ActiveTickets.CommitMirrorChanges();
+            this._SymbolSummaries.List.Clear();
         } // OnMT4Logoff
 
         /// <summary>
@@ -83,23 +83,23 @@ namespace GARRATOR.Base {
             // The loop only enqueues close actions. The pair is removed after the loop, because
             // removing it inside the foreach would invalidate the enumerator. Only the last
             // matching pair is removed, even if several match.
-            foreach (OrderCancelsOrder ThisOrderCancelsOrder in this.eELj15KPi) {
+            foreach (OrderCancelsOrder ThisOrderCancelsOrder in this._OCOList) {
                 // The match is by reference, so the closed trade must be the same Trade instance
                 // that was stored in the pair. An equal ticket on a different object does not
                 // match.
                 if (object.ReferenceEquals(ThisOrderCancelsOrder.Order1Trade, ClosedTrade)) {
-                    TradeActionQueue.Instance.Enqueue(new CloseTradeAction(this.eSr9iuyWm, ThisOrderCancelsOrder.Order2Trade));
+                    TradeActionsManager.Instance.Enqueue(new CloseTradeAction(this._MetaTrader, ThisOrderCancelsOrder.Order2Trade));
                     RemoveOrderCancelsOrder = ThisOrderCancelsOrder;
                     Found = true;
                 } // if
                 if (object.ReferenceEquals(ThisOrderCancelsOrder.Order2Trade, ClosedTrade)) {
-                    TradeActionQueue.Instance.Enqueue(new CloseTradeAction(this.eSr9iuyWm, ThisOrderCancelsOrder.Order1Trade));
+                    TradeActionsManager.Instance.Enqueue(new CloseTradeAction(this._MetaTrader, ThisOrderCancelsOrder.Order1Trade));
                     RemoveOrderCancelsOrder = ThisOrderCancelsOrder;
                     Found = true;
                 } // if
             } // foreach
             if (Found)
-                this.eELj15KPi.Remove(RemoveOrderCancelsOrder);
+                this._OCOList.Remove(RemoveOrderCancelsOrder);
         } // OnTradeClosed
 
         /// <summary>
@@ -109,9 +109,9 @@ namespace GARRATOR.Base {
         public void OpenOrder(Order Order) {
             OpenTradeAction Action;
 
-            Action = new OpenTradeAction(this.eSr9iuyWm, Order);
+            Action = new OpenTradeAction(this._MetaTrader, Order);
             Action.Completed += new TradeActionCompletedEventHandler(this.OpenTradeAction_SignalCompleted);
-            TradeActionQueue.Instance.Enqueue(Action);
+            TradeActionsManager.Instance.Enqueue(Action);
         } // OpenOrder
 
         /// <summary>
@@ -135,8 +135,8 @@ namespace GARRATOR.Base {
             ThisTrade = this.GetTrade(MT4TradeTicket);
             if (ThisTrade == null)
                 return;
-            if ((SendOrder.P2PSignalID > 0) && (this.ewBSLBey4 != null))
-                ((SyncManager)SyncManager.Instance).BeginInvoke(this.ewBSLBey4, new object[] { SendOrder.P2PSignalID, this.eSr9iuyWm.AccountNumber(), this.eSr9iuyWm.AccountName(), MT4TradeTicket, SendOrder.OpenPrice });
+            if ((SendOrder.P2PSignalID > 0) && (this._SignalTradeFollowed != null))
+                ((SyncManager)SyncManager.Instance).BeginInvoke(this._SignalTradeFollowed, new object[] { SendOrder.P2PSignalID, this._MetaTrader.AccountNumber(), this._MetaTrader.AccountName(), MT4TradeTicket, SendOrder.OpenPrice });
             // The pair is registered only after the new trade is found. If the ticket is not yet
             // in the trade collection, the method returns earlier and no pair is recorded.
             if (SendOrder.OCOTrade != null) {
@@ -144,14 +144,14 @@ namespace GARRATOR.Base {
                 ThisOrderCancelsOrder.Order1Trade = ThisTrade;
                 ThisOrderCancelsOrder.Order2Trade = SendOrder.OCOTrade;
                 ThisOrderCancelsOrder.Symbol = SendOrder.Symbol;
-                this.eELj15KPi.Add(ThisOrderCancelsOrder);
+                this._OCOList.Add(ThisOrderCancelsOrder);
             } // if
             // Pip-based levels are queued as separate actions measured from the open price. They
             // run independently of the absolute SL/TP prices handled below.
             if (SendOrder.DesiredSLPips > 0)
-                TradeActionQueue.Instance.Enqueue(new StopLossTradeAction(this.eSr9iuyWm, ThisTrade, StopLossPipType.FromOrderOpenPrice, SendOrder.DesiredSLPips, 0.0));
+                TradeActionsManager.Instance.Enqueue(new StopLossTradeAction(this._MetaTrader, ThisTrade, StopLossPipType.FromOrderOpenPrice, SendOrder.DesiredSLPips, 0.0));
             if (SendOrder.DesiredTPPips > 0)
-                TradeActionQueue.Instance.Enqueue(new TakeProfitTradeAction(this.eSr9iuyWm, ThisTrade, TakeProfitPipType.FromOrderOpenPrice, SendOrder.DesiredTPPips, 0.0));
+                TradeActionsManager.Instance.Enqueue(new TakeProfitTradeAction(this._MetaTrader, ThisTrade, TakeProfitPipType.FromOrderOpenPrice, SendOrder.DesiredTPPips, 0.0));
 
             // Only one of three branches runs: stop-loss only, take-profit only, or both. When
             // neither price is above zero, no modify is sent. Zero means "not set" for either
@@ -167,18 +167,18 @@ namespace GARRATOR.Base {
                     // The order must be selected first, because OrderOpenPrice and OrderTakeProfit
                     // read from the selected order. If the select fails, Success stays false and
                     // the loop waits and retries.
-                    if (this.eSr9iuyWm.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.ByTicket)) {
-                        if (this.eNmhVA0uBy != null)
-                            ((SyncManager)SyncManager.Instance).BeginInvoke(this.eNmhVA0uBy, new object[] { MT4TradeTicket, this.eSr9iuyWm.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
+                    if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET)) {
+                        if (this._OrderSelected != null)
+                            ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
                         // The take-profit currently on the order is passed back unchanged, so only
                         // the stop-loss moves.
-                        Success = this.eSr9iuyWm.ModifyOrder(SendOrder.Ticket, this.eSr9iuyWm.OrderOpenPrice(), SendOrder.SLPrice, this.eSr9iuyWm.OrderTakeProfit(), DateTime.Now);
+                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, this._MetaTrader.OrderTakeProfit(), DateTime.Now);
                     } // if
                     if (Success)
                         break;
                     // The loop stops early when the last error is 1, instead of retrying that
                     // code.
-                    if (this.eSr9iuyWm.GetLastError() == 1)
+                    if (this._MetaTrader.GetLastError() == 1)
                         break;
                     System.Threading.Thread.Sleep(Settings.Instance.MT4OperationFailWaitTimeMS);
                 } // while
@@ -188,16 +188,16 @@ namespace GARRATOR.Base {
                 CurrentRetries = 0;
                 while (CurrentRetries < 30) {
                     CurrentRetries += 1;
-                    if (this.eSr9iuyWm.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.ByTicket)) {
-                        if (this.eNmhVA0uBy != null)
-                            ((SyncManager)SyncManager.Instance).BeginInvoke(this.eNmhVA0uBy, new object[] { MT4TradeTicket, this.eSr9iuyWm.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
+                    if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET)) {
+                        if (this._OrderSelected != null)
+                            ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
                         // The stop-loss currently on the order is passed back unchanged, so only
                         // the take-profit moves.
-                        Success = this.eSr9iuyWm.ModifyOrder(SendOrder.Ticket, this.eSr9iuyWm.OrderOpenPrice(), this.eSr9iuyWm.OrderStopLoss(), SendOrder.TPPrice, DateTime.Now);
+                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), this._MetaTrader.OrderStopLoss(), SendOrder.TPPrice, DateTime.Now);
                     } // if
                     if (Success)
                         break;
-                    if (this.eSr9iuyWm.GetLastError() == 1)
+                    if (this._MetaTrader.GetLastError() == 1)
                         break;
                     System.Threading.Thread.Sleep(Settings.Instance.MT4OperationFailWaitTimeMS);
                 } // while
@@ -209,11 +209,11 @@ namespace GARRATOR.Base {
                     CurrentRetries += 1;
                     // No status message is sent to the user interface in this branch, unlike the
                     // two single-level branches.
-                    if (this.eSr9iuyWm.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.ByTicket))
-                        Success = this.eSr9iuyWm.ModifyOrder(SendOrder.Ticket, this.eSr9iuyWm.OrderOpenPrice(), SendOrder.SLPrice, SendOrder.TPPrice, DateTime.Now);
+                    if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET))
+                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, SendOrder.TPPrice, DateTime.Now);
                     if (Success)
                         break;
-                    if (this.eSr9iuyWm.GetLastError() == 1)
+                    if (this._MetaTrader.GetLastError() == 1)
                         break;
                     System.Threading.Thread.Sleep(Settings.Instance.MT4OperationFailWaitTimeMS);
                 } // while
@@ -228,14 +228,14 @@ namespace GARRATOR.Base {
         private Trade GetTrade(int i_Trade) {
             // SingleOrDefault throws if more than one trade has the same ticket, so tickets are
             // expected to be unique in the collection.
-            return System.Linq.Enumerable.SingleOrDefault<Trade>((System.Collections.Generic.IEnumerable<Trade>)this.eqsZwK7WV, ThisTrade => ThisTrade.Ticket == i_Trade);
+            return System.Linq.Enumerable.SingleOrDefault<Trade>((System.Collections.Generic.IEnumerable<Trade>)this._ActiveTickets, ThisTrade => ThisTrade.Ticket == i_Trade);
         } // GetTrade
 
         private void DisconnectThreadRun() {
             try {
-                // Any exception from Logoff is swallowed, so State is always reset to None, even
-                // if logoff fails.
-                this.eSr9iuyWm.Logoff(0);
+                // Any exception from releasing the link (state 0) is swallowed, so State is always reset to None, even
+                // if the release fails.
+                this._MetaTrader.SetMT4State(0);
             }
             catch {
             } // try

@@ -50,6 +50,25 @@ namespace GARRATOR.Base
         private DateTime dtServerTime;
         private double dTotalRiskPercent;
         private SortedDictionary<int, TradeManager> TradeManagerList = new SortedDictionary<int, TradeManager>();
+        private bool bAuthenticated;
+        private bool bRunning;
+        private bool bAuthorisedBroker;
+        private int iHistoryOrdersTotal;
+        private DateTime dtLastTrigger;
+        private bool bClosingTrades;
+        // Storage of the events that DataManager.4 and DataManager.6 declare with add/remove accessors.
+        private DataRefreshedEventHandler _DataRefreshed;
+        private ClosedTradesLoadedEventHandler _ClosedTradesLoaded;
+        private SignalTradeFollowedEventHandler _SignalTradeFollowed;
+        private BalanceChangedEventHandler _BalanceChanged;
+        private ProfitChangedEventHandler _ProfitChanged;
+        private AccountMarginChangedEventHandler _AccountMarginChanged;
+        private FreeMarginChangedEventHandler _FreeMarginChanged;
+        private TradeTakeProfitSetEventHandler _TradeTakeProfitSet;
+        private TradeClosedEventHandler _TradeClosed;
+        private TradeOpenedEventHandler _TradeOpened;
+        private TradeAddedEventHandler _TradeAdded;
+        private OrderSelectedEventHandler _OrderSelected;
 
         /// <summary>
         /// Wires the trade list events before reporting readiness; bReady is set last so it becomes

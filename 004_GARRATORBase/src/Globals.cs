@@ -240,31 +240,31 @@ namespace GARRATOR.Base
             switch (_Period)
             {
                 case 1:
-                    Time = Timeframe.Minutes1;
+                    Time = Timeframe.M1;
                     break;
                 case 5:
-                    Time = Timeframe.Minutes5;
+                    Time = Timeframe.M5;
                     break;
                 case 15:
-                    Time = Timeframe.Minutes15;
+                    Time = Timeframe.M15;
                     break;
                 case 30:
-                    Time = Timeframe.Minutes30;
+                    Time = Timeframe.M30;
                     break;
                 case 60:
-                    Time = Timeframe.Minutes60;
+                    Time = Timeframe.H1;
                     break;
                 case 240:
-                    Time = Timeframe.Minutes240;
+                    Time = Timeframe.H4;
                     break;
                 case 1440:
-                    Time = Timeframe.Daily;
+                    Time = Timeframe.D1;
                     break;
                 case 10080:
-                    Time = Timeframe.Weekly;
+                    Time = Timeframe.W1;
                     break;
                 case 43200:
-                    Time = Timeframe.Monthly;
+                    Time = Timeframe.MN1;
                     break;
             }
 
@@ -402,7 +402,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_1_0_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_1_1:
                             if (bClearActive)
                             {
@@ -414,7 +414,7 @@ namespace GARRATOR.Base
                             }
                             // Reciprocal branches divide by the bid; a zero bid for an unavailable
                             // symbol gives infinity.
-                            return 1 / MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return 1 / MT4.MarketInfo(Ticker, InfoMode.BID);
                     }
                     break;
 
@@ -430,7 +430,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_2_0_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_2_1:
                             if (bClearActive)
                             {
@@ -440,7 +440,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_2_1_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_2_2:
                             if (bClearActive)
                             {
@@ -450,7 +450,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_2_2_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_2_3:
                             return 1;
                         case StringTable.RATE_BASE_2_4:
@@ -462,7 +462,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_2_4_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_2_5:
                             if (bClearActive)
                             {
@@ -472,7 +472,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_2_5_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                     }
                     break;
 
@@ -488,7 +488,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_3_0_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_3_1:
                             return 1;
                         case StringTable.RATE_BASE_3_2:
@@ -500,7 +500,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_3_2_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_3_3:
                             if (bClearActive)
                             {
@@ -510,7 +510,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_3_3_PLAIN;
                             }
-                            return 1 / MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return 1 / MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_3_4:
                             if (bClearActive)
                             {
@@ -520,7 +520,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_3_4_PLAIN;
                             }
-                            return MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_3_5:
                             if (bClearActive)
                             {
@@ -530,7 +530,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_3_5_PLAIN;
                             }
-                            return 1 / MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return 1 / MT4.MarketInfo(Ticker, InfoMode.BID);
                     }
                     break;
 
@@ -546,7 +546,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_4_0_PLAIN;
                             }
-                            return 1 / MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return 1 / MT4.MarketInfo(Ticker, InfoMode.BID);
                         case StringTable.RATE_BASE_4_1:
                             if (bClearActive)
                             {
@@ -556,7 +556,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_4_1_PLAIN;
                             }
-                            return 1 / MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return 1 / MT4.MarketInfo(Ticker, InfoMode.BID);
                     }
                     break;
 
@@ -572,7 +572,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_5_0_PLAIN;
                             }
-                            return 1 / MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            return 1 / MT4.MarketInfo(Ticker, InfoMode.BID);
                     }
                     break;
 
@@ -588,7 +588,7 @@ namespace GARRATOR.Base
                             {
                                 Ticker = StringTable.RATE_TICKER_6_0_PLAIN;
                             }
-                            dReturn = MT4.MarketInfo(Ticker, InfoMode.Bid);
+                            dReturn = MT4.MarketInfo(Ticker, InfoMode.BID);
                             // No direct pair exists for this counter, so the rate is chained: this
                             // bid times the rate from a cross counter to the same base. That
                             // recursive call returns 0 if the cross has no mapping, which makes
@@ -606,7 +606,7 @@ namespace GARRATOR.Base
             double Point = 0;
             double ReturnValue = 0;
 
-            Point = Instance.MarketInfo(Symbol, InfoMode.Point);
+            Point = Instance.MarketInfo(Symbol, InfoMode.POINT);
 
             // The terminal's Point is one tick; on fractional-pip quotes (5 or 3 digits) a pip is
             // ten ticks, so 0.00001 becomes 0.0001 and 0.001 becomes 0.01. Any other point size,
@@ -658,7 +658,7 @@ namespace GARRATOR.Base
             // rate.
             CounterCurrency = Part1.Substring(3, 3);
 
-            Price = MT4.MarketInfo(CurrencyPair, InfoMode.Bid);
+            Price = MT4.MarketInfo(CurrencyPair, InfoMode.BID);
 
             Point = GetPointBySymbol(MT4, CurrencyPair);
 

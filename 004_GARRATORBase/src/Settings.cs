@@ -327,6 +327,12 @@ namespace GARRATOR.Base
 
     public string GARRATORLocalConnectionString = "Data Source=localhost;Initial Catalog=tst_myfxbook_ea;Persist Security Info=True;User ID=<db-user>;Password=<db-password>";
 
+    /// <summary>
+    /// The local database that GarratorDataContext opens: a SQL Server Compact file in the data
+    /// folder.
+    /// </summary>
+    public string ConnectionString = Path.Combine(Paths.DataDirectory, "GARRATOR_Local.sdf");
+
     public bool PublishClosedTrades = true;
 
     public bool PublishOpenTrades = true;

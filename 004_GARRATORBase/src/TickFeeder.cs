@@ -105,10 +105,10 @@ namespace GARRATOR.Base
                     // Get Quote
                     try
                     {
-                        Bid = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.Bid);
-                        Ask = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.Ask);
-                        iSpread = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.Spread);
-                        iPoint = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.Digits);
+                        Bid = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.BID);
+                        Ask = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.ASK);
+                        iSpread = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.SPREAD);
+                        iPoint = mMetaTrader.MarketInfo((s), MetaTraderApi.InfoMode.DIGITS);
                         // Five or three digits means fractional-pip quoting, so the point-based
                         // spread is divided by 10 to give whole pips, e.g. a spread of 17 points
                         // on a five-digit symbol is reported as 1.7. Other digit counts pass the

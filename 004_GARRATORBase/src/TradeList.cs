@@ -65,27 +65,27 @@ namespace GARRATOR.Base
             }
 
             // An order type outside these six leaves Direction at whatever Trade sets by default.
-            if (orderType == Op.Buy)
+            if (orderType == Op.BUY)
             {
                 trade.Direction = TradeDirection.Buy;
             }
-            else if (orderType == Op.Sell)
+            else if (orderType == Op.SELL)
             {
                 trade.Direction = TradeDirection.Sell;
             }
-            else if (orderType == Op.BuyStop)
+            else if (orderType == Op.BUYSTOP)
             {
                 trade.Direction = TradeDirection.BuyStop;
             }
-            else if (orderType == Op.SellStop)
+            else if (orderType == Op.SELLSTOP)
             {
                 trade.Direction = TradeDirection.SellStop;
             }
-            else if (orderType == Op.SellLimit)
+            else if (orderType == Op.SELLLIMIT)
             {
                 trade.Direction = TradeDirection.SellLimit;
             }
-            else if (orderType == Op.BuyLimit)
+            else if (orderType == Op.BUYLIMIT)
             {
                 trade.Direction = TradeDirection.BuyLimit;
             }
@@ -133,19 +133,19 @@ namespace GARRATOR.Base
         [MethodImpl(MethodImplOptions.NoInlining)]
         private bool HasTrade(string symbol, Op orderType)
         {
-            if (orderType == Op.BuyLimit)
+            if (orderType == Op.BUYLIMIT)
             {
                 return this.Any(t => t.Symbol == symbol && t.Direction == TradeDirection.SellLimit);
             }
-            if (orderType == Op.SellLimit)
+            if (orderType == Op.SELLLIMIT)
             {
                 return this.Any(t => t.Symbol == symbol && t.Direction == TradeDirection.BuyLimit);
             }
-            if (orderType == Op.BuyStop)
+            if (orderType == Op.BUYSTOP)
             {
                 return this.Any(t => t.Symbol == symbol && t.Direction == TradeDirection.SellStop);
             }
-            if (orderType == Op.SellStop)
+            if (orderType == Op.SELLSTOP)
             {
                 return this.Any(t => t.Symbol == symbol && t.Direction == TradeDirection.BuyStop);
             }
@@ -154,19 +154,19 @@ namespace GARRATOR.Base
         [MethodImpl(MethodImplOptions.NoInlining)]
         private Trade GetPOCOTrade(string symbol, Op orderType)
         {
-            if (orderType == Op.BuyLimit)
+            if (orderType == Op.BUYLIMIT)
             {
                 return this.FirstOrDefault(t => t.Symbol == symbol && t.Direction == TradeDirection.SellLimit);
             }
-            if (orderType == Op.SellLimit)
+            if (orderType == Op.SELLLIMIT)
             {
                 return this.FirstOrDefault(t => t.Symbol == symbol && t.Direction == TradeDirection.BuyLimit);
             }
-            if (orderType == Op.BuyStop)
+            if (orderType == Op.BUYSTOP)
             {
                 return this.FirstOrDefault(t => t.Symbol == symbol && t.Direction == TradeDirection.SellStop);
             }
-            if (orderType == Op.SellStop)
+            if (orderType == Op.SELLSTOP)
             {
                 return this.FirstOrDefault(t => t.Symbol == symbol && t.Direction == TradeDirection.BuyStop);
             }

@@ -38,11 +38,11 @@ namespace GARRATOR.Base.TradeActions
                 switch ((_trade.Direction))
                 {
                     case TradeDirection.Buy:
-                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.Bid), Settings.Instance.Slippage);
+                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID), Settings.Instance.Slippage);
                         break;
 
                     case TradeDirection.Sell:
-                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.Ask), Settings.Instance.Slippage);
+                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK), Settings.Instance.Slippage);
                         break;
 
                     case TradeDirection.BuyStop:

@@ -26,7 +26,7 @@ namespace GARRATOR.Base.TradeActions
             // This format is built from the symbol's digit count but is never passed to anything
             // below.
             NumberFormatInfo provider = new NumberFormatInfo();
-            provider.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_Symbol, InfoMode.MODE_DIGITS));
+            provider.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_Symbol, InfoMode.DIGITS));
             // The price is capped at 1000000.0 before being sent; stop loss and take profit pass
             // through unchanged, with no expiration and no arrow colour.
             bool flag = _metaTrader.OrderModify(_Trade.Ticket, _metaTrader.MathMin(_Price, 1000000.0), _StopLoss, _TakeProfit, Globals.NULL_EXPIRATION_DATE(), Color.Empty);

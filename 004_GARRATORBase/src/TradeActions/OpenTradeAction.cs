@@ -73,18 +73,18 @@ namespace GARRATOR.Base.TradeActions
                continue;
             }
 
-            if (_order.TradeType == Op.Buy)
+            if (_order.TradeType == Op.BUY)
             {
-               _ticket = _metaTrader.OrderSend(_order.Symbol, _order.TradeType, _order.Lots, _metaTrader.MarketInfo(_order.Symbol, InfoMode.Ask), Settings.Instance.Slippage, 0, 0, _order.OrderComment, _order.MagicNumber, Globals.NULL_EXPIRATION_DATE());
+               _ticket = _metaTrader.OrderSend(_order.Symbol, _order.TradeType, _order.Lots, _metaTrader.MarketInfo(_order.Symbol, InfoMode.ASK), Settings.Instance.Slippage, 0, 0, _order.OrderComment, _order.MagicNumber, Globals.NULL_EXPIRATION_DATE());
             }
-            else if (_order.TradeType == Op.Sell)
+            else if (_order.TradeType == Op.SELL)
             {
-               _ticket = _metaTrader.OrderSend(_order.Symbol, _order.TradeType, _order.Lots, _metaTrader.MarketInfo(_order.Symbol, InfoMode.Bid), Settings.Instance.Slippage, 0, 0, _order.OrderComment, _order.MagicNumber, Globals.NULL_EXPIRATION_DATE());
+               _ticket = _metaTrader.OrderSend(_order.Symbol, _order.TradeType, _order.Lots, _metaTrader.MarketInfo(_order.Symbol, InfoMode.BID), Settings.Instance.Slippage, 0, 0, _order.OrderComment, _order.MagicNumber, Globals.NULL_EXPIRATION_DATE());
             }
-            else if (_order.TradeType == Op.BuyLimit |
-                     _order.TradeType == Op.BuyStop |
-                     _order.TradeType == Op.SellLimit |
-                     _order.TradeType == Op.SellStop)
+            else if (_order.TradeType == Op.BUYLIMIT |
+                     _order.TradeType == Op.BUYSTOP |
+                     _order.TradeType == Op.SELLLIMIT |
+                     _order.TradeType == Op.SELLSTOP)
             {
                // A pending order carries a stop loss only when the take profit is zero, and a take
                // profit only when the stop loss is zero; with both set, neither is sent.

@@ -72,28 +72,28 @@ namespace GARRATOR.Base.TradeActions
                         // 0.3 is closed.
                         if (_trade.Direction == TradeDirection.Buy)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID);
                             // A Buy is closed at the bid and a Sell at the ask, both read fresh
                             // after RefreshRates.
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID), ((Settings) Settings.Instance).Slippage);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID), ((Settings) Settings.Instance).Slippage);
                         }
                         else if (_trade.Direction == TradeDirection.Sell)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK);
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK), ((Settings) Settings.Instance).Slippage);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK), ((Settings) Settings.Instance).Slippage);
                         }
                     }
                     else
                     {
                         if (_trade.Direction == TradeDirection.Buy)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID);
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID), ((Settings) Settings.Instance).Slippage);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID), ((Settings) Settings.Instance).Slippage);
                         }
                         else if (_trade.Direction == TradeDirection.Sell)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK);
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK), ((Settings) Settings.Instance).Slippage);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK), ((Settings) Settings.Instance).Slippage);
                         }
                     }
 

@@ -41,16 +41,16 @@ namespace GARRATOR.Base.TradeActions
             if (_trade != null)
             {
                 // The digit count goes into nfi, which nothing later in this method reads.
-                nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, InfoMode.Digits));
+                nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, InfoMode.DIGITS));
 
                 // A point of 0.00001 or 0.001 means a fractional-pip quote, so one pip is ten
                 // points; e.g. 20 pips at 5 digits is 20 * 0.0001 = 0.0020 from the base price.
-                if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.Point) == 0.00001)
+                if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.POINT) == 0.00001)
                     pointCorrection = 0.0001;
-                else if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.Point) == 0.001)
+                else if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.POINT) == 0.001)
                     pointCorrection = 0.01;
                 else
-                    pointCorrection = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Point);
+                    pointCorrection = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.POINT);
 
                 // Buy-side orders put the stop below the base price and the target above it;
                 // sell-side orders mirror this, and a stop from the current price uses Ask for
@@ -59,7 +59,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice) 
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Ask) - _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.ASK) - _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice - _stopLoss * pointCorrection;
 
@@ -73,7 +73,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice) 
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Ask) - _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.ASK) - _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice - _stopLoss * pointCorrection;
 
@@ -85,7 +85,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice)
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Ask) - _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.ASK) - _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice - _stopLoss * pointCorrection;
 
@@ -97,7 +97,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice)
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Bid) + _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.BID) + _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice + _stopLoss * pointCorrection;
 
@@ -109,7 +109,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice)
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Bid) + _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.BID) + _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice + _stopLoss * pointCorrection;
 
@@ -121,7 +121,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice) 
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Bid) + _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.BID) + _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice + _stopLoss * pointCorrection;
 

@@ -50,22 +50,22 @@ public class StopLossTradeAction : TradeAction
 
         if (Trade != null)
         {
-            numberFormatInfo.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(Trade.Symbol, InfoMode.Digits));
+            numberFormatInfo.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(Trade.Symbol, InfoMode.DIGITS));
 
             // Fractional-pip quotes use a point ten times smaller than a pip, so a 5-digit point
             // of 0.00001 maps to a pip of 0.0001 and a 3-digit point of 0.001 to 0.01. Any other
             // point size counts as one pip.
-            if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.Point) == 0.00001d)
+            if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.POINT) == 0.00001d)
             {
                 pipValue = 0.0001d;
             }
-            else if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.Point) == 0.001d)
+            else if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.POINT) == 0.001d)
             {
                 pipValue = 0.01d;
             }
             else
             {
-                pipValue = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.Point);
+                pipValue = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.POINT);
             }
 
             switch (Trade.Direction)
@@ -83,7 +83,7 @@ public class StopLossTradeAction : TradeAction
                         case StopLossPipType.FromCurrentPrice:
                             // A long position closes at the bid, so the distance is measured from
                             // the bid.
-                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.Bid) - _pips * pipValue;
+                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.BID) - _pips * pipValue;
                             break;
                         case StopLossPipType.DirectPrice:
                             price = _stopLossPrice;
@@ -107,7 +107,7 @@ public class StopLossTradeAction : TradeAction
                         case StopLossPipType.FromCurrentPrice:
                             // A short position closes at the ask, so the distance is measured from
                             // the ask.
-                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.Ask) + _pips * pipValue;
+                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.ASK) + _pips * pipValue;
                             break;
                         case StopLossPipType.DirectPrice:
                             price = _stopLossPrice;

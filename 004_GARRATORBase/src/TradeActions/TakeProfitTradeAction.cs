@@ -41,9 +41,9 @@ namespace GARRATOR.Base.TradeActions
             if (_trade != null)
             {
                 // Display digits for the symbol come from the terminal's market info.
-                nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.Digits));
+                nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.DIGITS));
 
-                point = _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.Point);
+                point = _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.POINT);
                 // On fractional-pip quotes a pip is ten points: 0.00001 gives 0.0001 and 0.001
                 // gives 0.01; other point sizes are used as the pip as they are.
                 if (point == 0.00001)
