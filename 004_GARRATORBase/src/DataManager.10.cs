@@ -357,9 +357,9 @@ namespace GARRATOR.Base
     }
 
     [MethodImpl(MethodImplOptions.NoInlining)]
-    internal static void AddToTradeList(object list, int ticketNumber, object symbol, object comment, Op orderType)
+    internal static void AddToTradeList(object list, int ticketNumber, object symbol, object baseCurrency, Op orderType)
     {
-      ((TradeList) list).Add(ticketNumber, (string) symbol, (string) comment, orderType);
+      ((TradeList) list).Add(ticketNumber, (string) baseCurrency, (string) symbol, orderType);
     }
 
     [MethodImpl(MethodImplOptions.NoInlining)]
@@ -447,6 +447,17 @@ namespace GARRATOR.Base
     internal static int ToInt32(object value)
     {
       return Convert.ToInt32(value);
+    }
+
+    /// <summary>
+    /// Clearing the flag marks the trade's stop and target as not yet set, so the default stop
+    /// loss and take profit are applied to it again.
+    /// </summary>
+    [MethodImpl(MethodImplOptions.NoInlining)]
+    internal static void SetUseDefaultTPSLFlag(object trade, bool value)
+    {
+      ((Trade) trade).SLIsSet = value;
+      ((Trade) trade).TPIsSet = value;
     }
 
     [MethodImpl(MethodImplOptions.NoInlining)]

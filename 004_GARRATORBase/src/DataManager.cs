@@ -126,7 +126,7 @@ namespace GARRATOR.Base
                 // Re-read on every pass because the gateway may hand out a different terminal
                 // object between passes.
                 this._MetaTrader = this._Gateway.MetaTrader;
-                if (this.bProcessingEnabled == true && this._MetaTrader != null && this._MetaTrader.IsConnected)
+                if (this.bProcessingEnabled == true && this._MetaTrader != null && this._MetaTrader.IsConnected())
                 {
                     RefreshData();
                     // Set only after RefreshData returns, so a refresh that throws counts as not
@@ -136,11 +136,11 @@ namespace GARRATOR.Base
             }
             catch (System.Net.Sockets.SocketException)
             {
-                ReportConnectionError("", false);
+                SetConnectionStatus("", false);
             }
             catch (System.Runtime.Remoting.RemotingException)
             {
-                ReportConnectionError("", false);
+                SetConnectionStatus("", false);
             }
             catch (Exception ex)
             {
@@ -148,7 +148,7 @@ namespace GARRATOR.Base
                 // connection-error branch here.
                 if (ex.Message.ToLower().Contains(""))
                 {
-                    ReportConnectionError("", false);
+                    SetConnectionStatus("", false);
                 }
                 else
                 {
@@ -163,13 +163,13 @@ namespace GARRATOR.Base
                 if (this.bConnected == false)
                 {
                     this.bConnected = true;
-                    fConnectionStatusChangeDataRefreshed(enConnectionStatus.Connected);
+                    OnMT4ConnectionStatusChanged(enConnectionStatus.Connected);
                 }
             }
             else if (this.bConnected == true)
             {
                 this.bConnected = false;
-                fConnectionStatusChangeDataRefreshed(enConnectionStatus.NotConnected);
+                OnMT4ConnectionStatusChanged(enConnectionStatus.NotConnected);
             }
 
             return;

@@ -42,7 +42,7 @@ namespace GARRATOR.Base
             }
             // Only the bool reaches the caller. The failed-recipient list from the out parameter
             // is dropped here.
-            return Email.SendMailDefaultSmtpServerOfGmail(false, "notify@vendor.example", sToEmail, Subject, sBody, networkCredential, System.Net.Mail.MailPriority.Normal, bIsBodyHtml, out sFailedMessage);
+            return Email.SendMailDefaultSmtpServerOfGmail(true, "notify@vendor.example", sToEmail, Subject, sBody, networkCredential, System.Net.Mail.MailPriority.Normal, bIsBodyHtml, out sFailedMessage);
         }
 
         /// <summary>

@@ -36,6 +36,19 @@ namespace GARRATOR.Base
         {
             return StringTable.CONN_TEXT;
         }
+
+        /// <summary>
+        /// The local database; the same setting as ConnString().
+        /// </summary>
+        public static string ConnectionString
+        {
+            get { return Settings.Instance.ConnectionString; }
+        }
+
+        /// <summary>
+        /// The colour of the arrow MT4 draws where the trade monitor closes part of an order.
+        /// </summary>
+        public static readonly System.Drawing.Color CloseArrow = System.Drawing.Color.Red;
         public static string GetReportingPath()
         {
             return Path.Combine(Application.StartupPath, StringTable.PATH_NAME_REPORTING);
@@ -599,6 +612,15 @@ namespace GARRATOR.Base
             }
 
             return 0;
+        }
+
+        /// <summary>
+        /// A distance of Pips pips as a price difference for the symbol, e.g. 20 pips on a 5-digit
+        /// EURUSD is 0.0020.
+        /// </summary>
+        public static double GetPriceAsPipsFromPrice(MetaTrader Instance, string Symbol, int Pips)
+        {
+            return Pips * GetPointBySymbol(Instance, Symbol);
         }
 
         public static double GetPointBySymbol(MetaTrader Instance, string Symbol)

@@ -16,6 +16,15 @@ namespace GARRATOR.Base
         private List<ModificationDesc> m_ModificationList;
 
         /// <summary>
+        /// Starts with an empty mirror and no pending modifications.
+        /// </summary>
+        public MirroredBindingList()
+        {
+            m_Mirror = new BindingList<T>();
+            m_ModificationList = new List<ModificationDesc>();
+        }
+
+        /// <summary>
         /// Get the bound mirrored binding list.
         /// </summary>
         public BindingList<T> Mirror

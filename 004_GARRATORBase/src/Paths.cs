@@ -36,6 +36,11 @@ namespace GARRATOR.Base
 
         public static readonly string VideosUrl;
 
+        /// <summary>
+        /// The online help; Globals.OpenHelp appends the topic's name.
+        /// </summary>
+        public static readonly string ONLINE_HELP_PATH = "http://vendor.example/help/";
+
         #endregion
 
         #region Constructor

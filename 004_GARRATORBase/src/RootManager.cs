@@ -92,7 +92,7 @@ namespace GARRATOR.Base
 
     /// <summary>
     /// Spins without delay while the event is set; pacing depends entirely on how long Process and
-    /// ProcessTradeActions take.
+    /// ProcessPendingActions take.
     /// </summary>
     private void RunLoop()
     {
@@ -123,7 +123,7 @@ namespace GARRATOR.Base
         {
           DataManager.Process();
           // Trade actions run only after account data has been processed in the same pass.
-          _TradeActionManager.ProcessTradeActions();
+          _TradeActionManager.ProcessPendingActions();
         }
         else
           Pause();

@@ -32,6 +32,25 @@ namespace GARRATOR.Base
 
         #endregion
 
+        #region Constructor
+
+        /// <summary>
+        /// Every instance uses this program's own fixed key and vector, so a profile saved by one
+        /// run is read by the next. Files written under another key cannot be read.
+        /// </summary>
+        public SimpleAes()
+        {
+            System.ComponentModel.LicenseManager.Validate(typeof(SimpleAes));
+            this.key = new byte[] { 0x4D, 0x71, 0x49, 0x2A, 0x66, 0x53, 0x88, 0xEA, 0xF4, 0x6F, 0xDF, 0x72, 0xAA, 0x18, 0x0C, 0x0C, 0xFC, 0x53, 0xEE, 0x81, 0x42, 0xD9, 0xCD, 0x20, 0x97, 0xC5, 0x0B, 0x73, 0xD6, 0xC1, 0xE2, 0xF5 };
+            this.vector = new byte[] { 0x6E, 0x1E, 0x9F, 0x69, 0x8E, 0x53, 0xCD, 0xC0, 0xF4, 0x49, 0x7F, 0xE9, 0x17, 0x7E, 0xA1, 0x34 };
+            RijndaelManaged rm = new RijndaelManaged();
+            this.encryptor = rm.CreateEncryptor(this.key, this.vector);
+            this.decryptor = rm.CreateDecryptor(this.key, this.vector);
+            this.utfEncoder = new UTF8Encoding();
+        }
+
+        #endregion
+
         #region Public Methods
 
         /// <summary>

@@ -323,5 +323,45 @@ namespace GARRATOR.Base.Properties
         {
             get { return GetBitmap(1464); }
         }
+
+        internal static string AdjustmentDirection
+        {
+            get { return ResourceManager.GetString("AdjustmentDirection", resourceCulture); }
+        }
+
+        internal static string BuyDirection
+        {
+            get { return ResourceManager.GetString("BuyDirection", resourceCulture); }
+        }
+
+        internal static string BuyLimitDirection
+        {
+            get { return ResourceManager.GetString("BuyLimitDirection", resourceCulture); }
+        }
+
+        internal static string BuyStopDirection
+        {
+            get { return ResourceManager.GetString("BuyStopDirection", resourceCulture); }
+        }
+
+        internal static string SellDirection
+        {
+            get { return ResourceManager.GetString("SellDirection", resourceCulture); }
+        }
+
+        internal static string SellLimitDirection
+        {
+            get { return ResourceManager.GetString("SellLimitDirection", resourceCulture); }
+        }
+
+        internal static string SellStopDirection
+        {
+            get { return ResourceManager.GetString("SellStopDirection", resourceCulture); }
+        }
+
+        internal static string TransactionDirection
+        {
+            get { return ResourceManager.GetString("TransactionDirection", resourceCulture); }
+        }
     }
 }

@@ -12,6 +12,11 @@ namespace GARRATOR.Base.TradeActions
     {
         private Trade _Trade;
 
+        public BreakEvenTradeAction(MetaTraderApi.MetaTrader metaTrader, Trade trade) : base(metaTrader)
+        {
+            _Trade = trade;
+        }
+
         public Trade Trade
         {
             get { return _Trade; }
@@ -65,7 +70,7 @@ namespace GARRATOR.Base.TradeActions
                                 success = true;
                                 break;
                             }
-                            else if(Microsoft.VisualBasic.Information.IsError(lastError))
+                            else if(Globals.IsError(lastError))
                             {
                                 MT4Error error = new MT4Error(lastError, Trade.Ticket);
                                 errors.Add(error);
@@ -101,7 +106,7 @@ namespace GARRATOR.Base.TradeActions
                                 success = true;
                                 break;
                             }
-                            else if(Microsoft.VisualBasic.Information.IsError(lastError))
+                            else if(Globals.IsError(lastError))
                             {
                                 MT4Error error = new MT4Error(lastError, Trade.Ticket);
                                 errors.Add(error);

@@ -57,7 +57,7 @@ namespace GARRATOR.Base.TradeActions
             // later trades stay open and trades already closed are not reopened.
             foreach (CloseTradeAction actuator in closeTradeActions)
             {
-                actuator.Execute();
+                actuator.RaiseCompleted();
 
                 if (!actuator.IsSuccessful)
                 {

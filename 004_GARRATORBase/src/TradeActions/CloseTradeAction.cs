@@ -18,6 +18,11 @@ namespace GARRATOR.Base.TradeActions
         /// </summary>
         public Trade Trade { get { return _trade; } }
 
+        public CloseTradeAction(MetaTraderApi.MetaTrader metaTrader, Trade trade) : base(metaTrader)
+        {
+            _trade = trade;
+        }
+
         #region TradeAction members
 
         /// <summary>
@@ -28,8 +33,6 @@ namespace GARRATOR.Base.TradeActions
             bool closeResult = false;
             int errorCode = 0;
             List<MT4Error> errors = new List<MT4Error>();
-
-            Log.Instance.LogMessage(LogItemType.Info, "Successfully closed trade: " + _trade.Ticket);
 
             if (_trade != null)
             {
@@ -80,6 +83,8 @@ namespace GARRATOR.Base.TradeActions
             {
                 throw new Exception("Unknown order type for CloseTradeAction");
             }
+
+            Log.Instance.LogMessage(LogItemType.Info, "Successfully closed trade: " + _trade.Ticket);
         }
         #endregion
     }

@@ -16,6 +16,16 @@ namespace GARRATOR.Base.TradeActions
         private double _StopLoss;
         private double _TakeProfit;
 
+        public ModifyTradeAction(MetaTrader metaTrader, Trade trade, string symbol, double price, double stopLoss, double takeProfit) : base(metaTrader)
+        {
+            System.ComponentModel.LicenseManager.Validate(typeof(ModifyTradeAction));
+            _Trade = trade;
+            _Symbol = symbol;
+            _Price = price;
+            _StopLoss = stopLoss;
+            _TakeProfit = takeProfit;
+        }
+
         public Trade Trade
         {
             get { return _Trade; }

@@ -15,6 +15,36 @@ namespace GARRATOR.Base.TradeActions
 
       private int _ticket;
 
+      private TradeManager _manager;
+
+      #endregion
+
+      #region Constructors
+
+      public OpenTradeAction(MetaTrader metaTrader, Order order) : base(metaTrader)
+      {
+         _order = order;
+      }
+
+      /// <summary>
+      /// Opens an order built from the given values; an open price is used by pending orders only
+      /// (market orders take the current ask or bid).
+      /// </summary>
+      public OpenTradeAction(MetaTrader metaTrader, int magicNumber, string symbol, Op orderType, double lotSize, double openPrice, double stopLoss, double takeProfit)
+         : this(metaTrader, new Order() { MagicNumber = magicNumber, Symbol = symbol, TradeType = orderType, Lots = lotSize, OpenPrice = openPrice, SLPrice = stopLoss, TPPrice = takeProfit })
+      {
+      }
+
+      /// <summary>
+      /// As above; the manager is handed to the new ticket once the order is open, and the trade
+      /// picks it up when it enters the open-trade list.
+      /// </summary>
+      public OpenTradeAction(MetaTrader metaTrader, int magicNumber, string symbol, Op orderType, double lotSize, double openPrice, double stopLoss, double takeProfit, TradeManager manager)
+         : this(metaTrader, magicNumber, symbol, orderType, lotSize, openPrice, stopLoss, takeProfit)
+      {
+         _manager = manager;
+      }
+
       #endregion
 
       #region Properties
@@ -114,6 +144,11 @@ namespace GARRATOR.Base.TradeActions
                opened = true;
 
                _order.Ticket = _ticket;
+
+               if (_manager != null && RootManager.Instance.DataManager != null)
+               {
+                  RootManager.Instance.DataManager.HandoverTradeManager(_ticket, _manager);
+               }
             }
             else
             {

@@ -18,6 +18,17 @@ namespace GARRATOR.Base.TradeActions
         private bool _isTakeProfit3;
         private bool _isTakeProfit4 = false;
 
+        public PartialCloseTradeAction(MetaTrader metaTrader, Trade trade, MetaTraderAccount account, double lotSize, bool isTakeProfit1, bool isTakeProfit2, bool isTakeProfit3, bool isTakeProfit4) : base(metaTrader)
+        {
+            _trade = trade;
+            _account = account;
+            _requestedLotSize = lotSize;
+            _isTakeProfit1 = isTakeProfit1;
+            _isTakeProfit2 = isTakeProfit2;
+            _isTakeProfit3 = isTakeProfit3;
+            _isTakeProfit4 = isTakeProfit4;
+        }
+
         public Trade Trade
         {
             get { return _trade; }
@@ -97,12 +108,12 @@ namespace GARRATOR.Base.TradeActions
                         }
                     }
 
-                    // Only codes that Information.IsError accepts are collected for the log. The
+                    // Only codes that Globals.IsError counts as errors are collected for the log. The
                     // attempt is counted either way.
                     if (closed == false) // Is there an error?
                     {
                         error = _metaTrader.GetLastError();
-                        if (Information.IsError(error))
+                        if (Globals.IsError(error))
                         {
                             errors.Add(new MT4Error(error, _trade.Ticket));
                         }

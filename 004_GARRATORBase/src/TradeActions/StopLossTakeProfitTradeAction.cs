@@ -20,6 +20,17 @@ namespace GARRATOR.Base.TradeActions
         double _stopLossPrice;
         double _takeProfitPrice;
 
+        public StopLossTakeProfitTradeAction(MetaTrader metaTrader, Trade trade, StopLossPipType stopLossType, int stopLoss, double stopLossPrice, TakeProfitPipType takeProfitType, int takeProfit, double takeProfitPrice) : base(metaTrader)
+        {
+            _trade = trade;
+            _stopLossType = stopLossType;
+            _stopLoss = stopLoss;
+            _stopLossPrice = stopLossPrice;
+            _takeProfitType = takeProfitType;
+            _takeProfit = takeProfit;
+            _takeProfitPrice = takeProfitPrice;
+        }
+
         public Trade Trade
         {
             get { return _trade; }
@@ -34,12 +45,10 @@ namespace GARRATOR.Base.TradeActions
             var mt4ErrorList = new List<MT4Error>();
             var nfi = new NumberFormatInfo();
 
-            // _trade is dereferenced here before the null check below, so that check never
-            // protects this line.
-            Log.Instance.LogMessage(LogItemType.Info, Resources.Resources.IDS_TradeAction_Executed + _trade.Ticket.ToString());
-
             if (_trade != null)
             {
+                Log.Instance.LogMessage(LogItemType.Info, Resources.Resources.IDS_TradeAction_Executed + _trade.Ticket.ToString());
+
                 // The digit count goes into nfi, which nothing later in this method reads.
                 nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, InfoMode.DIGITS));
 
@@ -153,7 +162,7 @@ namespace GARRATOR.Base.TradeActions
 
                     // Only codes that pass IsError are collected; the whole list goes to the
                     // broker error log once all attempts have failed.
-                    if (Microsoft.VisualBasic.Information.IsError(lastErr))
+                    if (Globals.IsError(lastErr))
                         mt4ErrorList.Add(new MT4Error(lastErr, _trade.Ticket));
 
                     System.Threading.Thread.Sleep(Settings.Instance.MT4OperationFailWaitTimeMS);

@@ -24,6 +24,14 @@ public class StopLossTradeAction : TradeAction
     
     private double _stopLossPrice;
 
+    public StopLossTradeAction(MetaTrader metaTrader, Trade trade, StopLossPipType stopLossPipType, int pips, double stopLossPrice) : base(metaTrader)
+    {
+        _trade = trade;
+        _stopLossPipType = stopLossPipType;
+        _pips = pips;
+        _stopLossPrice = stopLossPrice;
+    }
+
     public Trade Trade
     {
         get { return _trade; }
@@ -46,10 +54,9 @@ public class StopLossTradeAction : TradeAction
         retryIndex = 0;
         orderModifyResult = false;
         pipValue = 0d;
-        Log.Instance.LogMessage(LogItemType.Info, "MetaTrader.OrderModify :" + Trade.Ticket);
-
         if (Trade != null)
         {
+            Log.Instance.LogMessage(LogItemType.Info, "MetaTrader.OrderModify :" + Trade.Ticket);
             numberFormatInfo.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(Trade.Symbol, InfoMode.DIGITS));
 
             // Fractional-pip quotes use a point ten times smaller than a pip, so a 5-digit point
@@ -141,7 +148,7 @@ public class StopLossTradeAction : TradeAction
                     break;
                 }
 
-                if (Information.IsError(error))
+                if (Globals.IsError(error))
                 {
                     mt4Errors.Add(new MT4Error(error, Trade.Ticket));
                 }

@@ -12,6 +12,14 @@ namespace GARRATOR.Base.TradeActions
         private int _takeProfitPips;
         private double _takeProfitPrice;
 
+        public TakeProfitTradeAction(MetaTraderApi.MetaTrader metaTrader, Trade trade, TakeProfitPipType takeProfitPipType, int takeProfitPips, double takeProfitPrice) : base(metaTrader)
+        {
+            _trade = trade;
+            _takeProfitPipType = takeProfitPipType;
+            _takeProfitPips = takeProfitPips;
+            _takeProfitPrice = takeProfitPrice;
+        }
+
         #region Properties
 
         public Trade Trade
@@ -36,10 +44,9 @@ namespace GARRATOR.Base.TradeActions
 
             nfi = new System.Globalization.NumberFormatInfo();
             mt4Errors = new List<MT4Error>();
-            Log.Instance.LogMessage(LogItemType.Info, "Attempting to modify a trade with ticket number " + _trade.Ticket.ToString());
-
             if (_trade != null)
             {
+                Log.Instance.LogMessage(LogItemType.Info, "Attempting to modify a trade with ticket number " + _trade.Ticket.ToString());
                 // Display digits for the symbol come from the terminal's market info.
                 nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.DIGITS));
 
@@ -102,7 +109,7 @@ namespace GARRATOR.Base.TradeActions
                         }
                         else
                         {
-                            if (Information.IsError(returnValue) == true)
+                            if (Globals.IsError(returnValue) == true)
                             {
                                 mt4Errors.Add(new MT4Error(returnValue, _trade.Ticket));
                             }

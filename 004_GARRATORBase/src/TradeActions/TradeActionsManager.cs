@@ -53,7 +53,7 @@ namespace GARRATOR.Base.TradeActions
             lock (this.pendingActions)
             {
                 while (this.pendingActions.Count > 0)
-                    this.pendingActions.Dequeue().FinishAction();
+                    this.pendingActions.Dequeue().RaiseCompleted();
             }
         }
 
