@@ -983,7 +983,7 @@ namespace GARRATOR.Base
                 // The account's existing history rows are loaded once, then used to skip tickets
                 // that are already stored.
                 var entries = (from s in dataContext.GetTable<GARRATOR.Base.Data.TicketHistoryEntity>()
-                               where s.AccountID == this.MetaTrader.AccountNumber()
+                               where s.AccountID == Settings.Instance.ConnectedAccountID
                                select s).ToList();
 
                 if (this.MetaTrader.OrdersHistoryTotal() > 0)
@@ -1008,7 +1008,7 @@ namespace GARRATOR.Base
                                 bool skip = false;
                                 foreach (GARRATOR.Base.Data.TicketHistoryEntity dbHist in entries)
                                 {
-                                    if (dbHist.Ticket == this.MetaTrader.OrderTicket())
+                                    if (dbHist.TicketNumber == this.MetaTrader.OrderTicket())
                                         skip = true;
                                 }
 
@@ -1023,26 +1023,26 @@ namespace GARRATOR.Base
                                 AccountCurrency = this.MetaTrader.AccountCurrency(),
                                 AccountEquity = Convert.ToDecimal(this.MetaTrader.AccountEquity()),
                                 AccountFreeMargin = Convert.ToDecimal(this.MetaTrader.AccountFreeMargin()),
-                                AccountID = this.MetaTrader.AccountNumber(),
+                                AccountID = Settings.Instance.ConnectedAccountID,
                                 AccountLeverage = this.MetaTrader.AccountLeverage(),
                                 AccountMargin = Convert.ToDecimal(this.MetaTrader.AccountMargin()),
                                 AccountProfit = Convert.ToDecimal(this.MetaTrader.AccountProfit()),
 
                                 Comment = this.MetaTrader.OrderComment(),
                                 Commission = Convert.ToDecimal(this.MetaTrader.OrderCommission()),
-                                ClosedDateTime = this.MetaTrader.OrderCloseTime(),
-                                ClosePrice = Convert.ToDecimal(this.MetaTrader.OrderClosePrice()),
+                                CloseDateTime = this.MetaTrader.OrderCloseTime(),
+                                ClosePrice = this.MetaTrader.OrderClosePrice(),
                                 Expiration = this.MetaTrader.OrderExpiration(),
-                                LotSize = Convert.ToDecimal(this.MetaTrader.OrderLots()),
+                                LotSize = this.MetaTrader.OrderLots(),
                                 MagicNumber = this.MetaTrader.OrderMagicNumber(),
                                 OpenDateTime = this.MetaTrader.OrderOpenTime(),
-                                OpenPrice = Convert.ToDecimal(this.MetaTrader.OrderOpenPrice()),
+                                OpenPrice = this.MetaTrader.OrderOpenPrice(),
                                 Profit = Convert.ToDecimal(this.MetaTrader.OrderProfit()),
-                                StopLoss = Convert.ToDecimal(this.MetaTrader.OrderStopLoss()),
+                                StopLossPrice = this.MetaTrader.OrderStopLoss(),
                                 Swap = Convert.ToDecimal(this.MetaTrader.OrderSwap()),
-                                Ticket = this.MetaTrader.OrderTicket(),
-                                OrderType = (MTTransactionType)Enum.Parse(typeof(MTTransactionType), this.MetaTrader.OrderType().ToString()),
-                                TakeProfit = Convert.ToDecimal(this.MetaTrader.OrderTakeProfit())
+                                TicketNumber = this.MetaTrader.OrderTicket(),
+                                Direction = (int)this.MetaTrader.OrderType(),
+                                TakeProfitPrice = this.MetaTrader.OrderTakeProfit()
                             };
 
                             // Metatrader Specific data start

@@ -202,11 +202,11 @@ namespace GARRATOR.Base
                                     if (GetTradeLotSize(trade) > minLot)
                                     {
                                         closeLots = 0d;
-                                        closeFactor = ((Settings)GetSettings()).FloatingLossClosePartialPercent / 100;
-                                        closeLots = GetTradeLotSize(trade) * closeFactor;
+                                        closeFactor = ((Settings)GetSettings()).FloatingLossClosePartialPercent / 100d;
+                                        closeLots = Math.Round(GetTradeLotSize(trade) * closeFactor, trade.GetMinLotDecimalPlace(trade.Symbol, minLot));
                                         if (closeLots > 0d)
                                         {
-                                            EnqueueTradeAction(GetTradeActionsManager(), new GARRATOR.Base.TradeActions.CloseTradeAction(_MetaTrader, trade));
+                                            EnqueueTradeAction(GetTradeActionsManager(), new GARRATOR.Base.TradeActions.PartialCloseTradeAction(_MetaTrader, trade, _Account, closeLots, false, false, false, false));
                                         }
                                     }
                                     else
@@ -254,11 +254,11 @@ namespace GARRATOR.Base
                     if (GetTradeLotSize(trade) > minLot)
                     {
                         closeLots = 0d;
-                        closeFactor = ((Settings)GetSettings()).FloatingProfitClosePartialPercent / 100;
-                        closeLots = GetTradeLotSize(trade) * closeFactor;
+                        closeFactor = ((Settings)GetSettings()).FloatingProfitClosePartialPercent / 100d;
+                        closeLots = Math.Round(GetTradeLotSize(trade) * closeFactor, trade.GetMinLotDecimalPlace(trade.Symbol, minLot));
                         if (closeLots > 0d)
                         {
-                            EnqueueTradeAction(GetTradeActionsManager(), new GARRATOR.Base.TradeActions.CloseTradeAction(_MetaTrader, trade));
+                            EnqueueTradeAction(GetTradeActionsManager(), new GARRATOR.Base.TradeActions.PartialCloseTradeAction(_MetaTrader, trade, _Account, closeLots, false, false, false, false));
                         }
                     }
                     else

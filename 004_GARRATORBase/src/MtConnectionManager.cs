@@ -100,7 +100,7 @@ namespace GARRATOR.Base
                     // scan for terminals
                     try
                     {
-                        Process[] processes = Process.GetProcessesByName("terminal.exe");
+                        Process[] processes = Process.GetProcessesByName("terminal");
                         string tpPath;
                         foreach (var item in processes)
                         {

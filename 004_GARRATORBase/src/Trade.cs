@@ -350,8 +350,8 @@ namespace GARRATOR.Base
                     return;
                 }
                 this._TradeManager = value;
-                this.NotifyPropertyChanged1("_TradeManager");
-                this.NotifyPropertyChanged1("_TradeManager");
+                this.NotifyPropertyChanged1("Manager");
+                this.NotifyPropertyChanged1("IsManaged");
                 // HasBE and HasTPLots depend on the manager, so they are raised along with it.
                 this.NotifyPropertyChanged1("HasBE");
                 this.NotifyPropertyChanged1("HasTPLots");
@@ -872,7 +872,7 @@ namespace GARRATOR.Base
             set
             {
                 this._isClosing = value;
-                this.NotifyPropertyChanged1("StringCloseState");
+                this.NotifyPropertyChanged1("IsClosing");
                 this.NotifyPropertyChanged1("StringCloseState");
             }
         }

@@ -126,7 +126,7 @@ namespace GARRATOR.Base
             if (this.Log != null)
             {
                 // Log
-                this.Log(LogItemType.Info, "Trade not removable with ticket " + ticketNumber + ", not in trade list because " + message);
+                this.Log(LogItemType.Info, "Trade removed from the trade list, ticket " + ticketNumber + ", because " + message);
             }
         }
 

@@ -10,7 +10,7 @@ namespace GARRATOR.Base
     /// </summary>
     [Serializable()]
     [System.ComponentModel.LicenseProvider(typeof(AppLicenseProvider))]
-    public class TradeManager
+    public partial class TradeManager
     {
         /// <summary>
         /// Each TP, SL and BE event uses its own parameterless delegate. Nothing in this class

@@ -19,7 +19,43 @@ CREATE TABLE [TicketHistory] (
     [StopLossPrice] FLOAT NULL,
     [TakeProfitPrice] FLOAT NULL,
     [Direction] INT NULL,
-    [AccountTransactionID] INT NULL
+    [AccountTransactionID] INT NULL,
+    [AccountBalance] DECIMAL(18,5) NULL,
+    [AccountCurrency] NVARCHAR(10) NULL,
+    [AccountEquity] DECIMAL(18,5) NULL,
+    [AccountFreeMargin] DECIMAL(18,5) NULL,
+    [AccountLeverage] INT NULL,
+    [AccountMargin] DECIMAL(18,5) NULL,
+    [AccountProfit] DECIMAL(18,5) NULL,
+    [Expiration] DATETIME NULL,
+    [Swap] DECIMAL(18,5) NULL,
+    [AccountCommission] DECIMAL(18,5) NULL,
+    [AccountCredit] DECIMAL(18,5) NULL,
+    [AccountName] NVARCHAR(100) NULL,
+    [AccountStopoutLevel] DECIMAL(18,5) NULL,
+    [AccountStopoutMode] DECIMAL(18,5) NULL,
+    [AccountTradeAllowed] DECIMAL(18,5) NULL,
+    [AccountTradeExpert] DECIMAL(18,5) NULL,
+    [BreakEven] DECIMAL(18,5) NULL,
+    [PipValue] DECIMAL(18,5) NULL,
+    [TickValue] DECIMAL(18,5) NULL,
+    [PrimaryTakeProfit] DECIMAL(18,5) NULL,
+    [SecondaryTakeProfit] DECIMAL(18,5) NULL,
+    [LimitTakeProfit] DECIMAL(18,5) NULL,
+    [TerciaryTakeProfit] DECIMAL(18,5) NULL,
+    [TradeStandard] DECIMAL(18,5) NULL,
+    [BEAtPips] INT NULL,
+    [UseBEFlag] BIT NULL,
+    [StopMovePips1] INT NULL,
+    [StopMovePips2] INT NULL,
+    [TP1LotSize] FLOAT NULL,
+    [TP1PipsUpTrigger] INT NULL,
+    [TP2LotSize] FLOAT NULL,
+    [TP2PipsUpTrigger] INT NULL,
+    [TP3LotSize] FLOAT NULL,
+    [TP3PipsUpTrigger] INT NULL,
+    [TrailingStop] INT NULL,
+    [TrailTrigger] INT NULL
 );
 
 CREATE TABLE [OpenTicket] (
@@ -46,4 +82,15 @@ CREATE TABLE [LogItem] (
     [LogTypeID] INT NULL,
     [Message] NVARCHAR(4000) NULL,
     [CreationDateTime] DATETIME NULL
+);
+
+CREATE TABLE [Ticket] (
+    [TicketID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [AccountID] INT NULL,
+    [Ticket] INT NULL,
+    [MagicNumber] INT NULL,
+    [BrokerSymbol] NVARCHAR(100) NULL,
+    [SystemSymbol] NVARCHAR(10) NULL,
+    [SystemQuote] NVARCHAR(10) NULL,
+    [IsCrossCurrency] BIT NULL
 );

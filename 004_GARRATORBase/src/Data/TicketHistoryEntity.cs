@@ -14,7 +14,7 @@ namespace GARRATOR.Base.Data
     /// track edits without holding its own copy of each entity.
     /// </summary>
     [global::System.Data.Linq.Mapping.TableAttribute(Name="TicketHistory")]
-    public class TicketHistoryEntity : INotifyPropertyChanging, INotifyPropertyChanged
+    public partial class TicketHistoryEntity : INotifyPropertyChanging, INotifyPropertyChanged
     {
 
         /// <summary>
