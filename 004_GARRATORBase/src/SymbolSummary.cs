@@ -23,13 +23,13 @@ namespace GARRATOR.Base
 
         public SymbolSummary()
         {
-            LicenseManager.Validate(typeof(SymbolSummary));
+            System.ComponentModel.LicenseManager.Validate(typeof(SymbolSummary));
             this._PriceList = new ArrayList();
         }
 
         public SymbolSummary(String Symbol, double OpenPrice)
         {
-            LicenseManager.Validate(typeof(SymbolSummary));
+            System.ComponentModel.LicenseManager.Validate(typeof(SymbolSummary));
             ArrayList list = new ArrayList();
             this._PriceList = list;
             this._Symbol = Symbol;
@@ -44,7 +44,7 @@ namespace GARRATOR.Base
         /// </summary>
         public SymbolSummary(String Symbol, int Count, double OpenPrice)
         {
-            LicenseManager.Validate(typeof(SymbolSummary));
+            System.ComponentModel.LicenseManager.Validate(typeof(SymbolSummary));
             ArrayList list = new ArrayList();
             this._PriceList = list;
             this._Symbol = Symbol;

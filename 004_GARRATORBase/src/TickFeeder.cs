@@ -27,7 +27,7 @@ namespace GARRATOR.Base
         public TickFeeder(ref MetaTrader Instance, List<string> Symbols)
         {
             // Throws if the license check fails, so no feeder is created.
-            LicenseManager.Validate(typeof(Validabilitor));
+            System.ComponentModel.LicenseManager.Validate(typeof(TickFeeder));
             mNumberFormatInfo = new System.Globalization.NumberFormatInfo();
             mSymbols = Symbols;
             mMetaTrader = Instance;

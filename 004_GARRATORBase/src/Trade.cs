@@ -99,7 +99,7 @@ namespace GARRATOR.Base
         // Methods
         public Trade(int TicketNumber, string BaseCurrency)
         {
-            LicenseManager.Validate(typeof(Trade));
+            System.ComponentModel.LicenseManager.Validate(typeof(Trade));
             // MinValue marks "no price accepted yet", which turns off the flash filter for the
             // first CurrentPrice.
             this._LastUpdatedDateTime = DateTime.MinValue;

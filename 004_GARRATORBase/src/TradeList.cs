@@ -39,7 +39,7 @@ namespace GARRATOR.Base
         public TradeList()
         {
             // This throws when no valid license is found, so no list is built without one.
-            LicenseManager.Validate(typeof(TradeList));
+            System.ComponentModel.LicenseManager.Validate(typeof(TradeList));
             // Rows cannot be edited through binding; entries change only by adding and removing
             // whole trades.
             this.AllowEdit = false;

@@ -26,14 +26,14 @@ namespace GARRATOR.Base
 
         public WebProvider()
         {
-            LicenseManager.Validate(typeof(WebProvider));
+            System.ComponentModel.LicenseManager.Validate(typeof(WebProvider));
             eo5pEK8aVaJp5UdIaf.eXYQTLjhImFaMRhqEl.SLV0fFIsptsZtjvFft17();
             eRUHXSiwkL7vqewKSHG(this);
         }
 
         public WebProvider(string Name, string URL)
         {
-            LicenseManager.Validate(typeof(WebProvider));
+            System.ComponentModel.LicenseManager.Validate(typeof(WebProvider));
             eo5pEK8aVaJp5UdIaf.eXYQTLjhImFaMRhqEl.SLV0fFIsptsZtjvFft17();
             eRUHXSiwkL7vqewKSHG(this);
             this.name = Name;

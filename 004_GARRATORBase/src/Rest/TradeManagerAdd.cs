@@ -18,7 +18,7 @@ namespace GARRATOR.Base.Rest
 		{
 			// Checks the license before any state is stored, so a failed check throws and leaves
 			// no half-built handler behind.
-			LicenseManager.Validate(typeof(TradeManagerAdd));
+			System.ComponentModel.LicenseManager.Validate(typeof(TradeManagerAdd));
 			_om = TradeManager;
 		}
 

@@ -2,8 +2,8 @@ using System;
 using System.ComponentModel;
 using System.Runtime.CompilerServices;
 using System.Security.Cryptography;
-using LicenseHandle = e4RSGdVTbJFsRQl1vR.LicenseHandle;
-using LicenseRecord = eCwIdcUvrwqsTBGR31.LicenseRecord;
+using LicenseHandle = e4RSGdVTbJFsRQl1vR.e188cuJu06ArAqe5Qa;
+using LicenseRecord = eCwIdcUvrwqsTBGR31.eVcR4M5fsy3baWha2Y;
 
 namespace App.Licensing
 {
