@@ -51,6 +51,9 @@ namespace GARRATOR.Base
                                 t.OrderClosePrice = this.MetaTrader.OrderClosePrice();
                                 break;
                             }
+
+                            // A trade without a manager has nothing to manage.
+                            if (!t.IsManaged) continue;
                             
                             #region Set Breakeven if In Profit
                             // Breakeven runs only while the order's open price and stop loss
