@@ -50,6 +50,25 @@ namespace GARRATOR.Base
         private DateTime dtServerTime;
         private double dTotalRiskPercent;
         private SortedDictionary<int, TradeManager> TradeManagerList = new SortedDictionary<int, TradeManager>();
+        private bool bAuthenticated;
+        private bool bRunning;
+        private bool bAuthorisedBroker;
+        private int iHistoryOrdersTotal;
+        private DateTime dtLastTrigger;
+        private bool bClosingTrades;
+        // Storage of the events that DataManager.4 and DataManager.6 declare with add/remove accessors.
+        private DataRefreshedEventHandler _DataRefreshed;
+        private ClosedTradesLoadedEventHandler _ClosedTradesLoaded;
+        private SignalTradeFollowedEventHandler _SignalTradeFollowed;
+        private BalanceChangedEventHandler _BalanceChanged;
+        private ProfitChangedEventHandler _ProfitChanged;
+        private AccountMarginChangedEventHandler _AccountMarginChanged;
+        private FreeMarginChangedEventHandler _FreeMarginChanged;
+        private TradeTakeProfitSetEventHandler _TradeTakeProfitSet;
+        private TradeClosedEventHandler _TradeClosed;
+        private TradeOpenedEventHandler _TradeOpened;
+        private TradeAddedEventHandler _TradeAdded;
+        private OrderSelectedEventHandler _OrderSelected;
 
         /// <summary>
         /// Wires the trade list events before reporting readiness; bReady is set last so it becomes
@@ -107,7 +126,7 @@ namespace GARRATOR.Base
                 // Re-read on every pass because the gateway may hand out a different terminal
                 // object between passes.
                 this._MetaTrader = this._Gateway.MetaTrader;
-                if (this.bProcessingEnabled == true && this._MetaTrader != null && this._MetaTrader.IsConnected)
+                if (this.bProcessingEnabled == true && this._MetaTrader != null && this._MetaTrader.IsConnected())
                 {
                     RefreshData();
                     // Set only after RefreshData returns, so a refresh that throws counts as not
@@ -117,11 +136,11 @@ namespace GARRATOR.Base
             }
             catch (System.Net.Sockets.SocketException)
             {
-                ReportConnectionError("", false);
+                SetConnectionStatus("", false);
             }
             catch (System.Runtime.Remoting.RemotingException)
             {
-                ReportConnectionError("", false);
+                SetConnectionStatus("", false);
             }
             catch (Exception ex)
             {
@@ -129,7 +148,7 @@ namespace GARRATOR.Base
                 // connection-error branch here.
                 if (ex.Message.ToLower().Contains(""))
                 {
-                    ReportConnectionError("", false);
+                    SetConnectionStatus("", false);
                 }
                 else
                 {
@@ -144,13 +163,13 @@ namespace GARRATOR.Base
                 if (this.bConnected == false)
                 {
                     this.bConnected = true;
-                    fConnectionStatusChangeDataRefreshed(enConnectionStatus.Connected);
+                    OnMT4ConnectionStatusChanged(enConnectionStatus.Connected);
                 }
             }
             else if (this.bConnected == true)
             {
                 this.bConnected = false;
-                fConnectionStatusChangeDataRefreshed(enConnectionStatus.NotConnected);
+                OnMT4ConnectionStatusChanged(enConnectionStatus.NotConnected);
             }
 
             return;

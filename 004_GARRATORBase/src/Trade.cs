@@ -99,7 +99,7 @@ namespace GARRATOR.Base
         // Methods
         public Trade(int TicketNumber, string BaseCurrency)
         {
-            LicenseManager.Validate(typeof(Trade));
+            System.ComponentModel.LicenseManager.Validate(typeof(Trade));
             // MinValue marks "no price accepted yet", which turns off the flash filter for the
             // first CurrentPrice.
             this._LastUpdatedDateTime = DateTime.MinValue;
@@ -350,8 +350,8 @@ namespace GARRATOR.Base
                     return;
                 }
                 this._TradeManager = value;
-                this.NotifyPropertyChanged1("_TradeManager");
-                this.NotifyPropertyChanged1("_TradeManager");
+                this.NotifyPropertyChanged1("Manager");
+                this.NotifyPropertyChanged1("IsManaged");
                 // HasBE and HasTPLots depend on the manager, so they are raised along with it.
                 this.NotifyPropertyChanged1("HasBE");
                 this.NotifyPropertyChanged1("HasTPLots");
@@ -872,7 +872,7 @@ namespace GARRATOR.Base
             set
             {
                 this._isClosing = value;
-                this.NotifyPropertyChanged1("StringCloseState");
+                this.NotifyPropertyChanged1("IsClosing");
                 this.NotifyPropertyChanged1("StringCloseState");
             }
         }

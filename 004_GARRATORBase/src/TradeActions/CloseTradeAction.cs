@@ -18,6 +18,11 @@ namespace GARRATOR.Base.TradeActions
         /// </summary>
         public Trade Trade { get { return _trade; } }
 
+        public CloseTradeAction(MetaTraderApi.MetaTrader metaTrader, Trade trade) : base(metaTrader)
+        {
+            _trade = trade;
+        }
+
         #region TradeAction members
 
         /// <summary>
@@ -29,8 +34,6 @@ namespace GARRATOR.Base.TradeActions
             int errorCode = 0;
             List<MT4Error> errors = new List<MT4Error>();
 
-            Log.Instance.LogMessage(LogItemType.Info, "Successfully closed trade: " + _trade.Ticket);
-
             if (_trade != null)
             {
                 // Market positions close at the opposite price: a buy exits at the bid, a sell at
@@ -38,11 +41,11 @@ namespace GARRATOR.Base.TradeActions
                 switch ((_trade.Direction))
                 {
                     case TradeDirection.Buy:
-                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.Bid), Settings.Instance.Slippage);
+                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID), Settings.Instance.Slippage);
                         break;
 
                     case TradeDirection.Sell:
-                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.Ask), Settings.Instance.Slippage);
+                        closeResult = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK), Settings.Instance.Slippage);
                         break;
 
                     case TradeDirection.BuyStop:
@@ -80,6 +83,8 @@ namespace GARRATOR.Base.TradeActions
             {
                 throw new Exception("Unknown order type for CloseTradeAction");
             }
+
+            Log.Instance.LogMessage(LogItemType.Info, "Successfully closed trade: " + _trade.Ticket);
         }
         #endregion
     }

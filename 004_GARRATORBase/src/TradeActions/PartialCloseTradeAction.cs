@@ -18,6 +18,17 @@ namespace GARRATOR.Base.TradeActions
         private bool _isTakeProfit3;
         private bool _isTakeProfit4 = false;
 
+        public PartialCloseTradeAction(MetaTrader metaTrader, Trade trade, MetaTraderAccount account, double lotSize, bool isTakeProfit1, bool isTakeProfit2, bool isTakeProfit3, bool isTakeProfit4) : base(metaTrader)
+        {
+            _trade = trade;
+            _account = account;
+            _requestedLotSize = lotSize;
+            _isTakeProfit1 = isTakeProfit1;
+            _isTakeProfit2 = isTakeProfit2;
+            _isTakeProfit3 = isTakeProfit3;
+            _isTakeProfit4 = isTakeProfit4;
+        }
+
         public Trade Trade
         {
             get { return _trade; }
@@ -72,37 +83,37 @@ namespace GARRATOR.Base.TradeActions
                         // 0.3 is closed.
                         if (_trade.Direction == TradeDirection.Buy)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID);
                             // A Buy is closed at the bid and a Sell at the ask, both read fresh
                             // after RefreshRates.
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID), ((Settings) Settings.Instance).Slippage);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID), ((Settings) Settings.Instance).Slippage);
                         }
                         else if (_trade.Direction == TradeDirection.Sell)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK);
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK), ((Settings) Settings.Instance).Slippage);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _trade.LotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK), ((Settings) Settings.Instance).Slippage);
                         }
                     }
                     else
                     {
                         if (_trade.Direction == TradeDirection.Buy)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID);
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_BID), ((Settings) Settings.Instance).Slippage);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.BID), ((Settings) Settings.Instance).Slippage);
                         }
                         else if (_trade.Direction == TradeDirection.Sell)
                         {
-                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK);
-                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.MODE_ASK), ((Settings) Settings.Instance).Slippage);
+                            _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK);
+                            closed = _metaTrader.OrderClose(_trade.Ticket, _requestedLotSize, _metaTrader.MarketInfo(_trade.Symbol, MetaTraderApi.InfoMode.ASK), ((Settings) Settings.Instance).Slippage);
                         }
                     }
 
-                    // Only codes that Information.IsError accepts are collected for the log. The
+                    // Only codes that Globals.IsError counts as errors are collected for the log. The
                     // attempt is counted either way.
                     if (closed == false) // Is there an error?
                     {
                         error = _metaTrader.GetLastError();
-                        if (Information.IsError(error))
+                        if (Globals.IsError(error))
                         {
                             errors.Add(new MT4Error(error, _trade.Ticket));
                         }

@@ -20,6 +20,17 @@ namespace GARRATOR.Base.TradeActions
         double _stopLossPrice;
         double _takeProfitPrice;
 
+        public StopLossTakeProfitTradeAction(MetaTrader metaTrader, Trade trade, StopLossPipType stopLossType, int stopLoss, double stopLossPrice, TakeProfitPipType takeProfitType, int takeProfit, double takeProfitPrice) : base(metaTrader)
+        {
+            _trade = trade;
+            _stopLossType = stopLossType;
+            _stopLoss = stopLoss;
+            _stopLossPrice = stopLossPrice;
+            _takeProfitType = takeProfitType;
+            _takeProfit = takeProfit;
+            _takeProfitPrice = takeProfitPrice;
+        }
+
         public Trade Trade
         {
             get { return _trade; }
@@ -34,23 +45,21 @@ namespace GARRATOR.Base.TradeActions
             var mt4ErrorList = new List<MT4Error>();
             var nfi = new NumberFormatInfo();
 
-            // _trade is dereferenced here before the null check below, so that check never
-            // protects this line.
-            Log.Instance.LogMessage(LogItemType.Info, Resources.Resources.IDS_TradeAction_Executed + _trade.Ticket.ToString());
-
             if (_trade != null)
             {
+                Log.Instance.LogMessage(LogItemType.Info, Resources.Resources.IDS_TradeAction_Executed + _trade.Ticket.ToString());
+
                 // The digit count goes into nfi, which nothing later in this method reads.
-                nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, InfoMode.Digits));
+                nfi.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(_trade.Symbol, InfoMode.DIGITS));
 
                 // A point of 0.00001 or 0.001 means a fractional-pip quote, so one pip is ten
                 // points; e.g. 20 pips at 5 digits is 20 * 0.0001 = 0.0020 from the base price.
-                if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.Point) == 0.00001)
+                if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.POINT) == 0.00001)
                     pointCorrection = 0.0001;
-                else if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.Point) == 0.001)
+                else if (_metaTrader.MarketInfo(_trade.Symbol, InfoMode.POINT) == 0.001)
                     pointCorrection = 0.01;
                 else
-                    pointCorrection = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Point);
+                    pointCorrection = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.POINT);
 
                 // Buy-side orders put the stop below the base price and the target above it;
                 // sell-side orders mirror this, and a stop from the current price uses Ask for
@@ -59,7 +68,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice) 
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Ask) - _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.ASK) - _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice - _stopLoss * pointCorrection;
 
@@ -73,7 +82,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice) 
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Ask) - _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.ASK) - _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice - _stopLoss * pointCorrection;
 
@@ -85,7 +94,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice)
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Ask) - _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.ASK) - _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice - _stopLoss * pointCorrection;
 
@@ -97,7 +106,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice)
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Bid) + _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.BID) + _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice + _stopLoss * pointCorrection;
 
@@ -109,7 +118,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice)
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Bid) + _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.BID) + _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice + _stopLoss * pointCorrection;
 
@@ -121,7 +130,7 @@ namespace GARRATOR.Base.TradeActions
                 {
                     if (_stopLossType == StopLossPipType.DirectPrice) sl = _stopLossPrice;
                     else if (_stopLossType == StopLossPipType.FromCurrentPrice) 
-                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.Bid) + _stopLoss * pointCorrection;
+                        sl = _metaTrader.MarketInfo(_trade.Symbol, InfoMode.BID) + _stopLoss * pointCorrection;
                     else if (_stopLossType == StopLossPipType.FromOrderOpenPrice) 
                         sl = _trade.OrderOpenPrice + _stopLoss * pointCorrection;
 
@@ -153,7 +162,7 @@ namespace GARRATOR.Base.TradeActions
 
                     // Only codes that pass IsError are collected; the whole list goes to the
                     // broker error log once all attempts have failed.
-                    if (Microsoft.VisualBasic.Information.IsError(lastErr))
+                    if (Globals.IsError(lastErr))
                         mt4ErrorList.Add(new MT4Error(lastErr, _trade.Ticket));
 
                     System.Threading.Thread.Sleep(Settings.Instance.MT4OperationFailWaitTimeMS);

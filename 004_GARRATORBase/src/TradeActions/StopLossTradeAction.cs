@@ -24,6 +24,14 @@ public class StopLossTradeAction : TradeAction
     
     private double _stopLossPrice;
 
+    public StopLossTradeAction(MetaTrader metaTrader, Trade trade, StopLossPipType stopLossPipType, int pips, double stopLossPrice) : base(metaTrader)
+    {
+        _trade = trade;
+        _stopLossPipType = stopLossPipType;
+        _pips = pips;
+        _stopLossPrice = stopLossPrice;
+    }
+
     public Trade Trade
     {
         get { return _trade; }
@@ -46,26 +54,25 @@ public class StopLossTradeAction : TradeAction
         retryIndex = 0;
         orderModifyResult = false;
         pipValue = 0d;
-        Log.Instance.LogMessage(LogItemType.Info, "MetaTrader.OrderModify :" + Trade.Ticket);
-
         if (Trade != null)
         {
-            numberFormatInfo.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(Trade.Symbol, InfoMode.Digits));
+            Log.Instance.LogMessage(LogItemType.Info, "MetaTrader.OrderModify :" + Trade.Ticket);
+            numberFormatInfo.NumberDecimalDigits = Convert.ToInt32(_metaTrader.MarketInfo(Trade.Symbol, InfoMode.DIGITS));
 
             // Fractional-pip quotes use a point ten times smaller than a pip, so a 5-digit point
             // of 0.00001 maps to a pip of 0.0001 and a 3-digit point of 0.001 to 0.01. Any other
             // point size counts as one pip.
-            if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.Point) == 0.00001d)
+            if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.POINT) == 0.00001d)
             {
                 pipValue = 0.0001d;
             }
-            else if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.Point) == 0.001d)
+            else if (_metaTrader.MarketInfo(Trade.Symbol, InfoMode.POINT) == 0.001d)
             {
                 pipValue = 0.01d;
             }
             else
             {
-                pipValue = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.Point);
+                pipValue = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.POINT);
             }
 
             switch (Trade.Direction)
@@ -83,7 +90,7 @@ public class StopLossTradeAction : TradeAction
                         case StopLossPipType.FromCurrentPrice:
                             // A long position closes at the bid, so the distance is measured from
                             // the bid.
-                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.Bid) - _pips * pipValue;
+                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.BID) - _pips * pipValue;
                             break;
                         case StopLossPipType.DirectPrice:
                             price = _stopLossPrice;
@@ -107,7 +114,7 @@ public class StopLossTradeAction : TradeAction
                         case StopLossPipType.FromCurrentPrice:
                             // A short position closes at the ask, so the distance is measured from
                             // the ask.
-                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.Ask) + _pips * pipValue;
+                            price = _metaTrader.MarketInfo(Trade.Symbol, InfoMode.ASK) + _pips * pipValue;
                             break;
                         case StopLossPipType.DirectPrice:
                             price = _stopLossPrice;
@@ -141,7 +148,7 @@ public class StopLossTradeAction : TradeAction
                     break;
                 }
 
-                if (Information.IsError(error))
+                if (Globals.IsError(error))
                 {
                     mt4Errors.Add(new MT4Error(error, Trade.Ticket));
                 }
