@@ -8,9 +8,10 @@ namespace GARRATOR.Base
     {
         internal static class HardwareId
         {
+            /// <summary>The hardware ID from the chosen identifiers (LicenseKeyProvider's builder).</summary>
             internal static string Create(bool cpu, bool hdd, bool mac, bool mb, bool win, bool ram)
             {
-                return string.Empty;
+                return (string)App.Licensing.LicenseKeyProvider.BuildFlags(cpu, hdd, mac, mb, win, ram);
             }
         }
     }
