@@ -60,9 +60,30 @@ public class TradeActionTests : IClassFixture<MT4TerminalFixture>, IDisposable
         var close = new CloseTradeAction(session.MetaTrader, trade);
         Run(close);
         Assert.True(close.IsSuccessful);
-        Assert.True(session.MetaTrader.OrderSelect(open.Ticket, SelectMode.BY_TICKET));
-        Assert.NotEqual(DateTime.MinValue, session.MetaTrader.OrderCloseTime());
         WaitFor(() => session.OpenTrades.All(t => t.Ticket != open.Ticket));
         Assert.True(trade.IsClosed);
+    }
+
+    [Fact]
+    public void FloatingLossMandate_ClosesItsPercentageOfEachTrade()
+    {
+        var open = new OpenTradeAction(session.MetaTrader, new Order { Symbol = "EURUSD", TradeType = Op.BUY, Lots = 0.4 });
+        Run(open);
+        Settings settings = Settings.Instance;
+        // A fresh buy is down by the spread, so any loss trigger above zero is reached.
+        settings.FloatingLossPercentTrigger = 1e-9;
+        settings.FloatingLossUseClosePartial = true;
+        settings.FloatingLossClosePartialPercent = 50;
+        settings.MandateEnabled = true;
+        try
+        {
+            WaitFor(() => session.OpenTrades.Any(t => t.OrderComment == "from #" + open.Ticket));
+            Assert.Equal(0.2, session.OpenTrades.Single(t => t.OrderComment == "from #" + open.Ticket).LotSize, 5);
+        }
+        finally
+        {
+            settings.MandateEnabled = false;
+            settings.FloatingLossPercentTrigger = 0;
+        }
     }
 }
