@@ -25,19 +25,16 @@ Public Class EventLogItem
     Public ReadOnly Property TypeImage() As System.Drawing.Image
         Get
             Select Case Me._type
-                Case GARRATOR.Base.LogItemType.ClientConnected : Return My.Resources.about
-                Case GARRATOR.Base.LogItemType.ClientDisconnected : Return My.Resources.about
+                Case GARRATOR.Base.LogItemType.Connected : Return My.Resources.about
+                Case GARRATOR.Base.LogItemType.Disconnected : Return My.Resources.about
                 Case GARRATOR.Base.LogItemType.Error : Return My.Resources.warning
-                Case GARRATOR.Base.LogItemType.FatalError : Return My.Resources.delete
-                Case GARRATOR.Base.LogItemType.Server : Return My.Resources.about
 
-                Case GARRATOR.Base.LogItemType.ServerStarted : Return My.Resources.media_play_green
-                Case GARRATOR.Base.LogItemType.ServerStopped : Return My.Resources.media_stop_red
-                Case GARRATOR.Base.LogItemType.ServerStopping : Return My.Resources.media_pause
+                Case GARRATOR.Base.LogItemType.StartStrategy : Return My.Resources.media_play_green
+                Case GARRATOR.Base.LogItemType.StopStrategy : Return My.Resources.media_stop_red
+                Case GARRATOR.Base.LogItemType.PauseStrategy : Return My.Resources.media_pause
 
-                Case GARRATOR.Base.LogItemType.Information : Return My.Resources.businessmen
+                Case GARRATOR.Base.LogItemType.Info : Return My.Resources.businessmen
                 Case GARRATOR.Base.LogItemType.Warning : Return My.Resources.check
-                Case GARRATOR.Base.LogItemType.Debug : Return My.Resources.delete
                 Case Else : Return Nothing
             End Select
         End Get
@@ -48,18 +45,16 @@ Public Class EventLogItem
     Public ReadOnly Property TypeString() As String
         Get
             Select Case Me._type
-                Case GARRATOR.Base.LogItemType.ClientConnected : Return "ClientConnected"
-                Case GARRATOR.Base.LogItemType.ClientDisconnected : Return "ClientDisconnected"
+                Case GARRATOR.Base.LogItemType.Connected : Return "Connected"
+                Case GARRATOR.Base.LogItemType.Disconnected : Return "Disconnected"
                 Case GARRATOR.Base.LogItemType.Error : Return "Error"
-                Case GARRATOR.Base.LogItemType.FatalError : Return "FatalError"
-                Case GARRATOR.Base.LogItemType.Server : Return "FatalError"
 
-                Case GARRATOR.Base.LogItemType.ServerStarted : Return "ServerStarted"
-                Case GARRATOR.Base.LogItemType.ServerStopped : Return "ServerStopped"
-                Case GARRATOR.Base.LogItemType.ServerStopping : Return "ServerStopping"
+                Case GARRATOR.Base.LogItemType.StartStrategy : Return "StartStrategy"
+                Case GARRATOR.Base.LogItemType.StopStrategy : Return "StopStrategy"
+                Case GARRATOR.Base.LogItemType.PauseStrategy : Return "PauseStrategy"
+                Case GARRATOR.Base.LogItemType.Info : Return "Info"
 
                 Case GARRATOR.Base.LogItemType.Warning : Return "Warning"
-                Case GARRATOR.Base.LogItemType.Debug : Return "Debug"
                 Case Else : Return ""
             End Select
         End Get

@@ -81,11 +81,16 @@ Public Class GARRATOR_License
         Dim licenseInformation As String
 
         With result
-            .Success = True
-            .Status = LicenseStatus.enLicenseStatus.FullLicense
+            .Success = False
+            .Status = ConsoleLicenseStatus.enLicenseStatus.NotLicensed
+            .FailReason = "No License Available"
+            If Console.CurrentLicense Is Nothing Then Return result
+            .Status = Console.CurrentLicense.LicenseStatus
             .FailReason = "License validation has not been completed."
             If Console.CurrentLicense.LicenseStatus = ConsoleLicenseStatus.enLicenseStatus.FullLicense Then
-                .Status = LicenseStatus.enLicenseStatus.FullLicense
+                .Success = True
+                .Status = ConsoleLicenseStatus.enLicenseStatus.FullLicense
+                .FailReason = ""
             End If
 
             If Console.CurrentLicense.LicenseLocation = ConsoleLicenseStatus.enLicenseLocation.LocalMachine Then
@@ -112,21 +117,21 @@ Public Class GARRATOR_License
                     If hardwareValid Then
                         .Success = True
                         If Console.CurrentLicense.TrialRestricted = True Then
-                            .Status = LicenseStatus.enLicenseStatus.TrialLicense
+                            .Status = ConsoleLicenseStatus.enLicenseStatus.TrialLicense
                         Else
-                            .Status = LicenseStatus.enLicenseStatus.FullLicense
+                            .Status = ConsoleLicenseStatus.enLicenseStatus.FullLicense
                         End If
                         .FailReason = ""
                     Else
                         hardwareMessage = String.Format("The hardware of this computer has changed since last time when the product is run.")
                         If ShowMessages = True Then MessageBox.Show(hardwareMessage, "Hardware changed", MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Exclamation)
                         .Success = False
-                        .Status = LicenseStatus.enLicenseStatus.HardwareFailed
+                        .Status = ConsoleLicenseStatus.enLicenseStatus.HardwareFailed
                         .FailReason = "The hardware of this computer has changed since last time when the product is run."
                     End If
                 Else
                     .Success = False
-                    .Status = LicenseStatus.enLicenseStatus.HardwareFailed
+                    .Status = ConsoleLicenseStatus.enLicenseStatus.HardwareFailed
                     .FailReason = "The license is not locked to this computer."
                 End If
 
@@ -135,10 +140,10 @@ Public Class GARRATOR_License
                     expirationDays = Console.CurrentLicense.ExpirationDays
                     expirationDaysCurrent = Console.CurrentLicense.ExpirationDays_Current
                     If expirationDaysCurrent > expirationDays Then
-                        expirationMessage = String.Format("The licence will expire on {0}. Please renew your licence.", expirationDays)
+                        expirationMessage = String.Format("The licence has expired after {0} days. Please renew your licence.", expirationDays)
                         If ShowMessages = True Then MessageBox.Show(expirationMessage, "Expired licence", MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Exclamation)
                         .Success = False
-                        .Status = LicenseStatus.enLicenseStatus.TrialExpired
+                        .Status = ConsoleLicenseStatus.enLicenseStatus.LicenseExpired
                         .FailReason = expirationMessage
                     End If
                 End If
@@ -151,14 +156,14 @@ Public Class GARRATOR_License
                         executionsMessage = String.Format("All licensed executions for your period have been used.", executionsCurrent, executions)
                         If ShowMessages = True Then MessageBox.Show(executionsMessage, "Executions expired", MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Exclamation)
                         .Success = False
-                        .Status = LicenseStatus.enLicenseStatus.TrialExpired
+                        .Status = ConsoleLicenseStatus.enLicenseStatus.ExecutionsExpired
                         .FailReason = executionsMessage
                     End If
                 End If
             ElseIf Console.CurrentLicense.LicenseLocation = ConsoleLicenseStatus.enLicenseLocation.MobileDevice Then
                 .Success = False
                 .FailReason = "No License Available"
-                .Status = LicenseStatus.enLicenseStatus.NotLicensed
+                .Status = ConsoleLicenseStatus.enLicenseStatus.NotLicensed
             End If
         End With
         Return result

@@ -1,8 +1,10 @@
 ''' <summary>
-''' Labels are built in the designer partial; value labels start empty.
+''' Labels are built in the designer partial; value labels start empty until Initialise shows the
+''' licence status and this computer's hardware ID.
 ''' </summary>
 Public Class UC_LicenseDetails
     Public Sub Initialise()
-
+        lblLicenseStatus.Text = GARRATOR_License.GetLicenseStatusString(gApp.Validate().Status)
+        lblHardwareID.Text = GARRATOR.Base.Globals.GetHardwareID()
     End Sub
 End Class

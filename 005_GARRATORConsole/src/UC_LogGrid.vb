@@ -78,7 +78,7 @@ Public Class UC_LogGrid
             .Name = "IconImage"
             .HeaderText = SR.GetString(SR.c_ColumnType)
             ' Each FieldName must match an EventLogItem property name for the column to bind.
-            .FieldName = "IconImage"
+            .FieldName = "TypeImage"
             .TextAlignment = ContentAlignment.MiddleCenter
         End With
         Me.RadGridAlerts.MasterTemplate.Columns.Add(_ImageCol)
@@ -99,7 +99,7 @@ Public Class UC_LogGrid
         With _TimeCol
             .Name = "DateTimeString"
             .HeaderText = SR.GetString(SR.c_ColumnTime)
-            .FieldName = "DateTimeString"
+            .FieldName = "DateTimeStamp"
             .Width = 200
             .TextAlignment = ContentAlignment.MiddleLeft
         End With
@@ -107,7 +107,7 @@ Public Class UC_LogGrid
 
         'Sorting desc
         _Sort = New Telerik.WinControls.UI.GridSortField
-        _Sort.FieldName = "TimeStamp"
+        _Sort.FieldName = "DateTimeStamp"
         _Sort.SortOrder = Telerik.WinControls.UI.RadSortOrder.Descending
 
     End Sub
@@ -158,11 +158,12 @@ Public Class UC_LogGrid
                 End With
 
                 If _EventLog Is Nothing Then _EventLog = New BindingList(Of EventLogItem)
-                _EventLog.Add(_Item)
+                ' Newest first, the order of _Sort (the grid keeps the list's order).
+                _EventLog.Insert(0, _Item)
 
-                ' Only Alert entries raise ShowMessage. The entry is already in the list when the
+                ' Only Warning entries (the alerts) raise ShowMessage. The entry is already in the list when the
                 ' handlers run.
-                If Type = LogItemType.Alert Then
+                If Type = LogItemType.Warning Then
 
                     RaiseEvent ShowMessage(Message)
 

@@ -45,7 +45,7 @@ Partial Public Class frmLicense
                         ' already held.
                         gApp.UpdateLicenseStatus(frmMain.GetCompanyId())
                     Catch ex As Exception
-                        Logger.WriteLog(LOG_WARNING, ex, translator.lang(49130), "")
+                        Base.Log.Instance.LogError(ex, translator.lang(49130), "")
                     End Try
                 End If
                 Dim status As String
@@ -88,20 +88,20 @@ Partial Public Class frmLicense
                 End Select
                 ' Type and status share one label, joined by a translated separator.
                 Me.lblLicenseTypeValue.Text = licenseType & translator.lang(49618) & status
-                ' These two labels show the result of the version comparison. On a match the
-                ' hardware-lock value label shows the current version string.
+                ' The version row shows the result of the version comparison. On a match the value
+                ' label shows the current version string.
                 If gApp.CompareToCurrentVersionAtMydomain() Then
-                    DirectCast(Me.lblLicenseStatus, Control).Text = translator.lang(49624)
-                    Me.lblHardwareLockedValue.Text = GetCurrentVersion()
+                    DirectCast(Me.lblVersion, Control).Text = translator.lang(49624)
+                    Me.lblVersionValue.Text = GetCurrentVersion()
                 Else
-                    DirectCast(Me.lblLicenseStatus, Control).Text = translator.lang(49640)
-                    Me.lblHardwareLockedValue.Text = translator.lang(49662)
+                    DirectCast(Me.lblVersion, Control).Text = translator.lang(49640)
+                    Me.lblVersionValue.Text = translator.lang(49662)
                 End If
 
             Catch ex As Exception
                 ' A failure here leaves the rest of this block's labels unchanged, but the detail
                 ' fields below are still filled.
-                Logger.WriteLog(LOG_WARNING, ex, translator.lang(49688), "")
+                Base.Log.Instance.LogError(ex, translator.lang(49688), "")
             End Try
 
 
@@ -132,6 +132,9 @@ Partial Public Class frmLicense
         Me.lblVersionValue.Text = My.Application.Info.Version.ToString()
         ' Opening the dialog renders from the stored licence without a server refresh.
         RenderLicense(False)
+        ' The licence status in plain words, and this computer's hardware ID that a licence is bound to.
+        Me.lblLicenseStatus.Text = GARRATOR_License.GetLicenseStatusString(gApp.Validate().Status)
+        Me.lblHardwareIDValue.Text = Base.Globals.GetHardwareID()
     End Sub
     Private Sub closeWindow(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
@@ -142,6 +145,25 @@ Partial Public Class frmLicense
     Public Sub New()
         ' This call is required by the designer.
         InitializeComponent()
+        ' The labels and the button that InitializeComponent creates, under the names this code uses,
+        ' one caption and value per row of tlpLicense.
+        lblLicenseDetails = lblInfo : btnClose = btnOK
+        lblLicenseType = lblCaption1 : lblLicenseTypeValue = lblValue1
+        lblStatus = lblCaption2 : lblLicenseStatus = lblValue2
+        lblVersion = lblCaption3 : lblVersionValue = lblValue3
+        lblHardwareID = lblCaption4 : lblHardwareIDValue = lblValue4
+        lblHadwareLocked = lblCaption5 : lblHardwareLockedValue = lblValue5
+        lblStartDateLabel = lblCaption6 : lblStartDate = lblValue6
+        lblEndDateLabel = lblCaption7 : lblEndDate = lblValue7
+        lblUserLabel = lblCaption8 : lblUser = lblValue8
+        lblLicenseIDLabel = lblCaption9 : lblLicenseID = lblValue9
+        ' The layout that frmLicense.resx would hold besides the texts.
+        tlpLicense.ColumnCount = 2 : tlpLicense.RowCount = 9 : tlpLicense.Dock = DockStyle.Fill
+        For Each label As Control In tlpLicense.Controls
+            label.AutoSize = True
+        Next
+        lblInfo.Dock = DockStyle.Top : btnOK.Dock = DockStyle.Bottom : tlpLicense.BringToFront()
+        Me.ClientSize = New Size(440, 300)
     End Sub
 #End Region
 End Class

@@ -69,8 +69,8 @@ Partial Public Class frmManualSetup
 
             ' Appends the separator only when the path does not already match the ending pattern,
             ' so it is not doubled.
-            If Not programFileDir Like "<path ending>" Then
-                programFileDir = programFileDir & "<path separator>"
+            If Not programFileDir Like "*" & Path.DirectorySeparatorChar Then
+                programFileDir = programFileDir & Path.DirectorySeparatorChar
             End If
 
             ' Folders that hold both terminal files are offered

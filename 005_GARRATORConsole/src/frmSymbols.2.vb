@@ -37,7 +37,7 @@ Partial Public Class frmSymbols
     Private mSymbols As List(Of String)
     Private mSymbolsChanged As Boolean
 
-    Private mAvailableSymbols As List(Of String)
+    Private mAvailableSymbols As New List(Of String)
     Private mSupportedSymbols As List(Of String)
 
     Public ReadOnly Property Symbols() As List(Of String)
@@ -93,12 +93,8 @@ Partial Public Class frmSymbols
 
         Try
 
-            If mSymbols Is Nothing Then
-                mSymbols = New List(Of String)
-            End If
+            mSymbols = New List(Of String)
 
-            ' Entries are appended to any list kept from an earlier call, so calling this twice
-            ' duplicates symbols.
             For Each sDefaultSymbol As String In Symbols
                 mSymbols.Add(sDefaultSymbol)
             Next
@@ -106,13 +102,12 @@ Partial Public Class frmSymbols
             Dim sAvailableSymbol As String
             Dim iIndex As Integer
 
-            ' The list is rebuilt from every symbol held so far, not only the new ones.
             lstSymbols.Items.Clear()
 
             Dim badSymbols As List(Of String) = New List(Of String)
 
             For Each sSymbol As String In mSymbols
-                ' Only symbols found in cboSymbol's items are shown. The comparison is exact, so a
+                ' Only symbols found in SupportedSymbols are shown. The comparison is exact, so a
                 ' symbol differing only in case counts as bad.
                 If ValitateSymbol(sSymbol) Then
                     lstSymbols.Items.Add(sSymbol)
@@ -143,7 +138,7 @@ Partial Public Class frmSymbols
 
     Private Function ValitateSymbol(ByVal SymbolName As String) As Boolean
         Dim result As Boolean = False
-        For Each s As String In cboSymbol.Items
+        For Each s As String In SupportedSymbols
             If SymbolName = s Then
                 result = True
             End If

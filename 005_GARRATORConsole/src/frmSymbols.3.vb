@@ -4,69 +4,66 @@ Imports GARRATOR.Base
 Partial Public Class frmSymbols
     Inherits Telerik.WinControls.UI.RadForm
 
-    Private m_symbols As List(Of String)
-    Private m_updated As Boolean
-
     Private Sub MoveSymbolUpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim i As Integer
         Dim s As String
-        If lbSymbols.SelectedItems.Count = 1 Then
-            i = lbSymbols.SelectedIndex
-            s = lbSymbols.SelectedItem.ToString()
+        If lstSymbols.SelectedItems.Count = 1 Then
+            i = lstSymbols.SelectedIndex
+            s = lstSymbols.SelectedItem.ToString()
             If i = 0 Then
                 Exit Sub
             End If
-            ' Remove by value then Insert by list index assumes lbSymbols mirrors m_symbols in
+            ' Remove by value then Insert by list index assumes lstSymbols mirrors mSymbols in
             ' order and the symbol occurs once. For example, the item at index 2 goes to index 1.
-            m_symbols.Remove(s)
-            m_symbols.Insert(i - 1, s)
-            m_updated = True
+            mSymbols.Remove(s)
+            mSymbols.Insert(i - 1, s)
+            mSymbolsChanged = True
             LoadSymbolsList()
-            lbSymbols.SelectedItem = lbSymbols.Items(i - 1)
+            lstSymbols.SelectedItem = lstSymbols.Items(i - 1)
         End If
     End Sub
 
     Private Sub MoveSymbolDownToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim i As Integer
         Dim s As String
-        If lbSymbols.SelectedItems.Count = 1 Then
-            i = lbSymbols.SelectedIndex
-            s = lbSymbols.SelectedItem.ToString()
+        If lstSymbols.SelectedItems.Count = 1 Then
+            i = lstSymbols.SelectedIndex
+            s = lstSymbols.SelectedItem.ToString()
             ' The last item is excluded because after Remove the list holds Count-1 items, so
             ' Insert at i+1 would be out of range.
-            If i = lbSymbols.Items.Count - 1 Then
+            If i = lstSymbols.Items.Count - 1 Then
                 Exit Sub
             End If
-            m_symbols.Remove(s)
-            m_symbols.Insert(i + 1, s)
-            m_updated = True
+            mSymbols.Remove(s)
+            mSymbols.Insert(i + 1, s)
+            mSymbolsChanged = True
             LoadSymbolsList()
-            lbSymbols.SelectedIndex = i + 1
+            lstSymbols.SelectedIndex = i + 1
         End If
     End Sub
 
     Private Sub mnuRemoveSymbol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim i As Integer = lbSymbols.SelectedIndex
+        Dim i As Integer = lstSymbols.SelectedIndex
         Dim s As String
-        If lbSymbols.SelectedItems.Count = 1 Then
-            s = lbSymbols.Items(lbSymbols.SelectedIndex).ToString()
-            m_symbols.Remove(s)
-            lbSymbols.Items.RemoveAt(lbSymbols.SelectedIndex)
+        If lstSymbols.SelectedItems.Count = 1 Then
+            s = lstSymbols.Items(lstSymbols.SelectedIndex).ToString()
+            mSymbols.Remove(s)
+            lstSymbols.Items.RemoveAt(lstSymbols.SelectedIndex)
         End If
         Me.Refresh()
-        m_updated = True
+        mSymbolsChanged = True
         ' If the last item was removed, the new last is selected; on an empty list this sets -1
         ' and clears the selection.
-        If i >= lbSymbols.Items.Count Then
-            lbSymbols.SelectedIndex = lbSymbols.Items.Count - 1
+        If i >= lstSymbols.Items.Count Then
+            lstSymbols.SelectedIndex = lstSymbols.Items.Count - 1
         Else
-            lbSymbols.SelectedIndex = i
+            lstSymbols.SelectedIndex = i
         End If
     End Sub
 
     Private Sub AddSymbol(ByVal symbol As String)
-        m_symbols.Add(symbol)
-        m_updated = True
+        mSymbols.Add(symbol)
+        mSymbolsChanged = True
     End Sub
 
     Private Function SaveSymbolsFile() As Boolean
@@ -77,7 +74,7 @@ Partial Public Class frmSymbols
         Try
             f.Delete()
             Dim s As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(path, False)
-            For Each str As String In m_symbols
+            For Each str As String In mSymbols
                 s.WriteLine(str)
             Next
             s.Close()
@@ -85,38 +82,52 @@ Partial Public Class frmSymbols
         Catch ex As Exception
             ' Any failure is logged and reported as False to the caller.
             succ = False
-            GARRATORLogger.Instance.Error(ex, "Failed to save the symbols file.", "")
+            Log.Instance.LogError(ex, "Failed to save the symbols file.", "")
         End Try
         Return succ
     End Function
 
     Private Function RemoveUnknownSymbols() As Boolean
         Dim result As Boolean = True
-        ' Unknown symbols are collected first because removing from m_symbols inside its own For
-        ' Each would throw.
+        ' The loop walks a copy of mSymbols, so a symbol can be set to upper case in place; unknown
+        ' symbols are removed after it.
         Dim unknown As New ArrayList()
-        For Each symbol As String In m_symbols
+        For Each symbol As String In mSymbols.ToArray()
             If Not IsSymbolKnown(symbol) Then
                 If IsSymbolKnown(symbol.ToUpper()) Then
-                    symbol = symbol.ToUpper()
+                    mSymbols(mSymbols.IndexOf(symbol)) = symbol.ToUpper()
                 Else
                     unknown.Add(symbol)
                 End If
             End If
         Next
         For Each symbol As String In unknown
-            m_symbols.Remove(symbol)
+            mSymbols.Remove(symbol)
         Next
         Return result
     End Function
 
+    ''' <summary>Shows mSymbols in lstSymbols, in order.</summary>
+    Private Sub LoadSymbolsList()
+        lstSymbols.Items.Clear()
+        lstSymbols.Items.AddRange(mSymbols.ToArray())
+    End Sub
+
+    ''' <summary>Keeps AvailableSymbols in step with lstAvailableSymbols after symbols moved.</summary>
+    Private Sub UpdateLists()
+        mAvailableSymbols.Clear()
+        For Each s As String In lstAvailableSymbols.Items
+            mAvailableSymbols.Add(s)
+        Next
+    End Sub
+
     Private Function IsSymbolKnown(ByVal symbol As String) As Boolean
         Try
             Dim err As Integer
-            Dim lastError As Integer = CType(Me.Owner, frmMain).mt4conn.BridgeErrorCode
-            Log.Debug("Checking symbol")
-            Dim d As Double = CType(Me.Owner, frmMain).mt4conn.MarketInfo(symbol, MetaTraderApi.InfoMode.MODE_SPREAD)
-            err = CType(Me.Owner, frmMain).mt4conn.BridgeErrorCode
+            Dim lastError As Integer = RootManager.Instance.DataManager.MetaTrader.GetLastError()
+            Debug.WriteLine("Checking symbol")
+            Dim d As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(symbol, MetaTraderApi.InfoMode.SPREAD)
+            err = RootManager.Instance.DataManager.MetaTrader.GetLastError()
             ' The code treats terminal error 4106 after the query as an unknown symbol; any other
             ' code counts as known.
             If err = 4106 Then
@@ -124,10 +135,10 @@ Partial Public Class frmSymbols
             End If
             Return True
         Catch exDisc As MT4DisconnectedException
-            Log.Debug("Terminal disconnected while checking symbol")
+            Debug.WriteLine("Terminal disconnected while checking symbol")
             Return True
         Catch ex As Exception
-            GARRATORLogger.Instance.Error(ex, "Failed to check the symbol.", "")
+            Log.Instance.LogError(ex, "Failed to check the symbol.", "")
         End Try
     End Function
 
@@ -144,53 +155,53 @@ Partial Public Class frmSymbols
     Private Sub AddSymbolToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim selected As New ArrayList()
         Dim i As Integer
-        If rcbSymbols.SelectedItems.Count > 0 Then
-            i = rcbSymbols.SelectedIndex
+        If lstAvailableSymbols.SelectedItems.Count > 0 Then
+            i = lstAvailableSymbols.SelectedIndex
             ' SelectedItems is copied first because removing items from the combo while
             ' enumerating its selection would break the enumeration.
-            For Each s As String In rcbSymbols.SelectedItems
+            For Each s As String In lstAvailableSymbols.SelectedItems
                 selected.Add(s)
             Next
             For Each s As String In selected
-                rcbSymbols.Items.Remove(s)
-                lbSymbols.Items.Add(s)
-                m_symbols.Add(s)
+                lstAvailableSymbols.Items.Remove(s)
+                lstSymbols.Items.Add(s)
+                mSymbols.Add(s)
             Next
             UpdateLists()
-            If rcbSymbols.Items.Count > 0 Then
+            If lstAvailableSymbols.Items.Count > 0 Then
                 ' The old index may now be past the end; the exception is ignored and the
                 ' selection is left as is.
                 Try
-                    rcbSymbols.SelectedIndex = i
+                    lstAvailableSymbols.SelectedIndex = i
                 Catch ex As Exception
                 End Try
             End If
         End If
-        m_updated = True
+        mSymbolsChanged = True
     End Sub
 
     Private Sub RemoveSymbolsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim selected As New ArrayList()
         Dim i As Integer
-        If lbSymbols.SelectedItems.Count > 0 Then
-            i = lbSymbols.SelectedIndex
-            For Each s As String In lbSymbols.SelectedItems
+        If lstSymbols.SelectedItems.Count > 0 Then
+            i = lstSymbols.SelectedIndex
+            For Each s As String In lstSymbols.SelectedItems
                 selected.Add(s)
             Next
             For Each s As String In selected
-                lbSymbols.Items.Remove(s)
-                rcbSymbols.Items.Add(s)
-                m_symbols.Remove(s)
+                lstSymbols.Items.Remove(s)
+                lstAvailableSymbols.Items.Add(s)
+                mSymbols.Remove(s)
             Next
             UpdateLists()
-            If lbSymbols.Items.Count > 0 Then
+            If lstSymbols.Items.Count > 0 Then
                 Try
-                    lbSymbols.SelectedIndex = i
+                    lstSymbols.SelectedIndex = i
                 Catch ex As Exception
                 End Try
             End If
         End If
-        m_updated = True
+        mSymbolsChanged = True
     End Sub
 
 End Class

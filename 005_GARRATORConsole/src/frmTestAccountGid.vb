@@ -6,7 +6,7 @@ Public Class frmTestAccountGid
 
         _OpenTickets = New Base.TradeList
         UC_AccountGrid1.bndngOpenPositions.DataSource = _OpenTickets
-        _OpenTickets.Add(1111, "GBP/USD", "ORIGINAL CONTRACT", MetaTraderApi.Op.OP_BUY)
+        _OpenTickets.Add(1111, "GBP/USD", "ORIGINAL CONTRACT", MetaTraderApi.Op.BUY)
 
         ' All three grids share one _OpenTickets instance, so each shows the same trades.
         RadGridView1.DataSource = _OpenTickets
