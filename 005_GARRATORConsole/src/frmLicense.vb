@@ -45,7 +45,7 @@ Partial Public Class frmLicense
                         ' already held.
                         gApp.UpdateLicenseStatus(frmMain.GetCompanyId())
                     Catch ex As Exception
-                        Base.Log.Instance.LogError(ex, translator.lang(49130), "")
+                        Trace.TraceWarning(translator.lang(49130) & ex.ToString())
                     End Try
                 End If
                 Dim status As String
@@ -101,7 +101,7 @@ Partial Public Class frmLicense
             Catch ex As Exception
                 ' A failure here leaves the rest of this block's labels unchanged, but the detail
                 ' fields below are still filled.
-                Base.Log.Instance.LogError(ex, translator.lang(49688), "")
+                Trace.TraceWarning(translator.lang(49688) & ex.ToString())
             End Try
 
 

@@ -87,7 +87,7 @@ Partial Public Class frmManualSetup
             Next
 
             ' Secondary paths
-            For Each possibleDir As String In Directory.GetDirectories("<search root>")
+            For Each possibleDir As String In Directory.GetDirectories(Path.GetPathRoot(programFileDir))
 
                 If File.Exists(Path.Combine(possibleDir, "terminal.exe")) And File.Exists(Path.Combine(possibleDir, "metaeditor.exe")) Then
 
