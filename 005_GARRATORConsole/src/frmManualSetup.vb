@@ -69,8 +69,8 @@ Partial Public Class frmManualSetup
 
             ' Appends the separator only when the path does not already match the ending pattern,
             ' so it is not doubled.
-            If Not programFileDir Like "*" & Path.DirectorySeparatorChar Then
-                programFileDir = programFileDir & Path.DirectorySeparatorChar
+            If Not programFileDir Like "<path ending>" Then
+                programFileDir = programFileDir & "<path separator>"
             End If
 
             ' Folders that hold both terminal files are offered
@@ -87,7 +87,7 @@ Partial Public Class frmManualSetup
             Next
 
             ' Secondary paths
-            For Each possibleDir As String In Directory.GetDirectories(Path.GetPathRoot(programFileDir))
+            For Each possibleDir As String In Directory.GetDirectories("<search root>")
 
                 If File.Exists(Path.Combine(possibleDir, "terminal.exe")) And File.Exists(Path.Combine(possibleDir, "metaeditor.exe")) Then
 
