@@ -189,7 +189,7 @@ namespace eAVtdTmA92s1FrKPWn
 						((eW88OHcvSQvdcikNq7.ejbF2rp0e5c6poHKi8)state).eM3FgO4nn = ((eW88OHcvSQvdcikNq7.ejbF2rp0e5c6poHKi8)state).eM3FgO4nn + Abs(GetNow().Subtract(((eW88OHcvSQvdcikNq7.ejbF2rp0e5c6poHKi8)trialState).eJuQ6oXbw).Days);
 						// The stored date is cut to midnight, so the part of today already used is
 						// counted again on the next day boundary and not lost.
-						DateTime today = new DateTime(GetNow().Year, GetNow().Month, GetNow().Day);
+						DateTime today = GetNow().Date;
 						((eW88OHcvSQvdcikNq7.ejbF2rp0e5c6poHKi8)trialState).eJuQ6oXbw = today;
 						// The licence object gets the new day count before any store is written,
 						// so it is updated even if every write below fails.

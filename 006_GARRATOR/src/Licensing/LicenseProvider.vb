@@ -78,11 +78,11 @@ Partial Friend Class LicenseProvider
             Try
                 ' The status is copied to the per-location field that matches where the licence is
                 ' held, either HDD or Volatile.
-                LicenseManagement.LicenseManager.CurrentLicense.LicenseStatus = LicenseStatusTypes.LicenseStatus.LicenseWasNeverVerified
-                If LicenseManagement.LicenseManager.CurrentLicense.LicenseLocation = LicenseLocationTypes.LicenseLocation.HDD Then
+                LicenseManagement.LicenseManager.CurrentLicense.LicenseStatus = LicenseStatusTypes.StatusKind.LicenseWasNeverVerified
+                If LicenseManagement.LicenseManager.CurrentLicense.LicenseLocation = LicenseLocationTypes.LocationKind.HDD Then
                     LicenseManagement.LicenseManager.CurrentLicense.LicenseStatus_HDD = LicenseManagement.LicenseManager.CurrentLicense.LicenseStatus
                 End If
-                If LicenseManagement.LicenseManager.CurrentLicense.LicenseLocation = LicenseLocationTypes.LicenseLocation.Volatile Then
+                If LicenseManagement.LicenseManager.CurrentLicense.LicenseLocation = LicenseLocationTypes.LocationKind.Volatile Then
                     LicenseManagement.LicenseManager.CurrentLicense.LicenseStatus_ExternalAssembly = LicenseManagement.LicenseManager.CurrentLicense.LicenseStatus
                 End If
                 If Me._options.RecheckOnExpiry Then
@@ -247,11 +247,11 @@ Partial Friend Class LicenseProvider
                     ' counted tick. Otherwise the first counted tick is enough.
                     If (Me._options.ContinuousLicenseVerification AndAlso Me.RequiredCount = Me.VerifiedCount) OrElse ((Not Me._options.ContinuousLicenseVerification AndAlso Me.VerifiedCount > 0)) Then
                         Try
-                            SetLicenseStatus(GetCurrentLicense(), LicenseStatusTypes.LicenseStatus.LicenseWasNeverVerified)
-                            If GetLicenseLocation(GetCurrentLicense()) = LicenseLocationTypes.LicenseLocation.HDD Then
+                            SetLicenseStatus(GetCurrentLicense(), LicenseStatusTypes.StatusKind.LicenseWasNeverVerified)
+                            If GetLicenseLocation(GetCurrentLicense()) = LicenseLocationTypes.LocationKind.HDD Then
                                 SetHddStatus(GetCurrentLicense(), GetLicenseStatus(GetCurrentLicense()))
                             End If
-                            If GetLicenseLocation(GetCurrentLicense()) = LicenseLocationTypes.LicenseLocation.Volatile Then
+                            If GetLicenseLocation(GetCurrentLicense()) = LicenseLocationTypes.LocationKind.Volatile Then
                                 SetExternalAssemblyStatus(GetCurrentLicense(), GetLicenseStatus(GetCurrentLicense()))
                             End If
                             ' Disposing here stops further ticks once the required count is

@@ -6,7 +6,7 @@ Namespace eW69ISp6NTL9La0bJt
 	Partial Friend Class MachineLicenseProvider
 		Inherits LicenseProvider
 
-		Friend Shared _lock As Object
+		Friend Shared _lock As Object = New Object()
 
 #Region "Hardware ID (CPU ID, MB, HD...)"
 		''' <summary>

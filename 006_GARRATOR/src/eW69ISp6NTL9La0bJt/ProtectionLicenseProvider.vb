@@ -63,7 +63,7 @@ Partial Friend Class ProtectionLicenseProvider
 					Dim currentTime As Date = Date.Now
 					' The date is stored at midnight, so later ticks count whole calendar days
 					' from the start of that day.
-					State.LastCheckDate = New Date(currentTime.Year, Date.Now.Month, Date.Now.Day)
+					State.LastCheckDate = currentTime.Date
 					LicenseRuntime.LicenseHolder.CurrentLicense.ExpirationDays_Current = State.DaysUsed
 					Try
 						Dim registryPath As String = CStr(ProtectionLicenseProvider.LicenseConstants.RegistryPath)
@@ -117,11 +117,11 @@ Partial Friend Class ProtectionLicenseProvider
 					' reaches exactly HitLimit.
 					If Settings.LimitHits AndAlso HitLimit = HitCount OrElse Not Settings.LimitHits AndAlso HitCount > 0 Then
 						Try
-							LicenseRuntime.LicenseHolder.CurrentLicense.LicenseStatus = StatusTypes.LicenseStatusValue.Trial_Expired
-							If LicenseRuntime.LicenseHolder.CurrentLicense.LicenseLocation = LocationTypes.LicenseLocationValue.Windows_Registry Then
+							LicenseRuntime.LicenseHolder.CurrentLicense.LicenseStatus = LicenseStatusTypes.StatusKind.Trial_Expired
+							If LicenseRuntime.LicenseHolder.CurrentLicense.LicenseLocation = LicenseLocationTypes.LocationKind.Windows_Registry Then
 								LicenseRuntime.LicenseHolder.CurrentLicense.LicenseStatus_HDD = LicenseRuntime.LicenseHolder.CurrentLicense.LicenseStatus
 							End If
-							If LicenseRuntime.LicenseHolder.CurrentLicense.LicenseLocation = LocationTypes.LicenseLocationValue.External_Assembly Then
+							If LicenseRuntime.LicenseHolder.CurrentLicense.LicenseLocation = LicenseLocationTypes.LocationKind.External_Assembly Then
 								LicenseRuntime.LicenseHolder.CurrentLicense.LicenseStatus_ExternalAssembly = LicenseRuntime.LicenseHolder.CurrentLicense.LicenseStatus
 							End If
 							' Disposing the timer stops further ticks after expiry.

@@ -244,8 +244,8 @@ Namespace eW69ISp6NTL9La0bJt
             ''' Both dates default to the date part of eAW6yPevtbkUVv3iKOe(), so a record without
             ''' these keys keeps that day.
             ''' </summary>
-            Friend eeNm04wuk As DateTime = New DateTime(eAW6yPevtbkUVv3iKOe().Year, eAW6yPevtbkUVv3iKOe().Month, eAW6yPevtbkUVv3iKOe().Day)
-            Friend emPiLmSKp As DateTime = New DateTime(eAW6yPevtbkUVv3iKOe().Year, eAW6yPevtbkUVv3iKOe().Month, eAW6yPevtbkUVv3iKOe().Day)
+            Friend eeNm04wuk As DateTime = eAW6yPevtbkUVv3iKOe().Date
+            Friend emPiLmSKp As DateTime = eAW6yPevtbkUVv3iKOe().Date
             Friend epTrdgmXS As Integer
             Friend euRTg1UCE As Integer
             ''' <summary>

@@ -1,0 +1,15 @@
+Imports System.ComponentModel
+
+Namespace Protection
+Partial Friend Class LicenseCore
+    Inherits LicenseProvider
+
+    ''' <summary>
+    ''' The product's licence check (eiowYSLuNgTwMUVuTd): a licence only for a verified licence
+    ''' key, else Nothing.
+    ''' </summary>
+    Public Overrides Function GetLicense(ByVal context As LicenseContext, ByVal type As System.Type, ByVal instance As Object, ByVal allowExceptions As Boolean) As License
+        Return New eW69ISp6NTL9La0bJt.eiowYSLuNgTwMUVuTd().GetLicense(context, type, instance, allowExceptions)
+    End Function
+End Class
+End Namespace
