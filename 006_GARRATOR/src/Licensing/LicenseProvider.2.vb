@@ -9,7 +9,11 @@ Partial Friend Class LicenseProvider
     ''' key, else Nothing.
     ''' </summary>
     Public Overrides Function GetLicense(ByVal context As LicenseContext, ByVal type As System.Type, ByVal instance As Object, ByVal allowExceptions As Boolean) As License
-        Return New eW69ISp6NTL9La0bJt.eiowYSLuNgTwMUVuTd().GetLicense(context, type, instance, allowExceptions)
+        Dim license As License = New eW69ISp6NTL9La0bJt.eiowYSLuNgTwMUVuTd().GetLicense(context, type, instance, allowExceptions)
+        If license IsNot Nothing Then
+            _licensedInstance = instance
+        End If
+        Return license
     End Function
 End Class
 End Namespace

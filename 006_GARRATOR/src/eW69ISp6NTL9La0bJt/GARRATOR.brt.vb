@@ -10,7 +10,7 @@ Namespace eW69ISp6NTL9La0bJt
         Friend Shared Function GetMacAddress() As String
             Dim result As String = String.Empty
             Try
-                Dim BufferLength As Int64 = Marshal.SizeOf(GetType(eiowYSLuNgTwMUVuTd.IpAdapterInfo))
+                Dim BufferLength As Int64 = Marshal.SizeOf(GetType(FrameworkLicenseProvider.IpAdapterInfo))
                 Dim AdapterInfo As IntPtr = Marshal.AllocHGlobal(New IntPtr(BufferLength))
                 Dim ret As Integer = eiowYSLuNgTwMUVuTd.eggasL8aU(AdapterInfo, BufferLength)
                 ' A return of 111 causes one reallocation to the current BufferLength and a single
@@ -22,7 +22,7 @@ Namespace eW69ISp6NTL9La0bJt
                 If ret = 0 Then
                     ' Only the first adapter record at the start of the buffer is read, so other
                     ' adapters never change the result.
-                    Dim Info As IpAdapterInfo = DirectCast(Marshal.PtrToStructure(AdapterInfo, GetType(eiowYSLuNgTwMUVuTd.IpAdapterInfo)), IpAdapterInfo)
+                    Dim Info As FrameworkLicenseProvider.IpAdapterInfo = DirectCast(Marshal.PtrToStructure(AdapterInfo, GetType(FrameworkLicenseProvider.IpAdapterInfo)), FrameworkLicenseProvider.IpAdapterInfo)
                     Dim i As Integer
                     For i = 0 To CLng(Info.AddressLength) - 1
                         ' Bytes are joined with no separator between them.

@@ -45,3 +45,78 @@ Partial Friend Class ProtectionLicenseProvider
 	End Class
 End Class
 End Namespace
+
+Namespace eW69ISp6NTL9La0bJt
+' The members that the evaluation monitors use; each stands for the product's helper under
+' another name.
+Partial Friend Class ProtectionLicenseProvider
+	Inherits System.ComponentModel.LicenseProvider
+
+	''' <summary>The lock the monitors hold while they count and store.</summary>
+	Friend Shared ReadOnly SyncRoot As New Object()
+
+	''' <summary>The registry product name and the state file name: hidden strings, not in the source.</summary>
+	Friend Shared ProductKey As String = ""
+	Friend Shared LicenseFileName As String = ""
+
+	''' <summary>Hidden strings of the evaluation state store and of the expiry message placeholders.</summary>
+	Friend Class LicenseConstants
+		Friend Shared RegistryPath As Object = ""
+		Friend Shared DataFolder As String = ""
+		Friend Shared DaysUsedToken As String = ""
+		Friend Shared TrialDaysToken As String = ""
+		Friend Shared DaysLeftToken As String = ""
+	End Class
+
+	''' <summary>Counts the checks made while an evaluation limit is exceeded.</summary>
+	Friend Class TrialCounterMonitor
+		Friend Shared Instance As TrialCounterMonitor
+		Friend Counter As Integer
+	End Class
+
+	''' <summary>
+	''' Ends the process once an evaluation has expired with CloseOnExpire set, should the
+	''' immediate termination have failed.
+	''' </summary>
+	Friend Class ApplicationTerminator
+		Friend Shared TerminateTimer As System.Threading.Timer
+
+		Friend Sub Terminate(ByVal state As Object)
+			TerminateProcess(GetCurrentProcessHandle(), 1)
+		End Sub
+	End Class
+
+	''' <summary>Per-machine storage (HKLM) is not used: the state is kept per user.</summary>
+	Friend Shared Function UseLocalMachine() As Boolean
+		Return False
+	End Function
+
+	Friend Shared Sub SaveLicenseFile(ByVal folder As Object, ByVal fileName As Object, ByVal data As Object)
+		eiowYSLuNgTwMUVuTd.e62EbwOEo(folder, fileName, data)
+	End Sub
+
+	Friend Shared Sub ShowMessage(ByVal message As Object)
+		eiowYSLuNgTwMUVuTd.ShowMessage(message)
+	End Sub
+
+	Friend Shared Function GetCurrentProcessHandle() As Object
+		Return Protection.LicenseCore.GetCurrentProcessRef()
+	End Function
+
+	''' <summary>Ends the given process (this one) with the exit code.</summary>
+	Friend Shared Sub TerminateProcess(ByVal process As Object, ByVal exitCode As Integer)
+		If DirectCast(process, Process).Id = System.Diagnostics.Process.GetCurrentProcess().Id Then
+			Environment.Exit(exitCode)
+		End If
+		DirectCast(process, Process).Kill()
+	End Sub
+
+	''' <summary>Enables or disables the window with the given handle, if this process owns it.</summary>
+	Friend Shared Sub EnableWindow(ByVal window As IntPtr, ByVal enable As Boolean)
+		Dim control As Control = Control.FromHandle(window)
+		If control IsNot Nothing Then
+			control.Enabled = enable
+		End If
+	End Sub
+End Class
+End Namespace
