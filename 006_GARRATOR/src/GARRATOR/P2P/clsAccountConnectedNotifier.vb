@@ -37,7 +37,7 @@ Namespace GARRATOR.P2P
                 Result = mServer.EndAccountConnected(aAsyncResult)
                 ' A missing result shows the message and raises no event.
                 If Result Is Nothing Then
-                    MsgBox(frmLicense.Resources.GetString("String"))
+                    MsgBox(My.Resources.ResourceManager.GetString("String"))
                     Exit Sub
                 End If
                 ' This runs inside the completion callback, so handlers run on that callback's
