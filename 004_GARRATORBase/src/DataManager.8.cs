@@ -229,6 +229,9 @@ namespace GARRATOR.Base
 					SyncManager.Instance.BeginInvoke(this._FreeMarginChanged, new object[] { this._MetaTrader.AccountFreeMargin() });
 			}
 			
+			// The session's account takes the connected number, which RefreshData needs before it
+			// loads closed trades or watches for an account change.
+			SetAccountNumber(this._Account, acct.AccountNumber);
 			// The account is registered before its ID is looked up, so the lookup on the next line
 			// can find it.
 			if (!this.AccountEntityExists(acct.AccountNumber, acct.AccountCompany, acct.IsDemo))

@@ -42,12 +42,12 @@ namespace GARRATOR.Base
             }
             // Only the bool reaches the caller. The failed-recipient list from the out parameter
             // is dropped here.
-            return Email.SendMailDefaultSmtpServerOfGmail(true, "notify@vendor.example", sToEmail, Subject, sBody, networkCredential, System.Net.Mail.MailPriority.Normal, bIsBodyHtml, out sFailedMessage);
+            return Email.SendMailDefaultSmtpServerOfGmail(Settings.Instance.SmtpEnableSsl, "notify@vendor.example", sToEmail, Subject, sBody, networkCredential, System.Net.Mail.MailPriority.Normal, bIsBodyHtml, out sFailedMessage);
         }
 
         /// <summary>
-        /// Sends one message through smtp.gmail.com on port 587. Returns true only after Send
-        /// completes. Every exception is logged and turned into false, so nothing propagates to the
+        /// Sends one message through the SMTP server of the settings (SmtpHost, SmtpPort). Returns
+        /// true only after Send completes. Every exception is logged and turned into false, so nothing propagates to the
         /// caller.
         /// </summary>
         public static bool SendMailDefaultSmtpServerOfGmail(bool EnableSsl, string sFromEmail, string sToEmail, string Subject, string Body, NetworkCredential networkCredential, System.Net.Mail.MailPriority MailPriority, bool bIsBodyHtml, out string sFailedMessage)
@@ -88,8 +88,8 @@ namespace GARRATOR.Base
                 SmtpMail = new System.Net.Mail.SmtpClient();
                 SmtpMail.UseDefaultCredentials = false;
                 SmtpMail.Credentials = networkCredential;
-                SmtpMail.Host = "smtp.gmail.com";
-                SmtpMail.Port = 587;
+                SmtpMail.Host = Settings.Instance.SmtpHost;
+                SmtpMail.Port = Settings.Instance.SmtpPort;
                 SmtpMail.EnableSsl = EnableSsl;
                 SmtpMail.Send(Message);
                 sTempEmail = stemp;

@@ -34,7 +34,7 @@ namespace GARRATOR.Base
 		}
         public static string ConnString()
         {
-            return StringTable.CONN_TEXT;
+            return Data.GarratorDataContext.CreateIfNew(StringTable.CONN_TEXT);
         }
 
         /// <summary>

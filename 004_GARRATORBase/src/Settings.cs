@@ -333,6 +333,15 @@ namespace GARRATOR.Base
     /// </summary>
     public string ConnectionString = Path.Combine(Paths.DataDirectory, "GARRATOR_Local.sdf");
 
+    /// <summary>
+    /// The SMTP server Email.SendEmail sends through, and whether it asks for TLS (STARTTLS).
+    /// </summary>
+    public string SmtpHost = "smtp.gmail.com";
+
+    public int SmtpPort = 587;
+
+    public bool SmtpEnableSsl = true;
+
     public bool PublishClosedTrades = true;
 
     public bool PublishOpenTrades = true;

@@ -1,3 +1,5 @@
+using System;
+using System.IO;
 using System.Data.Linq.Mapping;
 using System.Data.Linq;
 using System.Windows.Forms;
@@ -16,14 +18,38 @@ namespace GARRATOR.Base.Data
     public class GarratorDataContext : DataContext
     {
         private static MappingSource mappingSource = new AttributeMappingSource();
+        private static readonly object schemaLock = new object();
 
         /// <summary>
         /// The connection string is passed through unchanged, so the caller chooses which local
         /// database file opens.
         /// </summary>
         public GarratorDataContext(string connection)
-            : base(connection, mappingSource)
+            : base(CreateIfNew(connection), mappingSource)
         {
+        }
+
+        /// <summary>
+        /// A local database file (a path ending in .sdf) that doesn't exist yet is created with the
+        /// tables of Schema.sql, one statement at a time; the connection string is returned as it
+        /// came.
+        /// </summary>
+        public static string CreateIfNew(string connection)
+        {
+            lock (schemaLock)
+            {
+                if (connection.EndsWith(".sdf", StringComparison.OrdinalIgnoreCase) && !File.Exists(connection))
+                {
+                    string schema;
+                    using (StreamReader reader = new StreamReader(typeof(GarratorDataContext).Assembly.GetManifestResourceStream("GARRATOR.Base.Data.Schema.sql")))
+                        schema = reader.ReadToEnd();
+                    using (DataContext dataContext = new DataContext(connection))
+                        foreach (string statement in schema.Split(';'))
+                            if (statement.Trim().Length > 0)
+                                dataContext.ExecuteCommand(statement);
+                }
+            }
+            return connection;
         }
 
 		/// <summary>
