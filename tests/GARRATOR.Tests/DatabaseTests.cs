@@ -88,8 +88,14 @@ public class DatabaseTests : IClassFixture<MT4TerminalFixture>
             Assert.Equal(session.MetaTrader.OrdersHistoryTotal(), rows.Count);
             Assert.Equal(rows.Count, rows.Select(t => t.TicketNumber).Distinct().Count());
             TicketHistoryEntity row = rows.Single(t => t.TicketNumber == second);
+            MetaTrader mt = session.MetaTrader;
+            Assert.True(mt.OrderSelect(second, SelectMode.BY_TICKET, PoolMode.HISTORY));
             Assert.Equal("EURUSD", row.Symbol);
             Assert.Equal(0.1, row.LotSize.Value, 5);
+            Assert.Equal(7, row.MagicNumber);
+            Assert.Equal(mt.OrderOpenPrice(), row.OpenPrice);
+            Assert.Equal(mt.OrderClosePrice(), row.ClosePrice);
+            Assert.Equal((decimal)mt.OrderProfit(), row.Profit);
             Assert.Equal((int)TradeDirection.Buy, row.Direction);
         }
 
