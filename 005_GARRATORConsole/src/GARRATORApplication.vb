@@ -1,10 +1,6 @@
 Imports GARRATOR.Base
 
 Partial Public Class GARRATORApplication
-    Public Sub New()
-        InitializeComponent()
-    End Sub
-
     ''' <summary>
     ''' Windows Forms requires a single-threaded apartment.
     ''' </summary>
@@ -19,9 +15,9 @@ Partial Public Class GARRATORApplication
                 Case args.Count() = 2
                     ' Text other than "True" or "False" makes CBool throw, which the catch below
                     ' logs.
+                    deviceNumber = args(0)
                     reloadSession = CBool(args(1))
             End Select
-            reloadSession = True
 
             GARRATORContext.InitializeInstance(deviceNumber, reloadSession)
             Application.Run(GARRATORContext.Instance)

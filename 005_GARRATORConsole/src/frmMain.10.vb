@@ -28,7 +28,7 @@ Partial Public Class frmMain
             If Not _selectedGateway Is DirectCast(sender, FrmSelectInstance).SelectedGateway Then
                 Try
                     _selectedGateway = DirectCast(sender, FrmSelectInstance).SelectedGateway
-                    InitNewSession()
+                    BindRootEvents()
                 Catch ex As Exception
 
                 End Try
@@ -39,12 +39,11 @@ Partial Public Class frmMain
 
     Private Sub BindRootEvents()
         Try
-            ' The previous DataManager is disposed before a new one is made for the selected
+            ' The previous DataManager is stopped before a new one is made for the selected
             ' gateway, so one session never keeps two managers.
             If RootManager.Instance.DataManager IsNot Nothing Then
-                RootManager.Instance.DataManager.Dispose()
+                RootManager.Instance.DataManager.IsRunning = False
             End If
-            RootManager.Instance.BindEvents()
 
             Dim dm = New DataManager(_selectedGateway)
             With dm
@@ -62,7 +61,7 @@ Partial Public Class frmMain
 
                 AddHandler .EquityChanged, AddressOf RootManager_EquityChanged
 
-                AddHandler .FloatingLossTriggerReched, AddressOf AccountFloatingLossTriggerReached
+                AddHandler .FloatingLossTriggerReached, AddressOf AccountFloatingLossTriggerReached
 
                 AddHandler .FloatingProfitTriggerReached, AddressOf AccountFloatingProfitTriggerReached
 
@@ -70,7 +69,7 @@ Partial Public Class frmMain
 
                 AddHandler .MT4ConnectionStatusChanged, AddressOf HistSymbol_connectionstatuschanged
 
-                AddHandler .OpenPositionsCount, AddressOf PositionsCount
+                AddHandler .OpenPositionsCountChanged, AddressOf PositionsCount
 
                 AddHandler .ProfitChanged, AddressOf Trades_Profit
 
@@ -92,18 +91,19 @@ Partial Public Class frmMain
 
                 AddHandler .PossibleOCO, AddressOf _ActiveTickets_PossibleOCO
 
-                ' SyncContext is assigned before Start, so it is already set when the manager
-                ' starts.
-                .SyncContext = SyncContext
-                .Start()
+                ' The REST login state carries over to the new manager.
+                .IsAuthenticated = IsLoggedON
 
-                ucOrders.gvOpenTrades.DataSource = .OpenTrades
-                ucOrders.gvClosedTrades.DataSource = .ClosedTrades
-                ucOrders.gvOCO.DataSource = .OCO
+                UC_AccountGrid1.bndngOpenPositions.DataSource = .OpenTrades
+                UC_AccountGrid1.bndgSymbolSummary.DataSource = .SymbolSummary
+                UC_AccountGrid1.bndgOCO.DataSource = .OCO
+                UC_ManualTrading1.MetaTrader = .MetaTrader
+                UC_ManualTrading1.Start()
             End With
             ' Updates start only after the new manager is stored in RootManager and its grids are
             ' bound.
-            RootManager.Instance.StartUpdates()
+            RootManager.Instance.Start()
+            ConnectToServer()
         Catch ex As Exception
 
         End Try
@@ -112,33 +112,26 @@ Partial Public Class frmMain
 
     Private Sub SaveUserSettingsClick(e As Object, p As EventArgs)
         Try
-            SaveSettings(Me)
-            gvMarketWatch.SaveSettings(UserSettings)
-            gvSymbols.SaveSettings(UserSettings)
-            gvHistory.SaveSettings(UserSettings)
-            gvAlerts.SaveSettings(UserSettings)
-            gvJournal.SaveSettings(UserSettings)
-            gvSignals.SaveSettings(UserSettings)
-            ucOrders.SaveSettings(UserSettings)
-            SaveDockingLayout()
+            Settings.Save()
+            UC_AccountGrid1.SaveLayout()
             ' With the mandate on, Yes keeps it and returns without saving application settings,
             ' while No turns it off and saves that choice.
-            If Settings.MandateEnabled Then
-                Dim result As MsgBoxResult = MsgBox(UIText.MessageCaptions.MandateKeepQuestion, MsgBoxStyle.YesNo, UIText.MessageCaptions.MandateCaption)
+            If Settings.Instance.MandateEnabled Then
+                Dim result As MsgBoxResult = MsgBox("Keep the mandate on?", MsgBoxStyle.YesNo, "Mandate")
                 If result = MsgBoxResult.Yes Then
-                    mnuMandateOn.ToggleState = ToggleState.On
+                    rdoMandateOn.ToggleState = ToggleState.On
                     Return
                 End If
-                Settings.MandateEnabled = False
-                mnuMandateOff.ToggleState = ToggleState.On
-                SaveApplicationSettings()
+                Settings.Instance.MandateEnabled = False
+                rdoMandateOff.ToggleState = ToggleState.On
+                Settings.Save()
                 Return
             End If
-            mnuMandateOff.ToggleState = ToggleState.On
+            rdoMandateOff.ToggleState = ToggleState.On
         Catch ex As MT4DisconnectedException
 
         Catch ex As Exception
-            UIErrorHandler.Instance.ShowErrorMessage(ex, UIText.ErrorMessages.LayoutSaveError, "")
+            Log.Instance.LogError(ex, "SaveUserSettingsClick", "")
         End Try
 
     End Sub
@@ -149,43 +142,34 @@ Partial Public Class frmMain
         Try
             ' Each call gets 5000 as its timeout, and the old connection is closed before a new
             ' one is opened.
-            _wbsClientChannel.CloseConnection(5000)
-            _wbsClientChannel.OpenConnection(5000)
-            SetMenuConnectionStatus(enConnectionStatus.Connected)
-            RefreshAccountData(False, False)
-            lblConnectionLost.Visibility = ElementVisibility.Hidden
-            mnuReconnect.Visibility = ElementVisibility.Hidden
-            lblReconnecting.Visibility = ElementVisibility.Hidden
-            Me.Text = String.Concat(ApplicationTitle, UIText.MainFormTitleSeparator, ServerDisplayName)
-            tmrPing.Enabled = True
+            MyClient.CloseConnection(5000)
+            MyClient.OpenConnection(5000)
+            reportConnectionStatus(enConnectionStatus.Connected)
             InitWorkspace()
-            SetMainFormTitle()
-            ShowPanel(enMainFormPanel.Trades)
-            ucQuotes.Reload()
+            SelectPanel(enMainFormPanel.ManualTrading)
+            UC_ManualTrading1.SetupViewMode()
             ' The layout is reset only on first install, and the flag is saved so later reconnects
             ' keep the user's layout.
-            If Settings.IsFirstInstall Then
-                ucOrders.ResetLayout()
-                Settings.IsFirstInstall = False
-                SaveApplicationSettings()
+            If Settings.Instance.IsFirstInstall Then
+                UC_AccountGrid1.ResetColumns()
+                Settings.Instance.IsFirstInstall = False
+                Settings.Save()
             End If
-            dckMain.ActiveWindow = dwQuotes
             ' This runs last, after the workspace is rebuilt, because it replaces the DataManager
             ' and rebinds the order grids to the new manager's collections.
             BindRootEvents()
-            btnReconnect.Visibility = ElementVisibility.Hidden
 
         Catch ex As Exception
-            UIErrorHandler.Instance.ShowErrorMessage(ex, UIText.ErrorMessages.WebServiceConnection, "")
+            Log.Instance.LogError(ex, "Reconnect", "")
         End Try
 
     End Sub
-    Private Sub CloseHistChart(e As Object, p As EventArgs)
+    Private Sub CloseHistChart(e As Object, p As EventArgs) Handles btnCloseAllTrades.Click
 
         Dim dr As DialogResult
 
-        If Settings.ConfirmCloseAllTrades Then
-            dr = MessageBox.Show(UIText.MessageCaptions.CloseChartWarning, UIText.MessageCaptions.CloseChartCaption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
+        If Settings.Instance.ConfirmCloseAllTrades Then
+            dr = MessageBox.Show("Close all open trades?", "Close all trades", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
             ' Only an explicit Yes goes on, so No, Cancel and closing the box all leave trades
             ' open, and the default button is No.
             If dr <> DialogResult.Yes Then
@@ -193,25 +177,24 @@ Partial Public Class frmMain
             End If
 
         End If
-        ucHistChart.Clear()
         Dim dm As DataManager = RootManager.Instance.DataManager
-        ' One action closes every trade in the manager's OpenTrades list for its account.
-        PublishAction(GetTradeActionId, New TradeActions.CloseAllTradeAction(dm.MT4Account, dm.OpenTrades))
+        ' One action closes every trade in the manager's OpenTrades list on its terminal.
+        TradeActionsManager.Instance.Enqueue(New TradeActions.CloseAllTradeAction(dm.MetaTrader, dm.OpenTrades))
         dm = Nothing
 
     End Sub
     Private Sub InitWorkspace()
 
         Try
-            ucStrategies.Dock = DockStyle.Fill
-            ucPositions.Dock = DockStyle.Fill
-            ucAccountInfo.Dock = DockStyle.Fill
-            ucMarketWatch.Dock = DockStyle.Fill
-            ucTrades.Dock = DockStyle.Fill
-            ucNews.Dock = DockStyle.Fill
-            ucSignals.Dock = DockStyle.Fill
+            UC_TradeManagers1.Dock = DockStyle.Fill
+            UC_AccountGrid1.Dock = DockStyle.Fill
+            UC_AccountSummary1.Dock = DockStyle.Fill
+            UC_ManualTrading1.Dock = DockStyle.Fill
+            UC_LogGrid1.Dock = DockStyle.Fill
+            UC_Websites1.Dock = DockStyle.Fill
+            treeP2P.Dock = DockStyle.Fill
         Catch ex As Exception
-            UIErrorHandler.Instance.ShowErrorMessage(ex, UIText.ErrorMessages.WorkspaceInitError, "")
+            Log.Instance.LogError(ex, "InitWorkspace", "")
         End Try
 
     End Sub

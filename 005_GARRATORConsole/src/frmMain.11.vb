@@ -26,10 +26,10 @@ Partial Public Class frmMain
     ''' d4 is a fraction shown as a percent, so 0.12 appears as 12 percent.
     ''' </summary>
     Private Sub reportBalance(ByVal d1 As Double, ByVal d2 As Double, ByVal d3 As Double, ByVal d4 As Double)
-        Me.ucLogViewer.AddLog(LogItemType.System, String.Format("P2P Balance Received: {0} {1} {2} {3}", _
-                                                             RootManager.Instance.Terminal.AccountInfo.Currency + FormatNumber(d1, 2), _
-                                                                 RootManager.Instance.Terminal.AccountInfo.Currency + FormatNumber(d2, 2), _
-                                                                                  RootManager.Instance.Terminal.AccountInfo.Currency + FormatNumber(d3, 2), _
+        Me.UC_LogGrid1.AddAlert(LogItemType.Info, String.Format("P2P Balance Received: {0} {1} {2} {3}", _
+                                                             RootManager.Instance.DataManager.Account.AccountCurrency + FormatNumber(d1, 2), _
+                                                                 RootManager.Instance.DataManager.Account.AccountCurrency + FormatNumber(d2, 2), _
+                                                                                  RootManager.Instance.DataManager.Account.AccountCurrency + FormatNumber(d3, 2), _
                                                                                                     FormatPercent(d4)))
     End Sub
     ''' <summary>
@@ -37,18 +37,18 @@ Partial Public Class frmMain
     ''' and are printed unrounded.
     ''' </summary>
     Private Sub reportPositions(ByVal d1 As Double, ByVal d2 As Double, ByVal d3 As Double, ByVal d4 As Double)
-        Me.ucLogViewer.AddLog(LogItemType.System, String.Format("P2P Position Balance Received: {0} {1} {2} {3}", _
+        Me.UC_LogGrid1.AddAlert(LogItemType.Info, String.Format("P2P Position Balance Received: {0} {1} {2} {3}", _
                                                              FormatCurrency(d1), _
-                                                                 RootManager.Instance.Terminal.AccountInfo.Currency & d2, _
+                                                                 RootManager.Instance.DataManager.Account.AccountCurrency & d2, _
                                                                         FormatCurrency(d3), _
-                                                                                RootManager.Instance.Terminal.AccountInfo.Currency & d4))
+                                                                                RootManager.Instance.DataManager.Account.AccountCurrency & d4))
     End Sub
     Private Sub setBalance(ByVal balance As Double)
-        Me.lblBalance.Text = "" + RootManager.Instance.Terminal.AccountInfo.Currency + FormatNumber(balance, 2)
-        Me.ucAccountOverview.SetBalance(balance)
+        Me.lblBalance.Text = "" + RootManager.Instance.DataManager.Account.AccountCurrency + FormatNumber(balance, 2)
+        Me.UC_AccountSummary1.SetBalance(balance)
     End Sub
     Private Sub LogMessage(ByVal type As LogItemType, ByVal message As String)
-        Me.ucLogViewer.AddLog(type, message)
+        Me.UC_LogGrid1.AddAlert(type, message)
     End Sub
 
     Private Sub reportConnectionStatus(ByVal status As enConnectionStatus)
@@ -64,50 +64,47 @@ Partial Public Class frmMain
                 ' myDelegate1 runs on the UI thread and finishes before the indicators below
                 ' change.
                 Me.Invoke(myDelegate1)
-                Me.ucConnectionIndicator.SetOnline()
-                Me.grdTrades.SetBroker(RootManager.Instance.Terminal.Broker)
-                Me.grdTrades.StartTimers()
-                Me.picConnectionStatus.BackColor = Color.LimeGreen
+                Me.UC_AccountGrid1.Enable()
+                Me.lblConnectionStatus.ForeColor = Color.LimeGreen
                 Me.lblConnectionStatus.Text = ""
-                Me.ucLogViewer.AddLog(LogItemType.Connect, "System: Connected resume connection processes.")
-                Me.grdTrades.RefreshTrades()
-                If Settings.SendMailOnConnectedEvent Then
-                    If Not Settings.ConnectionEventEmailAddress = String.Empty Then
+                Me.UC_LogGrid1.AddAlert(LogItemType.Connected, "System: Connected resume connection processes.")
+                Me.UC_AccountGrid1.Refresh()
+                If Settings.Instance.SendMailOnConnectedEvent Then
+                    If Not Settings.Instance.ConnectionEventEmailAddress = String.Empty Then
                         connectedSubject = "Connection with your MetaTrader account restored"
-                        connectedBody = "Dear GARRATOR User, we have just successfully reconnected to your account " & RootManager.Instance.Terminal.Account.Name & " #" & RootManager.Instance.Terminal.Account.Number
-                        sendMail(connectedSubject, connectedBody)
-                        Me.ucLogViewer.AddLog(LogItemType.Email, "Send connection mail to " + Settings.ConnectionEventEmailAddress)
+                        connectedBody = "Dear GARRATOR User, we have just successfully reconnected to your account " & RootManager.Instance.DataManager.Account.AccountName & " #" & RootManager.Instance.DataManager.Account.AccountNumber
+                        SendEmailNotification(connectedSubject, connectedBody)
+                        Me.UC_LogGrid1.AddAlert(LogItemType.Info, "Send connection mail to " + Settings.Instance.ConnectionEventEmailAddress)
                     End If
                 End If
 
-            Case enConnectionStatus.Disconnected
-                Me.ucConnectionIndicator.SetOffline()
-                Me.picConnectionStatus.BackColor = Color.OrangeRed
+            Case enConnectionStatus.NotConnected
+                Me.lblConnectionStatus.ForeColor = Color.OrangeRed
                 Me.lblConnectionStatus.Text = ""
-                Me.ucLogViewer.AddLog(LogItemType.Disconnect, "System: Disconnected reset connection processes.")
-                Me.grdTrades.StopTimers()
-                If Settings.SendMailOnConnectedEvent Then
-                    If Not Settings.ConnectionEventEmailAddress = String.Empty Then
+                Me.UC_LogGrid1.AddAlert(LogItemType.Disconnected, "System: Disconnected reset connection processes.")
+                Me.UC_AccountGrid1.Disable()
+                If Settings.Instance.SendMailOnConnectedEvent Then
+                    If Not Settings.Instance.ConnectionEventEmailAddress = String.Empty Then
                         disconnectedSubject = "You will be missing trades from your MetaTrader account"
                         brokerName = String.Empty
 
                         ' If reading the broker throws, the exception is dropped and the mail
                         ' still goes out with an empty name and id 0.
                         Try
-                            If RootManager.Instance.Terminal Is Nothing Then
+                            If RootManager.Instance.DataManager Is Nothing Then
                                 brokerName = ""
                             Else
-                                brokerName = RootManager.Instance.Terminal.Broker.Name
-                                brokerId = RootManager.Instance.Terminal.Broker.ID
+                                brokerName = RootManager.Instance.DataManager.Account.BrokerName
+                                brokerId = RootManager.Instance.DataManager.Account.AccountNumber
                             End If
                         Catch ex As Exception
                         End Try
 
-                        ' brokerId stays 0 when Terminal is Nothing or the lookup failed, so the
+                        ' brokerId stays 0 when there is no DataManager or the lookup failed, so the
                         ' body then ends in " #0".
                         disconnectedBody = "Dear GARRATOR User, we have lost the connection to your account. We will retry to reconnect for you every 15 minutes. As soon as the connection is restored or the problem is solved then you will receive immediately another mail to inform you. " & brokerName & " #" & brokerId
-                        sendMail(disconnectedSubject, disconnectedBody)
-                        Me.ucLogViewer.AddLog(LogItemType.Email, "Send disconnection mail to " + Settings.ConnectionEventEmailAddress)
+                        SendEmailNotification(disconnectedSubject, disconnectedBody)
+                        Me.UC_LogGrid1.AddAlert(LogItemType.Info, "Send disconnection mail to " + Settings.Instance.ConnectionEventEmailAddress)
                     End If
                 End If
         End Select
@@ -115,7 +112,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub setTradeCount(ByVal count As Integer)
-        Me.lblTradeCount.Text = String.Format("{0}", count)
+        Me.lblOpenPositionsCount.Text = String.Format("{0}", count)
     End Sub
 
     Private Sub setProfit(ByVal profit As Double, ByVal info As String)
@@ -123,11 +120,11 @@ Partial Public Class frmMain
         If profit <> 0 Then
             ' For example, currency "$" and profit 12.5 show "$12.50" followed by info, with
             ' grouping and decimal marks from the current culture.
-            Me.lblProfit.Text = "" & RootManager.Instance.Terminal.AccountInfo.Currency & FormatNumber(profit, 2) & "" & info & ""
-            Me.ucAccountOverview.SetProfitInfo(info)
+            Me.lblProfit.Text = "" & RootManager.Instance.DataManager.Account.AccountCurrency & FormatNumber(profit, 2) & "" & info & ""
+            Me.UC_AccountSummary1.SetProfitInfo(info)
         Else
-            Me.lblProfit.Text = "" & RootManager.Instance.Terminal.AccountInfo.Currency & ""
-            Me.ucAccountOverview.SetProfitInfo("")
+            Me.lblProfit.Text = "" & RootManager.Instance.DataManager.Account.AccountCurrency & ""
+            Me.UC_AccountSummary1.SetProfitInfo("")
         End If
 
         ' A NaN profit matches none of these branches and keeps the previous colour.
@@ -139,7 +136,7 @@ Partial Public Class frmMain
             Me.lblProfit.ForeColor = Color.Black
         End If
 
-        Me.ucAccountOverview.SetProfit(profit)
+        Me.UC_AccountSummary1.SetProfit(profit)
     End Sub
 #End Region
 
@@ -154,17 +151,17 @@ Partial Public Class frmMain
 
     Private Sub setDrawdown(ByVal percent As Double)
         ' percent is a fraction, so 0.055 shows as "5.50%".
-        Me.lblDrawdown.Text = "" & FormatPercent(percent, 2)
-        Me.ucAccountOverview.SetDrawdown(percent)
+        Me.lblTotalRisk.Text = "" & FormatPercent(percent, 2)
+        Me.UC_AccountSummary1.SetDrawdown(percent)
 
         ' Colours run opposite to profit, so a positive drawdown is red. A NaN drawdown keeps the
         ' previous colour.
         If percent > 0 Then
-            Me.lblDrawdown.ForeColor = Color.Red
+            Me.lblTotalRisk.ForeColor = Color.Red
         ElseIf percent < 0 Then
-            Me.lblDrawdown.ForeColor = Color.Green
+            Me.lblTotalRisk.ForeColor = Color.Green
         ElseIf percent = 0 Then
-            Me.lblDrawdown.ForeColor = Color.Black
+            Me.lblTotalRisk.ForeColor = Color.Black
         End If
     End Sub
 
@@ -173,8 +170,8 @@ Partial Public Class frmMain
         Dim senderThread As Thread
 
         ' With auto trading off, the close is not sent and nothing is logged.
-        If Settings.AutoTradingEnabled Then
-            closeSender = New clsCloseSignalSender(_garraTorServer, RootManager.Instance.Terminal.Account.Number, signalTrade.Ticket, 0, "")
+        If Settings.Instance.AutoTradingEnabled Then
+            closeSender = New clsCloseSignalSender(MyRemoteSender, RootManager.Instance.DataManager.Account.AccountNumber, signalTrade.Ticket, 0, "")
             ' Each signal gets its own thread, so signals sent close together may reach the server
             ' in any order.
             senderThread = New Thread(AddressOf closeSender.CloseSignal)
@@ -190,9 +187,9 @@ Partial Public Class frmMain
         Dim signalSender As clsSignalSender
         Dim senderThread As Thread
 
-        Me.ucLogViewer.AddLog(LogItemType.Signal, "")
+        Me.UC_LogGrid1.AddAlert(LogItemType.P2P, "")
         ' Unlike close and modify, the open signal is sent whether or not auto trading is enabled.
-        signalSender = New clsSignalSender(signalTrade, _garraTorServer)
+        signalSender = New clsSignalSender(signalTrade, MyRemoteSender)
         senderThread = New Thread(AddressOf signalSender.SendSignal)
         senderThread.IsBackground = True
         senderThread.Name = ""
@@ -203,9 +200,9 @@ Partial Public Class frmMain
         Dim modifySender As clsTradeModifySender
         Dim senderThread As Thread
 
-        If Settings.AutoTradingEnabled Then
-            Me.ucLogViewer.AddLog(LogItemType.Signal, "")
-            modifySender = New clsTradeModifySender(_garraTorServer, RootManager.Instance.Terminal.Account.Number, signalTrade.Ticket, value, signalTrade.Symbol)
+        If Settings.Instance.AutoTradingEnabled Then
+            Me.UC_LogGrid1.AddAlert(LogItemType.P2P, "")
+            modifySender = New clsTradeModifySender(MyRemoteSender, RootManager.Instance.DataManager.Account.AccountNumber, signalTrade.Ticket, value, signalTrade.Symbol)
             senderThread = New Thread(AddressOf modifySender.ModifySignal)
             senderThread.IsBackground = True
             senderThread.Name = ""
@@ -221,7 +218,7 @@ Partial Public Class frmMain
 
     Private Sub setCurrentTime(ByVal t As Date)
         ' The time format follows the current culture.
-        Me.lblCurrentTime.Text = "Current Time: " + t.ToShortTimeString
+        Me.lblServerTime.Text = "Current Time: " + t.ToShortTimeString
 
     End Sub
 

@@ -1,4 +1,5 @@
 Imports GARRATOR.Base
+Imports GARRATOR.Base.TradeActions
 Imports lg = GARRATOR.Console.My.Resources
 
 
@@ -10,13 +11,12 @@ Partial Public Class frmMain
 
     Public Sub BuddyStatusChanged(Username As String, Status As Integer) Implements GARRATOR.P2P.Server.IServerEvents.BuddyStatusChanged
         Try
-            UpdateBuddyStatus(Username, Status)
+            UpdateTreeUserStatus(Username, Status)
         Catch ex As Exception
             ExceptionManager.Instance.Notify(ex, "", "Buddy status changed: " & Username)
         End Try
     End Sub
 
-    Private Delegate Sub NewTradeSignal_Delegate(ByVal P2PSignalID As Integer, Order As GARRATOR.P2P.Server.Ticket, Manager As GARRATOR.P2P.Server.TradeManager, SignalMode As Integer, AccountRisk As Decimal, ReceiveTradeMode As Integer)
     Public Sub NewTradeSignal(P2PSignalID As Integer, Order As GARRATOR.P2P.Server.Ticket, Manager As GARRATOR.P2P.Server.TradeManager, SignalMode As Integer, AccountRisk As Decimal, ReceiveTradeMode As Integer) Implements GARRATOR.P2P.Server.IServerEvents.NewTradeSignal
         Dim LogMessage As String = String.Empty
         Dim LogText As String
@@ -31,15 +31,15 @@ Partial Public Class frmMain
                 Me.Invoke(d, (New Object() {P2PSignalID, Order, Manager, SignalMode, AccountRisk, ReceiveTradeMode}))
             Else
 
-                If SettingsManager.Instance.Settings.AutoTradingEnabled = True Then
+                If Settings.Instance.AutoTradingEnabled = True Then
 
                     If SignalMode = 1 Then
 
-                        NotifyIcon1.ShowBalloonTip(5000, "P2P Trade Signal", Order.Comment & " Type: " & Order.TradeType.ToString & " Symbol: " & Order.Symbol & " TP: " & CStr(Order.TP), ToolTipIcon.Info)
+                        nfiGARRATOR.ShowBalloonTip(5000, "P2P Trade Signal", Order.Comment & " Type: " & Order.OrderType.ToString & " Symbol: " & Order.Symbol & " TP: " & CStr(Order.TPPips), ToolTipIcon.Info)
 
-                        LogMessage = String.Format(DateTime.Now.ToShortTimeString & " " & Order.TradeType.ToString & " " & Order.Symbol & " " & Order.Comment & " " & CStr(Order.TP))
-                        Logger.Notify(LogItemType.Message, LogMessage)
-                        RadNewsTicker.Items.Insert(0, LogMessage)
+                        LogMessage = String.Format(DateTime.Now.ToShortTimeString & " " & Order.OrderType.ToString & " " & Order.Symbol & " " & Order.Comment & " " & CStr(Order.TPPips))
+                        Log.Instance.LogMessage(LogItemType.P2P, LogMessage)
+                        lstBroadcastMessages.Items.Insert(0, LogMessage)
 
                     ElseIf SignalMode = 2 Then
 
@@ -50,59 +50,59 @@ Partial Public Class frmMain
                                 With NewOrder
                                     .P2PSignalID = P2PSignalID
 
-                                    Select Case Order.TradeType
+                                    Select Case Order.OrderType
                                         Case GARRATOR.P2P.Server.enTradeType.Buy
-                                            .TradeType = MetaTraderApi.Op.OP_BUY
+                                            .TradeType = MetaTraderApi.Op.BUY
                                         Case GARRATOR.P2P.Server.enTradeType.Sell
-                                            .TradeType = MetaTraderApi.Op.OP_SELL
+                                            .TradeType = MetaTraderApi.Op.SELL
                                         Case GARRATOR.P2P.Server.enTradeType.BuyLimit
-                                            .TradeType = MetaTraderApi.Op.OP_BUYLIMIT
+                                            .TradeType = MetaTraderApi.Op.BUYLIMIT
                                         Case GARRATOR.P2P.Server.enTradeType.SellLimit
-                                            .TradeType = MetaTraderApi.Op.OP_SELLLIMIT
+                                            .TradeType = MetaTraderApi.Op.SELLLIMIT
                                         Case GARRATOR.P2P.Server.enTradeType.BuyStop
-                                            .TradeType = MetaTraderApi.Op.OP_BUYSTOP
+                                            .TradeType = MetaTraderApi.Op.BUYSTOP
                                         Case GARRATOR.P2P.Server.enTradeType.SellStop
-                                            .TradeType = MetaTraderApi.Op.OP_SELLSTOP
+                                            .TradeType = MetaTraderApi.Op.SELLSTOP
                                     End Select
 
                                     .Symbol = Order.Symbol
-                                    .Lots = CalculatePositionSize(Order.Symbol, AccountRisk / 100, CInt(Order.SL))
+                                    .Lots = CalculatePositionSize(Order.Symbol, AccountRisk / 100, CInt(Order.SLPips))
                                     .OrderComment = Order.Comment
-                                    .MagicNumber = CInt(Order.MagicNumber)
+                                    .MagicNumber = CInt(Order.Magic)
                                     .SLPrice = Order.SLPrice
                                     .TPPrice = Order.TPPrice
                                 End With
 
-                                MarketOrders.Instance.Execute(New GARRATOR.Base.TradeActions.OpenTradeAction(RootManager.Instance.DataManager.MT4, NewOrder))
+                                TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.OpenTradeAction(RootManager.Instance.DataManager.MetaTrader, NewOrder))
 
                             Case 2
                                 frmP2PNewTrade = New frmP2PNewTrade
-                                AddHandler frmP2PNewTrade.FormClosing, AddressOf frmP2PNewTrade_FormClosing
+                                AddHandler frmP2PNewTrade.FormClosing, AddressOf frmP2PNewTrade_Closing
 
                                 With frmP2PNewTrade
                                     .P2PSignalID = P2PSignalID
                                     .Symbol = Order.Symbol
-                                    .Ticket = CInt(Order.Ticket)
-                                    .SL = CInt(Order.SL)
+                                    .Ticket = CInt(Order.TicketNumber)
+                                    .SL = CInt(Order.SLPips)
                                     .TPPrice = Order.TPPrice
                                     .SLPrice = Order.SLPrice
-                                    .TP = CInt(Order.TP)
+                                    .TP = CInt(Order.TPPips)
                                     .AccountRisk = AccountRisk
-                                    .Lots = CalculatePositionSize(Order.Symbol, AccountRisk / 100, CInt(Order.SL))
-                                    .TradeType = Order.TradeType.ToString
+                                    .Lots = CalculatePositionSize(Order.Symbol, AccountRisk / 100, CInt(Order.SLPips))
+                                    .TradeType = Order.OrderType.ToString
                                     .Comment = Order.Comment
                                     .Show()
                                 End With
 
                                 LogText = String.Format("P2P trade window opened for {0} ({1} lots)", Order.Symbol, frmP2PNewTrade.Lots)
-                                Logger.Notify(LogItemType.UserAction, LogText)
+                                Log.Instance.LogMessage(LogItemType.Info, LogText)
 
                             Case 1
-                                NotifyIcon1.ShowBalloonTip(60000, "P2P Trade Signal", Order.Comment & " Type: " & Order.TradeType.ToString & " Symbol: " & Order.Symbol & " TP: " & CStr(Order.TP), ToolTipIcon.Info)
+                                nfiGARRATOR.ShowBalloonTip(60000, "P2P Trade Signal", Order.Comment & " Type: " & Order.OrderType.ToString & " Symbol: " & Order.Symbol & " TP: " & CStr(Order.TPPips), ToolTipIcon.Info)
 
-                                LogMessage = String.Format(DateTime.Now.ToShortTimeString & " " & Order.TradeType.ToString & " " & Order.Symbol & " " & Order.Comment & " " & CStr(Order.TP))
-                                Logger.Notify(LogItemType.Message, LogMessage)
-                                RadNewsTicker.Items.Insert(0, LogMessage)
+                                LogMessage = String.Format(DateTime.Now.ToShortTimeString & " " & Order.OrderType.ToString & " " & Order.Symbol & " " & Order.Comment & " " & CStr(Order.TPPips))
+                                Log.Instance.LogMessage(LogItemType.P2P, LogMessage)
+                                lstBroadcastMessages.Items.Insert(0, LogMessage)
                         End Select
                     End If
                 End If
@@ -121,11 +121,11 @@ Partial Public Class frmMain
     Private Function CalculatePositionSize(ByVal Symbol As String, ByVal riskPercent As Double, ByVal stopInPips As Double) As Double
         Try
 
-            Dim acc As Double = RootManager.Instance.DataManager.MT4.AccountBalance
-            Dim margin As Double = RootManager.Instance.DataManager.MT4.MarketInfo(Symbol, MetaTraderApi.InfoMode.MODE_TICKVALUE)
+            Dim acc As Double = RootManager.Instance.DataManager.MetaTrader.AccountBalance()
+            Dim margin As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, MetaTraderApi.InfoMode.TICKVALUE)
             Dim psize As Double = (acc * riskPercent) / stopInPips * 0.1 / margin
 
-            Dim point As Double = RootManager.Instance.DataManager.MT4.MarketInfo(Symbol, MetaTraderApi.InfoMode.MODE_LOTSTEP)
+            Dim point As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, MetaTraderApi.InfoMode.LOTSTEP)
             If point = 0.1 Then
                 psize = Math.Round(psize, 1)
             ElseIf point = 0.01 Then
@@ -135,7 +135,7 @@ Partial Public Class frmMain
             Return psize
 
         Catch ex As GARRATOR.Base.MT4DisconnectedException
-            Logger.Notify(LogItemType.Error, "Cannot calculate position size for P2P order as MT4 is disconnected. A SYSTEM LOGOUT should be in the event log")
+            Log.Instance.LogMessage(LogItemType.Error, "Cannot calculate position size for P2P order as MT4 is disconnected. A SYSTEM LOGOUT should be in the event log")
         Catch ex As Exception
             ExceptionManager.Instance.Notify(ex)
         End Try
@@ -143,7 +143,11 @@ Partial Public Class frmMain
 
     Public Sub CloseAllTickets(AccountNumber As Long) Implements GARRATOR.P2P.Server.IServerEvents.CloseAllTickets
         Try
-
+            ' Like CloseTicket: only with auto trading on and for the connected account.
+            If Settings.Instance.AutoTradingEnabled AndAlso AccountNumber = CurrentAccountNumber Then
+                Dim dm As DataManager = RootManager.Instance.DataManager
+                TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.CloseAllTradeAction(dm.MetaTrader, dm.OpenTrades))
+            End If
 
         Catch ex As Exception
             ExceptionManager.Instance.Notify(ex)
@@ -154,9 +158,9 @@ Partial Public Class frmMain
         Dim p2pTrade As Trade = Nothing
         Dim Den As GARRATOR.Base.DataManager
 
-        If SettingsManager.Instance.Settings.AutoTradingEnabled Then
+        If Settings.Instance.AutoTradingEnabled Then
 
-            If AccountNumber = CurrentAccount.AccountNumber Then
+            If AccountNumber = CurrentAccountNumber Then
 
                 Den = RootManager.Instance.DataManager
 
@@ -171,7 +175,7 @@ Partial Public Class frmMain
                 Next
 
                 If Not p2pTrade Is Nothing Then
-                    MarketOrders.Instance.Execute(New GARRATOR.Base.TradeActions.CloseTradeAction(Den.MT4, p2pTrade))
+                    TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.CloseTradeAction(Den.MetaTrader, p2pTrade))
                 End If
 
                 Den = Nothing
@@ -189,9 +193,9 @@ Partial Public Class frmMain
                 Dim d As New NewMessage_Delegate(AddressOf NewMessage)
                 Me.Invoke(d, (New Object() {MessageTypeID, Title, Message}))
             Else
-                NotifyIcon1.ShowBalloonTip(5000, Title, Message, ToolTipIcon.Info)
-                Logger.Notify(LogItemType.Message, Message & " - " & Title & ".")
-                RadNewsTicker.Items.Add(Message & " - " & Title & ".")
+                nfiGARRATOR.ShowBalloonTip(5000, Title, Message, ToolTipIcon.Info)
+                Log.Instance.LogMessage(LogItemType.P2P, Message & " - " & Title & ".")
+                lstBroadcastMessages.Items.Add(Message & " - " & Title & ".")
             End If
         Catch ex As Exception
             ExceptionManager.Instance.Notify(ex)

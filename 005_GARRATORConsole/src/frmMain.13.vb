@@ -2,6 +2,7 @@ Imports Telerik.WinControls
 Imports Telerik.WinControls.UI
 
 Imports GARRATOR.Base
+Imports GARRATOR.Base.TradeActions
 Imports GARRATOR.P2P
 Imports GARRATOR.P2P.Server
 Imports GARRATOR.LanguageFile
@@ -22,7 +23,7 @@ Partial Public Class frmMain
 #Region " Online Book - Receipt Trade Signal "
     Private Sub frmP2PNewTrade_Closing(ByVal e As Object, ByVal p As System.Windows.Forms.FormClosingEventArgs)
 
-        If GARRATOR.Web.WebConfig.Debugging.DisableP2PClient Then
+        If Not Settings.Instance.GARRATORFriendsEnabled Then
             Return
         End If
 
@@ -46,28 +47,28 @@ Partial Public Class frmMain
 
                     ' This matches the displayed localized text. If the text matches none of the
                     ' cases, TradeType is not set here.
-                    Select Case CType(e, frmP2PNewTrade).cmbTradeType.SelectedText
+                    Select Case CType(e, frmP2PNewTrade).cmbTradeType.Text
                         Case GARRATOR.LanguageFile.Messages.[Long]
-                            .TradeType = MetaTraderApi.Op.OP_BUY
+                            .TradeType = MetaTraderApi.Op.BUY
                         Case GARRATOR.LanguageFile.Messages.[Short]
-                            .TradeType = MetaTraderApi.Op.OP_SELL
+                            .TradeType = MetaTraderApi.Op.SELL
                         Case GARRATOR.LanguageFile.Messages.PENDING_BUYLIMIT
-                            .TradeType = MetaTraderApi.Op.OP_BUYLIMIT
+                            .TradeType = MetaTraderApi.Op.BUYLIMIT
                         Case GARRATOR.LanguageFile.Messages.PENDING_SELLLIMIT
-                            .TradeType = MetaTraderApi.Op.OP_SELLLIMIT
+                            .TradeType = MetaTraderApi.Op.SELLLIMIT
                         Case GARRATOR.LanguageFile.Messages.PENDING_BUYSTOP
-                            .TradeType = MetaTraderApi.Op.OP_BUYSTOP
+                            .TradeType = MetaTraderApi.Op.BUYSTOP
                         Case GARRATOR.LanguageFile.Messages.PENDING_SELLSTOP
-                            .TradeType = MetaTraderApi.Op.OP_SELLSTOP
+                            .TradeType = MetaTraderApi.Op.SELLSTOP
                     End Select
                 End With
 
-                ' The order is added only after every field is set, so any exception above leaves
-                ' Orders unchanged.
-                RootManager.Instance.Orders.Add(_order)
+                ' The order is queued only after every field is set, so any exception above queues
+                ' nothing.
+                TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.OpenTradeAction(RootManager.Instance.DataManager.MetaTrader, _order))
             End If
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 #End Region
@@ -78,7 +79,7 @@ Partial Public Class frmMain
         Try
 
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
 
     End Sub
@@ -90,7 +91,7 @@ Partial Public Class frmMain
 
         Dim _friendRequest As frmP2PFriendRequest
 
-        If GARRATOR.Web.WebConfig.Debugging.DisableP2PClient Then
+        If Not Settings.Instance.GARRATORFriendsEnabled Then
             Return
         End If
 
@@ -117,7 +118,7 @@ Partial Public Class frmMain
 
             _friendRequest.Show()
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
@@ -137,6 +138,12 @@ Partial Public Class frmMain
                         uStatus = 2
                 End Select
 
+                ' The answer goes back to the server (AcceptFriend); a form closed without one
+                ' sends nothing.
+                If uStatus <> 0 Then
+                    MyRemoteSender.BeginAcceptFriend(_friendRequest.UserPeerID, Settings.Instance.Username, uStatus, Nothing, Nothing)
+                End If
+
                 ' The handler is detached once the form is handled, so each form instance drives
                 ' it only once.
                 RemoveHandler CType(e, frmP2PFriendRequest).FormClosing, AddressOf ConfirmFriendRequest_Closing
@@ -149,7 +156,7 @@ Partial Public Class frmMain
         Dim trnFriends As RadTreeNode
         Dim isFound = False
 
-        If GARRATOR.Web.WebConfig.Debugging.DisableP2PClient Then
+        If Not Settings.Instance.GARRATORFriendsEnabled Then
             Return
         End If
 
@@ -163,16 +170,16 @@ Partial Public Class frmMain
 
             ' Only the direct children of the first root node are searched. An empty tree makes
             ' Nodes(0) throw, which the catch reports.
-            For Each trnFriends In radTreeViewFriends.Nodes(0).Nodes
+            For Each trnFriends In treeP2P.Nodes(0).Nodes
                 If trnFriends.Name = key Then
                     isFound = True
                     ' 0 means offline and 1 means online. Any other value still ends the search
                     ' but changes nothing.
                     If userState = 0 Then
                         ChangeTreeUserStatus(trnFriends, 0)
-                        notifyMain.ShowBalloonTip(10000, SRs.Friends, key & SRs.UserOffline, ToolTipIcon.Info)
+                        nfiGARRATOR.ShowBalloonTip(10000, "Friends", key & " is offline", ToolTipIcon.Info)
                     ElseIf userState = 1 Then
-                        notifyMain.ShowBalloonTip(10000, SRs.Friends, key & SRs.UserOnline, ToolTipIcon.Info)
+                        nfiGARRATOR.ShowBalloonTip(10000, "Friends", key & " is online", ToolTipIcon.Info)
                         ChangeTreeUserStatus(trnFriends, 1)
                     End If
 
@@ -186,14 +193,14 @@ Partial Public Class frmMain
             End If
 
             ' This is reapplied after every update, whether or not the user was found.
-            ApplyRadTreeViewFriendsList(radTreeViewFriends)
+            ApplyRadTreeViewFriendsList(treeP2P)
         Catch ex As Exception
             ' The key and state are added to the alert to identify the failing update.
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert, String.Format("{0} {1}", key, userState))
+            Log.Instance.LogError(ex, "UpdateTreeUserStatus", String.Format("{0} {1}", key, userState))
         End Try
     End Sub
 
-    Private Sub radTreeViewFriends_MouseDown(ByVal e As Object, p As Telerik.WinControls.UI.RadTreeViewMouseEventArgs)
+    Private Sub radTreeViewFriends_MouseDown(ByVal e As Object, p As Telerik.WinControls.UI.RadTreeViewMouseEventArgs) Handles treeP2P.MouseDown
         ' Only a right click updates the peer used by the context menu. TryCast yields Nothing
         ' when the Tag is not a PeerUser.
         If MouseButtons = MouseButtons.Right Then
@@ -201,11 +208,11 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub RemoveFromBuddyListToolStripMenuItem_Click(ByVal e As Object, ByVal p As System.EventArgs)
+    Private Sub RemoveFromBuddyListToolStripMenuItem_Click(ByVal e As Object, ByVal p As System.EventArgs) Handles mnuP2PRemoveBuddy.Click
         Try
             ' This uses the peer from the last right click. Any exception, including one from no
             ' selection, is swallowed without an alert.
-            _client.RemoveBuddy(Settings.Default.Username, _treeSelectedUserPeer.PeerID, Nothing, Nothing)
+            MyRemoteSender.BeginRemoveFriend(Settings.Instance.Username, _treeSelectedUserPeer.PeerID, Nothing, Nothing)
         Catch ex As Exception
         End Try
     End Sub
@@ -222,7 +229,7 @@ Partial Public Class frmMain
                 Return
             End If
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 #End Region
@@ -231,7 +238,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Show frmAddBuddy allowing to fill information
     ''' </summary>
-    Private Sub AddNewBuddy(ByVal e As Object, ByVal p As System.EventArgs)
+    Private Sub AddNewBuddy(ByVal e As Object, ByVal p As System.EventArgs) Handles btnAddBuddy.Click
         Dim AddBuddy As frmAddBuddy
 
         Try
@@ -243,7 +250,7 @@ Partial Public Class frmMain
             AddBuddy.Show(Me)
         Catch ex As Exception
 
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
@@ -258,10 +265,10 @@ Partial Public Class frmMain
                     Try
                         ' The Tag must hold a BuddyEmail, otherwise DirectCast throws. The inner
                         ' catch reports it, and the handler is still detached.
-                        _client.AddBuddy(Settings.Default.Username, DirectCast(CType(sender, frmAddBuddy).Tag, GARRATOR.P2P.BuddyEmail).FriendUser, Nothing, Nothing)
+                        MyRemoteSender.BeginRequestPeer(Settings.Instance.Username, DirectCast(CType(sender, frmAddBuddy).Tag, GARRATOR.P2P.BuddyEmail).FriendUser, Nothing, Nothing)
 
                     Catch ex As Exception
-                        OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                        Log.Instance.LogError(ex, "", "")
                     End Try
                 End If
                 ' This runs for every dialog result, so a cancelled form is also detached.
@@ -279,14 +286,14 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
 #Region " P2P Services "
     Private Sub StartP2PServices()
 
-        If GARRATOR.Web.WebConfig.Debugging.DisableP2PClient Then
+        If Not Settings.Instance.GARRATORFriendsEnabled Then
             Return
         End If
 
@@ -304,7 +311,7 @@ Partial Public Class frmMain
                 Catch ex As SocketException
                 Catch ex As RemObjects.SDK.SuperChannelException
                 Catch ex As Exception
-                    OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                    Log.Instance.LogError(ex, "", "")
                 End Try
 
                 Try
@@ -312,7 +319,7 @@ Partial Public Class frmMain
                 Catch ex As SocketException
                 Catch ex As RemObjects.SDK.SuperChannelException
                 Catch ex As Exception
-                    OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                    Log.Instance.LogError(ex, "", "")
                 End Try
 
                 Try
@@ -320,20 +327,20 @@ Partial Public Class frmMain
                 Catch ex As SocketException
                 Catch ex As RemObjects.SDK.SuperChannelException
                 Catch ex As Exception
-                    OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                    Log.Instance.LogError(ex, "", "")
                 End Try
 
                 ' The menus are refreshed after all steps, whatever their outcome.
                 UpdateP2PMenus()
             End If
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
     Private Sub StopP2PServices()
 
-        If GARRATOR.Web.WebConfig.Debugging.DisableP2PClient Then
+        If Not Settings.Instance.GARRATORFriendsEnabled Then
             Return
         End If
 
@@ -343,7 +350,7 @@ Partial Public Class frmMain
             Catch ex As SocketException
             Catch ex As RemObjects.SDK.SuperChannelException
             Catch ex As Exception
-                OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                Log.Instance.LogError(ex, "", "")
             End Try
 
             Try
@@ -351,7 +358,7 @@ Partial Public Class frmMain
             Catch ex As SocketException
             Catch ex As RemObjects.SDK.SuperChannelException
             Catch ex As Exception
-                OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                Log.Instance.LogError(ex, "", "")
             End Try
 
             Try
@@ -359,12 +366,12 @@ Partial Public Class frmMain
             Catch ex As SocketException
             Catch ex As RemObjects.SDK.SuperChannelException
             Catch ex As Exception
-                OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+                Log.Instance.LogError(ex, "", "")
             End Try
 
             UpdateP2PMenus()
         Catch ex As Exception
-            OnlineBookAlert(SRs.Alert, ex, SRs.CloseAlert)
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 #End Region

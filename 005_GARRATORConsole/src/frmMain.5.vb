@@ -58,12 +58,12 @@ Partial Public Class frmMain
 		Set(value As Boolean)
 			' Servers can be Nothing before the root manager is populated. In that case only the
 			' form state changes.
-			If RootManager.Instance.Servers IsNot Nothing Then
-				RootManager.Instance.Servers.LoginComplete = value
+			If RootManager.Instance.DataManager IsNot Nothing Then
+				RootManager.Instance.DataManager.IsAuthenticated = value
 			End If
 			mLoginComplete = value
 			If mLoginComplete Then
-				lblUserName.Text = Globals.Settings.Username
+				lblUserName.Text = Settings.Instance.Username
 				mnuLogin.Visibility = ElementVisibility.Hidden
 				lblStatus.Text = ""
 			Else
@@ -71,19 +71,19 @@ Partial Public Class frmMain
 				lblUserName.Text = ""
 				lblStatus.Text = ""
 			End If
-			UpdateMenuItems(True, False)
+			UpdateP2PMenus()
 		End Set
 	End Property
 	Public Property UseOneClickTrading() As Boolean
 		Get
-			Return Globals.Settings.Enable1ClickTrading
+			Return Settings.Instance.Enable1ClickTrading
 		End Get
 		Set(value As Boolean)
 			' The setting is saved immediately and pushed to the manual trading panel, so both
 			' stay in step.
-			Globals.Settings.Enable1ClickTrading = value
-			SaveGlobalSettings()
-			UC_ManualTrading.UseOneClickTrading = value
+			Settings.Instance.Enable1ClickTrading = value
+			Settings.Save()
+			UC_ManualTrading1.UseOneClickTrading = value
 		End Set
 	End Property
 #End Region 'Declarations
@@ -91,7 +91,7 @@ Partial Public Class frmMain
 #Region "Methods"
 	Public ReadOnly Property ConnectedMT4() As MetaTrader
 		Get
-			Return RootManager.Instance.Servers(0)
+			Return RootManager.Instance.DataManager.MetaTrader
 		End Get
 	End Property
 	''' <summary>
@@ -102,20 +102,20 @@ Partial Public Class frmMain
 		Try
 			Me.GARRATOR_P2PService = New GARRATOR.P2P.Server.LoginService_AsyncProxy(Me.MyMessageSender, Me.MyClient)
 			Dim formattedHash As String = String.Empty
-			formattedHash = SHA1FromString(Globals.Settings.Password)
+			formattedHash = SHA1FromString(Settings.Instance.Password)
 			Dim macAddress As String = String.Empty
-			GARRATOR_P2PService.LoginAsync(Globals.Settings.Username, Globals.Settings.Password, formattedHash, macAddress, False, Nothing, Nothing)
+			GARRATOR_P2PService.BeginAuthenticate(Settings.Instance.Username, Settings.Instance.Password, formattedHash, macAddress, False, Nothing, Nothing)
 		Catch ssex As RemObjects.SDK.SuperChannelException
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, dicLoginNeededError, "")
+			Log.Instance.LogError(ex, "MyClient_LoginNeeded", "")
 		End Try
 	End Sub
 	Private Sub myClient_RequestException(sender As Object, e As RemObjects.SDK.ExceptionEventArgs)
-		ThreadExceptionLogger.ShowError(e.Exception, dicRequestException, "")
+		Log.Instance.LogError(e.Exception, "myClient_RequestException", "")
 	End Sub
 	Private Sub SendEmailNotification(subject As String, body As String)
 		Try
-			Dim s As New clsSendEmailNotifier(MyRemoteSender, subject, body, Globals.Settings.ConnectionEventEmailAddress)
+			Dim s As New clsSendEmailNotifier(MyRemoteSender, subject, body, Settings.Instance.ConnectionEventEmailAddress)
 			' Sending runs on a background thread so the UI is not blocked, and it does not keep
 			' the process alive at exit.
 			Dim t As New Thread(AddressOf s.Send)
@@ -124,33 +124,33 @@ Partial Public Class frmMain
 			t.Start()
 		Catch sex As SocketException
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, dicSendEmailException, String.Format("", subject, body))
+			Log.Instance.LogError(ex, "SendEmailNotification", String.Format("", subject, body))
 		End Try
 	End Sub
 	Private Sub LoadCompanyWebReal(isOnline As Boolean, blockAds As Boolean, showToolTips As Boolean, ShowNumberLines As Boolean, showReadMode As Boolean, MaxTabs As Integer, websites As P2P.Server.BrokerWebURL())
 		Try
 			If Not isOnline Then
-				InitWebsitesOffline()
+				UC_Websites1.Initialise()
 			Else
-				InitWebsitesOnline()
+				UC_Websites1.Initialise()
 			End If
 			Dim AddNewTab As Boolean = False
 			' Nothing or an empty array adds nothing. The offline or online init above still runs.
 			If websites IsNot Nothing AndAlso websites.Count() > 0 Then
-				For Each site In websites
+				For Each site As P2P.Server.BrokerWebURL In websites
 					' URLs that are already listed are skipped. Tabs are rebuilt only when at
 					' least one site was added.
-					If Not UC_Websites.ContainsWebsite(site.WebURL) Then
-						UC_Websites.Websites.Add(New GARRATOR.Base.WebProvider(site.ProviderName, site.WebURL))
+					If Not UC_Websites1.ContainsURL(site.WebURL) Then
+						UC_Websites1.Websites.Add(New GARRATOR.Base.WebProvider(site.ProviderName, site.WebURL))
 						AddNewTab = True
 					End If
 				Next
 			End If
 			If AddNewTab Then
-				UC_Websites.BuildWebsiteTabs()
+				UC_Websites1.SetupWebTabs()
 			End If
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, "", "")
+			Log.Instance.LogError(ex, "", "")
 		End Try
 	End Sub
 #End Region 'Methods
@@ -159,13 +159,13 @@ Partial Public Class frmMain
 	Private Sub LoadEa()
 		Try
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, "", "")
+			Log.Instance.LogError(ex, "", "")
 		End Try
 	End Sub
 #End Region 'Control Methods
 
-	Public Sub PurgeAllAccountHistory() Implements IServerEvents.PurgeAllAccountHistory
-		RootManager.Instance.Servers.PurgeAllAccounts()
+	Public Sub PurgeAllAccountHistory()
+		RootManager.Instance.DataManager.PurgeAllTradeHistory()
 	End Sub
 
 #Region "Constructor"
@@ -176,15 +176,15 @@ Partial Public Class frmMain
 			InitializeComponent()
 
 			' Add any initialization after the InitializeComponent() call.
-			AddHandler ThreadExceptionLogger.MessageEventLogged, AddressOf WriteLogEntry
-			AddHandler ThreadExceptionLogger.BrokerErrorLogged, AddressOf SendBrokerErrorEmail
-			AddHandler ThreadExceptionLogger.ErrorLogged, AddressOf WriteErrorLogEntry
+			AddHandler Log.Instance.MessageLogged, AddressOf WriteLogEntry
+			AddHandler Log.Instance.BrokerErrorLogged, AddressOf SendBrokerErrorEmail
+			AddHandler Log.Instance.ErrorLogged, AddressOf WriteErrorLogEntry
 			AddHandler TradeActionsManager.Instance.EnqueueLoggedOut, AddressOf TradeActionsMgr_LoggedOutDuringTradeException
 			MyMessageSender = New RemObjects.SDK.BinMessage
 			MyClient = New RemObjects.SDK.IpSuperTcpClientChannel
 			MyClient.Port = 5013
 
-			MyClient.RemoteHost = Globals.Settings.P2PHostName
+			MyClient.RemoteHost = Settings.Instance.P2PHostName
 			AddHandler MyClient.RequestException, AddressOf myClient_RequestException
 			AddHandler MyClient.LoginNeeded, AddressOf MyClient_LoginNeeded
 			' The incoming limit is 2 * 1024 * 1024 = 2,097,152 bytes. The message limits are 10 *
@@ -192,8 +192,8 @@ Partial Public Class frmMain
 			MyClient.MaxAllowedIncomingMessageSize = 2 * 1024 * 1024
 			MyMessageSender.MaxAllowedMessageSize = 10 * 1024 * 1024
 			MyMessageSender.MaxAllowedReadStreamSize = 10 * 1024 * 1024
-			Globals.Settings.UsePublisher = True
-			SaveGlobalSettings()
+			Settings.Instance.UsePublisher = True
+			Settings.Save()
 			mIsReconnecting = False
 			mIsLoggingIn = False
 
@@ -207,26 +207,29 @@ Partial Public Class frmMain
 			AddHandler Me.MyClient.Disconnected, AddressOf Me.MyClient_Disconnected
 			' The login panel gets the same channel and message as this form, so both share one
 			' connection.
-			UC_Login1.SetupLogin(MyClient, MyMessageSender, Me, ResMan.GetString("frmMain"))
-			AddHandler Me.tvMain.NodeMouseClick, AddressOf Me.isMenuMouseClicked
+			UC_Login1.SetupLogin(MyClient, MyMessageSender, Me, Me.Text)
+			AddHandler Me.treeP2P.NodeMouseClick, AddressOf Me.isMenuMouseClicked
 			Try
 				' If this fails, construction continues and MyRemoteSender stays Nothing.
 				MyRemoteSender = New GARRATOR.P2P.Server.GARRATOR_P2PService_AsyncProxy(Me.MyMessageSender, Me.MyClient)
 			Catch ex As Exception
-				ThreadExceptionLogger.ShowError(ex, dicMyRemoteSenderError, "")
+				Log.Instance.LogError(ex, "frmMain.New", "")
 			End Try
+			' Server events reach this form through the channel it logs in on.
+			P2PServerEvents.Channel = MyClient
+			P2PServerEvents.RegisterEventHandler(Me, GetType(IServerEvents))
 			LoginNow()
 			mSymbolsList = New List(Of String)
-			mSymbolsList = GetSymbols()
-			UC_ManualTrading.Symbols = mSymbolsList
-			AddHandler UC_ManualTrading.ErrorOccurred, AddressOf ManualTradingError
+			mSymbolsList = Globals.GetSymbols()
+			UC_ManualTrading1.Symbols = mSymbolsList
+			AddHandler UC_ManualTrading1.ErrorOccurred, AddressOf ManualTradingError
 
 
 			mIsConnected = False
 			mEventsAttached = False
 			InitializeDirectories()
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, dicGARRATORConsoleFormLoadError, "")
+			Log.Instance.LogError(ex, "frmMain.New", "")
 		End Try
 	End Sub
 
@@ -240,7 +243,7 @@ Partial Public Class frmMain
 			AddHandler SessionPersistTimer.Elapsed, AddressOf SessionPersistTimer_Tick
 			SessionPersistTimer.Start()
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, dicSessionPersistTimerError, "")
+			Log.Instance.LogError(ex, "TimerInit", "")
 		End Try
 	End Sub
 	Private Sub ConnectToServer()
@@ -251,7 +254,7 @@ Partial Public Class frmMain
 			tmpThread.Name = "BeginConnect"
 			tmpThread.Start()
 		Catch ex As Exception
-			ThreadExceptionLogger.ShowError(ex, dicStartingError, "")
+			Log.Instance.LogError(ex, "ConnectToServer", "")
 		End Try
 	End Sub
 	''' <summary>
@@ -273,8 +276,8 @@ Partial Public Class frmMain
 				Try
 					' Any exception from Listen counts as a failed listen. Login is still
 					' attempted, but without broker or account details.
-					If RootManager.Instance.Servers IsNot Nothing Then
-						ListenSuccessful = RootManager.Instance.Servers(0).Listen()
+					If RootManager.Instance.DataManager IsNot Nothing Then
+						ListenSuccessful = RootManager.Instance.DataManager.MetaTrader.IsConnected()
 					Else
 						ListenSuccessful = False
 					End If
@@ -284,28 +287,28 @@ Partial Public Class frmMain
 				End Try
 
 				If ListenSuccessful Then
-					lb = InitializeClient(Globals.Settings.Username, Globals.Settings.Password, SHA1FromString(Globals.Settings.Password), Me.CurrentBroker, Me.CurrentAccountNumber, Me.CurrentAccountType)
+					lb = GARRATOR_Rest_API.CallAuthPeople(Settings.Instance.Username, Settings.Instance.Password, SHA1FromString(Settings.Instance.Password), Me.CurrentBroker, Me.CurrentAccountNumber, Me.CurrentAccountType)
 				Else
 					' A failed listen sends an empty broker, account 0 and an empty account type
 					' in place of the current account values.
-					lb = InitializeClient(Globals.Settings.Username, Globals.Settings.Password, SHA1FromString(Globals.Settings.Password), "", 0, "")
+					lb = GARRATOR_Rest_API.CallAuthPeople(Settings.Instance.Username, Settings.Instance.Password, SHA1FromString(Settings.Instance.Password), "", 0, "")
 				End If
 				If lb.IsAuthenticated Then
 					' This runs only after the server reports the client as authenticated.
 					IsLoggedON = True
-					If Globals.Settings.Runtime_VerboseLogging Then
-						WriteLogEntry(LogItemType.Application, dicInitSuccess)
+					If Settings.Instance.Runtime_VerboseLogging Then
+						Log.Instance.LogMessage(LogItemType.Info, "Logged in")
 					End If
-					Globals.Settings.LastLoginDate = Date.Now
-					SaveGlobalSettings()
+					Settings.Instance.LastLoginDate = Date.Now
+					Settings.Save()
 					TimerInit()
-					UC_AccountInfo.SetMetaTrader(Me.ConnectedMT4)
+					UC_AccountSummary1.SetMetaTrader(Me.ConnectedMT4)
 				Else
-					MsgBox(String.Format(dicLoginFailed, lb.GetMessage(), lb.Error), MsgBoxStyle.OkOnly)
+					MsgBox(String.Format("Login failed: {0} ({1})", lb.GetMessage(), lb.Error), MsgBoxStyle.OkOnly)
 				End If
 			Catch mex As GARRATOR.Base.MT4DisconnectedException
 			Catch ex As Exception
-				ThreadExceptionLogger.ShowError(ex, dicEzeLoginFormConnectError, "")
+				Log.Instance.LogError(ex, "ConnectServer", "")
 			End Try
 		End If
 	End Sub

@@ -36,34 +36,34 @@ Partial Public Class frmMain
 
     Private Sub TryToReconnectP2PSessionThread()
 
-        OutputDebug("Thread 'TryToReconnectP2PSessionThread' has started", True)
+        Log.Instance.LogMessage(LogItemType.P2P, "Thread 'TryToReconnectP2PSessionThread' has started")
 
         Try
 
-            ' P2PConnected is set by LoginCallBack whatever the login result, so one answered
-            ' attempt ends this loop. _bForcedClosing ends it when the login dialog is dismissed
-            ' without success.
-            While Not (P2PConnected Or _bForcedClosing)
+            ' LoginCallBack sets _bForcedClosing whatever the login result (and mIsConnected when it
+            ' is accepted), so one answered attempt ends this loop. _bForcedClosing also ends it when
+            ' the login dialog is dismissed without success.
+            While Not (mIsConnected Or _bForcedClosing)
 
                 Try
                     ' Without a stored username and AutoLogin on, no attempt is made and the loop
                     ' only sleeps.
-                    If Not Settings.Username Is String.Empty And Settings.AutoLogin = True Then
-                        If Settings.Runtime_VerboseLogging = True Then
-                            OutputDebug("Attempt to re-connect to P2P server", False)
+                    If Not String.IsNullOrEmpty(Settings.Instance.Username) And Settings.Instance.AutoLogin = True Then
+                        If Settings.Instance.Runtime_VerboseLogging = True Then
+                            Log.Instance.LogMessage(LogItemType.P2P, "Attempt to re-connect to P2P server")
                         End If
 
                         ' Each attempt gets a new proxy on the shared message and channel, and
                         ' LoginCallBack reads the result through this field.
-                        _P2PLoginService = New GARRATOR.P2P.Server.LoginService_AsyncProxy(_P2PMessage, _P2PChannel)
+                        _P2PLoginService = New GARRATOR.P2P.Server.LoginService_AsyncProxy(MyMessageSender, MyClient)
 
                         Dim custToken As String = String.Empty
-                        custToken = CStr(MetaTrader().GetCustomerToken())
+                        custToken = SHA1FromString(Settings.Instance.Password)
                         Dim strHashedPassword As String = String.Empty
 
                         ' The call returns at once and the answer arrives in LoginCallBack on
                         ' another thread.
-                        _P2PLoginService.LoginAsync(Settings.Username, Settings.Password, custToken, strHashedPassword, True, AddressOf LoginCallBack, Nothing)
+                        _P2PLoginService.BeginAuthenticate(Settings.Instance.Username, Settings.Instance.Password, custToken, strHashedPassword, True, AddressOf LoginCallBack, Nothing)
                     End If
                 Catch ex As SocketException
                     ' Any failure drops the connection, and the next pass after the sleep tries
@@ -76,13 +76,13 @@ Partial Public Class frmMain
                 End Try
 
                 ' Ten seconds between passes, also after a sent request, which gives a pending
-                ' answer time to set P2PConnected.
+                ' answer time to set mIsConnected.
                 System.Threading.Thread.Sleep(10000)
 
             End While
 
         Catch ex As Exception
-            Debug.WriteMessage(ex, "TryToReconnectP2PSessionThread", "")
+            Log.Instance.LogError(ex, "TryToReconnectP2PSessionThread", "")
         End Try
 
     End Sub
@@ -99,42 +99,38 @@ Partial Public Class frmMain
                 Return
             End If
 
-            ' This is set before EndLogin, so a rejected login or an exception from EndLogin still
-            ' stops the reconnect loop.
-            P2PConnected = True
+            myResult = _P2PLoginService.EndAuthenticate(e)
 
-            myResult = _P2PLoginService.EndLogin(e)
+            ' Set once the server has answered, so a rejected login also stops the reconnect
+            ' loop; only an accepted one counts as connected.
+            mIsConnected = myResult.Success
+            _bForcedClosing = True
 
             If myResult.Success Then
-                If Settings.Runtime_VerboseLogging = True Then
-                    OutputDebug(myResult.ToString, False)
+                If Settings.Instance.Runtime_VerboseLogging = True Then
+                    Log.Instance.LogMessage(LogItemType.P2P, myResult.ToString)
                 End If
 
                 ' update login time
-                Settings.LastLoginDate = Date.Now
-                SaveSettings()
+                Settings.Instance.LastLoginDate = Date.Now
+                Settings.Save()
 
                 ' logged-in OK, so restart session reporting
                 LoadP2PSession()
 
                 ' and then update our status indicator
-                Me.LoginStatus.Image = Me.P2PStatusImage
+                Me.imgConnectedStatus.Image = My.Resources.check
             Else
                 ' On failure the login dialog takes over on the same channel, and its closing
                 ' decides what happens next.
                 MsgBox("Unexpected login error - try again later.")
 
                 ' try another connection
-                FormP2PAutoLogin = New frmP2PLogin()
-                FormP2PAutoLogin.Message = _P2PMessage
-                FormP2PAutoLogin.Channel = _P2PChannel
-                AddHandler FormP2PAutoLogin.FormClosing, AddressOf Me.LoginFormClosing
-                FormP2PAutoLogin.Icon = Me.Icon
-                FormP2PAutoLogin.Show()
+                ShowLogin()
             End If
 
         Catch ex As Exception
-            Debug.WriteMessage(ex, "LoginCallBack", "")
+            Log.Instance.LogError(ex, "LoginCallBack", "")
         End Try
     End Sub
 
@@ -143,14 +139,14 @@ Partial Public Class frmMain
             Dim login As frmP2PLogin = CType(sender, frmP2PLogin)
             ' Yes means the dialog logged in. Any other result ends the reconnect loop.
             If login.DialogResult = DialogResult.Yes Then
-                P2PConnected = True
+                mIsConnected = True
                 LoadP2PSession()
-                StartSessionReporting()
+                TimerInit()
             Else
                 _bForcedClosing = True
             End If
         Catch ex As Exception
-            Debug.WriteMessage(ex, "LoginFormClosing", "")
+            Log.Instance.LogError(ex, "LoginFormClosing", "")
         End Try
     End Sub
 
@@ -161,9 +157,7 @@ Partial Public Class frmMain
     Protected Sub SessionPersistTimer_Tick(sender As Object, e As System.Timers.ElapsedEventArgs)
         Try
 
-            ServerStatus()
-            AllReportingStatus()
-            AllReportingExceptions()
+            LoadReportFiles()
 
             Dim iActiveCustomerSessions As Integer = 0
 
@@ -171,15 +165,15 @@ Partial Public Class frmMain
             Try
 
                 ' do we have any customer sessions ?
-                If Not RootManager.Instance.CustomerSessionCache Is Nothing Then
-                    iActiveCustomerSessions = RootManager.Instance.CustomerSessionCache.CustomerSessions.Count
+                If Not RootManager.Instance.DataManager Is Nothing Then
+                    iActiveCustomerSessions = 1
                 End If
 
             Catch ex As Exception
             End Try
 
             ' publish service checkup data
-            If Settings.UsePublisher And iActiveCustomerSessions <> 0 And P2PConnected Then
+            If Settings.Instance.UsePublisher And iActiveCustomerSessions <> 0 And mIsConnected Then
 
                 ' Publishing needs the option on, at least one customer session, and a P2P
                 ' connection.
@@ -189,14 +183,14 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            Debug.WriteMessage(ex, "SessionPersistTimer_Tick", "")
+            Log.Instance.LogError(ex, "SessionPersistTimer_Tick", "")
         End Try
     End Sub
 
     Private Sub StartPhoningMama()
         Try
             ' start thread(s)
-            If Not P2PConnected And Not Me._bTryingToReconnectP2PSession Then
+            If Not mIsConnected And Not Me._bTryingToReconnectP2PSession Then
                 Me._bTryingToReconnectP2PSession = True
                 Dim t As New System.Threading.Thread(AddressOf TryToReconnectP2PSessionThread)
                 ' Background threads do not keep the process alive when the window closes.
@@ -205,7 +199,7 @@ Partial Public Class frmMain
                 t.Start()
             End If
         Catch ex As Exception
-            Debug.WriteMessage(ex, "StartPhoningMama", "")
+            Log.Instance.LogError(ex, "StartPhoningMama", "")
         End Try
     End Sub
 
@@ -218,55 +212,55 @@ Partial Public Class frmMain
             t.Start()
 
         Catch ex As Exception
-            Debug.WriteMessage(ex, "StartPersistanceSessionThread", "")
+            Log.Instance.LogError(ex, "StartPersistanceSessionThread", "")
         End Try
     End Sub
 
     Private Sub LoadP2PSessionThread()
         Try
 
-            ' This is a fire-and-forget call with no callback. Channel and socket errors are
-            ' dropped without logging.
-            _P2PService.GetLastReadTradeGroupDBFileOnServerAsync(Settings.Username, Nothing, Nothing)
+            ' The friends lists come back through their own callbacks. Channel and socket errors
+            ' are dropped without logging.
+            FriendsInformationList()
 
         Catch ex As SuperChannelException
         Catch ex As SocketException
         Catch ex As Exception
-            Debug.WriteMessage(ex, "LoadP2PSessionThread", "")
+            Log.Instance.LogError(ex, "LoadP2PSessionThread", "")
         End Try
     End Sub
 
     Private Sub LoadReportFiles()
         Try
             ' Creating the folder first keeps GetFiles from throwing on first run.
-            If Not System.IO.Directory.Exists(UserReportFilesDir) Then
-                System.IO.Directory.CreateDirectory(UserReportFilesDir)
+            If Not System.IO.Directory.Exists(Globals.GetReportingPath()) Then
+                System.IO.Directory.CreateDirectory(Globals.GetReportingPath())
             End If
 
             'load up our local database of broker position report files
-            Dim d = New System.IO.DirectoryInfo(UserReportFilesDir)
+            Dim d = New System.IO.DirectoryInfo(Globals.GetReportingPath())
 
             ' The sending thread starts only when at least one file exists.
             If d.GetFiles().Count > 0 Then
                 'report up all log files we have
-                Dim t As New System.Threading.Thread(AddressOf New P2P.clsReportLogFiles(_P2PService).ReportLogFiles)
+                Dim t As New System.Threading.Thread(AddressOf New P2P.clsReportLogFiles(MyRemoteSender).ReportLogFiles)
                 t.IsBackground = True
                 t.Name = "Thread 'ReportLogFiles' thread"
                 t.Start()
             End If
         Catch ex As Exception
-            Debug.WriteMessage(ex, "LoadReportFiles", "")
+            Log.Instance.LogError(ex, "LoadReportFiles", "")
         End Try
     End Sub
 
 #End Region
 
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
-        MinToTray(True, True)
+    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        If Me.WindowState = FormWindowState.Minimized Then Me.Hide()
     End Sub
 
-    Private Sub OptionsConsolidateDuplicateEventsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptionsConsolidateDuplicateEventsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsConsolidateDuplicateEventsToolStripMenuItem.Click
         Try
             ' Toggles before the form has finished loading are ignored. Indeterminate leaves the
             ' option unchanged.
@@ -278,7 +272,7 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            Debug.WriteMessage(ex, "OptionsConsolidateDuplicateEventsToolStripMenuItem_Click", "")
+            Log.Instance.LogError(ex, "OptionsConsolidateDuplicateEventsToolStripMenuItem_Click", "")
         End Try
     End Sub
 End Class

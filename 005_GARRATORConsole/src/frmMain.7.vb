@@ -15,7 +15,7 @@ Partial Public Class frmMain
 
 #Region "Ribbon handling"
 
-    Private Sub ribTabStrip_TabItemClicked(ByVal sender As Object, ByVal e As CommandTabEventArgs)
+    Private Sub ribTabStrip_TabItemClicked(ByVal sender As Object, ByVal e As CommandTabEventArgs) Handles ribbonMain.TabItemClicked
         Dim tabText As String
 
         Try
@@ -30,86 +30,79 @@ Partial Public Class frmMain
 
             tabText = CType(e.CommandTab, RibbonTab).Text.ToString
 
-            ' Captions are matched exactly, padding spaces included, and there is no Case Else, so
-            ' a caption whose text or spacing changes no longer switches any panel.
-            Select Case tabText
-                Case "  Trading  "
-                    Me.Panel_Selected(enMainFormPanel.pnlTrades)
-                    lastSelectedTab = ribTabTrading
+            ' Each tab shows its panel, and there is no Case Else, so a tab not listed here
+            ' switches no panel.
+            Select Case True
+                Case e.CommandTab Is ribtabManualTrading
+                    Me.SelectPanel(enMainFormPanel.ManualTrading)
+                    lastSelectedTab = ribtabManualTrading
                     Exit Sub
-                Case "  Analysis  "
-                    Panel_Selected(enMainFormPanel.pnlAnalysis)
-                    lastSelectedTab = ribTabAnalysis
+                Case e.CommandTab Is ribtabNews
+                    SelectPanel(enMainFormPanel.News)
+                    lastSelectedTab = ribtabNews
                     Exit Sub
-                ' Reports changes no panel and leaves lastSelectedTab unchanged.
-                Case "  Reports  "
+                Case e.CommandTab Is ribtabHome
+                    SelectPanel(enMainFormPanel.Home)
+                    lastSelectedTab = ribtabHome
                     Exit Sub
-                Case "  General  "
-                    Panel_Selected(enMainFormPanel.pnlGeneral)
-                    lastSelectedTab = ribTabGeneral
+                Case e.CommandTab Is ribtabHelp
+                    SelectPanel(enMainFormPanel.Help)
+                    lastSelectedTab = ribtabHelp
                     Exit Sub
-                Case "   Help   "
-                    Panel_Selected(enMainFormPanel.pnlHelp)
-                    lastSelectedTab = ribTabHelp
+                Case e.CommandTab Is ribtabLog
+                    SelectPanel(enMainFormPanel.Logging)
+                    lastSelectedTab = ribtabLog
                     Exit Sub
-                Case "  Chart  "
-                    Panel_Selected(enMainFormPanel.pnlChart)
-                    lastSelectedTab = ribTabChart
+                Case e.CommandTab Is ribtabMYMYFX
+                    SelectPanel(enMainFormPanel.MYMYFX)
+                    lastSelectedTab = ribtabMYMYFX
                     Exit Sub
-                Case "<tab caption 7>"
-                    Panel_Selected(enMainFormPanel.pnlAccounts)
-                    lastSelectedTab = ribTabAccounts
-                    Exit Sub
-                Case "<tab caption 8>"
-                    Panel_Selected(enMainFormPanel.pnlManagers)
-                    lastSelectedTab = ribTabManagers
-                    Exit Sub
-                Case "<tab caption 9>"
-                    Panel_Selected(enMainFormPanel.pnlMandates)
-                    lastSelectedTab = ribTabMandates
+                Case e.CommandTab Is ribtabTradeManager
+                    SelectPanel(enMainFormPanel.TradeManager)
+                    lastSelectedTab = ribtabTradeManager
                     Exit Sub
                 ' The settings tab switches the panel but leaves lastSelectedTab as it was, so
                 ' reselecting later returns to the tab used before settings.
-                Case "<tab caption 10>"
-                    Panel_Selected(enMainFormPanel.pnlSettings)
+                Case e.CommandTab Is ribtabSettings
+                    SelectPanel(enMainFormPanel.Settings)
                     Exit Sub
             End Select
 
         Catch ex As Exception
-            GARRATORCommon.appLog.LogException(ex, "Method: ribTabStrip_TabItemClicked. Ex: ", "")
+            Log.Instance.LogError(ex, "Method: ribTabStrip_TabItemClicked. Ex: ", "")
         End Try
     End Sub
 
 #End Region
 #Region "One Click Trades Tab"
 
-    Private Sub btnOneClickLot_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnOneClickLot_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEdit1ClickLotSize.Click
         Try
 
             ' The one button toggles modes: a hidden text box means open it for editing, and a
             ' visible one means save and hide it.
-            If Me.txtOneClickTrade.Visibility = Telerik.WinControls.ElementVisibility.Hidden Then
-                Me.txtOneClickTrade.Visibility = Telerik.WinControls.ElementVisibility.Visible
-                Me.btnOneClickLot.Text = "<caption while editing>"
+            If Me.txt1ClickLots.Visibility = Telerik.WinControls.ElementVisibility.Hidden Then
+                Me.txt1ClickLots.Visibility = Telerik.WinControls.ElementVisibility.Visible
+                Me.btnEdit1ClickLotSize.Text = "<caption while editing>"
             Else
                 Dim lotSize As Double
                 ' Parsing uses the current culture, so "0.1" may fail where the comma is the
                 ' decimal separator. Text that does not parse keeps the previous lot size. Zero
                 ' and negative values are accepted.
-                If Double.TryParse(Me.txtOneClickTrade.Text, lotSize) Then
-                    Settings.DefaultOneClickLotSize = lotSize
+                If Double.TryParse(Me.txt1ClickLots.Text, lotSize) Then
+                    Settings.Instance.DefaultOneClickLotSize = lotSize
                 End If
                 ' Settings are saved and the editor is closed even when parsing failed, so bad
                 ' input is simply dropped.
-                GARRATORCommon.SaveSettings()
-                Me.ucOneClickTrade.LotSize = Settings.DefaultOneClickLotSize
-                Me.lblOneClickLot.Text = "<lot size label>" & Settings.DefaultOneClickLotSize.ToString
-                Me.btnOneClickLot.Text = "<caption while not editing>"
-                Me.btnOneClickLot.Visibility = Telerik.WinControls.ElementVisibility.Visible
-                Me.txtOneClickTrade.Visibility = Telerik.WinControls.ElementVisibility.Hidden
+                Settings.Save()
+                Me.UC_ManualTrading1.ResetDefaultLotSize(Settings.Instance.DefaultOneClickLotSize)
+                Me.lbl1ClickLots.Text = "<lot size label>" & Settings.Instance.DefaultOneClickLotSize.ToString
+                Me.btnEdit1ClickLotSize.Text = "<caption while not editing>"
+                Me.btnEdit1ClickLotSize.Visibility = Telerik.WinControls.ElementVisibility.Visible
+                Me.txt1ClickLots.Visibility = Telerik.WinControls.ElementVisibility.Hidden
             End If
         Catch ex As Exception
-            GARRATORCommon.appLog.LogException(ex, "Method: btnOneClickLot_Click. Ex: ", "")
+            Log.Instance.LogError(ex, "Method: btnOneClickLot_Click. Ex: ", "")
         End Try
     End Sub
 
@@ -123,107 +116,107 @@ Partial Public Class frmMain
             settingsLoaded = False
 
             ' cube size
-            If Settings.CubeSize = 1 Then
+            If Settings.Instance.CubeSize = 1 Then
                 ' Any CubeSize other than 1 selects mini.
-                Me.rbCubeSizeStandard.ToggleState = ToggleState.On
-                Me.rbCubeSizeMini.ToggleState = ToggleState.Off
+                Me.rdoLargeCubes.ToggleState = ToggleState.On
+                Me.rdoSmallCubes.ToggleState = ToggleState.Off
             Else
-                Me.rbCubeSizeStandard.ToggleState = ToggleState.Off
-                Me.rbCubeSizeMini.ToggleState = ToggleState.On
+                Me.rdoLargeCubes.ToggleState = ToggleState.Off
+                Me.rdoSmallCubes.ToggleState = ToggleState.On
             End If
 
             ' cube mode
-            If Settings.CubeMode = 1 Then
+            If Settings.Instance.CubeMode = 1 Then
                 ' A CubeMode other than 1 or 2 leaves both mode buttons as they were.
-                Me.rbCubeModeCube.ToggleState = ToggleState.On
-            ElseIf Settings.CubeMode = 2 Then
-                Me.rbCubeModeLot.ToggleState = ToggleState.On
+                Me.rdoFlags.ToggleState = ToggleState.On
+            ElseIf Settings.Instance.CubeMode = 2 Then
+                Me.rdoText.ToggleState = ToggleState.On
             End If
 
-            If Settings.OCOIsOn Then
-                Me.rbOCOOn.ToggleState = ToggleState.On
+            If Settings.Instance.OCOIsOn Then
+                Me.rdoOCOOn.ToggleState = ToggleState.On
             Else
-                Me.rbOCOOff.ToggleState = ToggleState.On
+                Me.rdoOCOOff.ToggleState = ToggleState.On
             End If
 
-            If Settings.MandateEnabled Then
-                Me.rbMandateEnabled.ToggleState = ToggleState.On
+            If Settings.Instance.MandateEnabled Then
+                Me.rdoMandateOn.ToggleState = ToggleState.On
             Else
-                Me.rbMandateDisabled.ToggleState = ToggleState.Off
+                Me.rdoMandateOff.ToggleState = ToggleState.On
             End If
 
             ' one click lot size
-            Me.txtOneClickTrade.Visibility = Telerik.WinControls.ElementVisibility.Hidden
+            Me.txt1ClickLots.Visibility = Telerik.WinControls.ElementVisibility.Hidden
             ' The Double is turned into text with the current culture, the same way as the text
             ' box below.
-            Me.lblOneClickLot.Text = "<lot size label>" & Settings.DefaultOneClickLotSize
-            Me.txtOneClickTrade.Text = Settings.DefaultOneClickLotSize.ToString
+            Me.lbl1ClickLots.Text = "<lot size label>" & Settings.Instance.DefaultOneClickLotSize
+            Me.txt1ClickLots.Text = Settings.Instance.DefaultOneClickLotSize.ToString
 
             ' stop loss / take profit defaults
-            Me.rblDefaultSL.Text = "<default SL caption>"
-            Me.tbSLPips.Text = Settings.DefaultSLPips.ToString
-            Me.rblDefaultTP.Text = "<default TP caption>"
-            Me.tbTPPips.Text = Settings.DefaultTPPips.ToString
-            Me.lblTPPips.Text = Settings.DefaultTPPips.ToString
-            Me.lblSLPips.Text = Settings.DefaultSLPips.ToString
+            Me.chkUseDefaultStopLoss.Text = "<default SL caption>"
+            Me.txtDefaultStopLoss.Text = Settings.Instance.DefaultSLPips.ToString
+            Me.chkUseDefaultTP.Text = "<default TP caption>"
+            Me.txtDefaultTPPipsValue.Text = Settings.Instance.DefaultTPPips.ToString
+            Me.defaultTPPipsLabel.Text = Settings.Instance.DefaultTPPips.ToString
+            Me.defaultSLPipsLabel.Text = Settings.Instance.DefaultSLPips.ToString
             ' Both labels are filled but start collapsed.
-            Me.lblTPPips.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
-            Me.lblSLPips.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
+            Me.defaultTPPipsLabel.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
+            Me.defaultSLPipsLabel.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
 
-            If Settings.UseDefaultManagerAutoTrades Then
-                Me.chkDefaultManagerAutoTrades.ToggleState = ToggleState.On
+            If Settings.Instance.UseDefaultManagerAutoTrades Then
+                Me.chkUseDefaultManagerAutoTrades.ToggleState = ToggleState.On
             Else
-                Me.chkDefaultManagerAutoTrades.ToggleState = ToggleState.Off
+                Me.chkUseDefaultManagerAutoTrades.ToggleState = ToggleState.Off
             End If
 
-            If Settings.UseDefaultManagerManualTrades Then
-                Me.chkDefaultManagerManualTrades.ToggleState = ToggleState.On
+            If Settings.Instance.UseDefaultManagerManualTrades Then
+                Me.chkUseDefaultManagerManualTrades.ToggleState = ToggleState.On
             Else
-                Me.chkDefaultManagerManualTrades.ToggleState = ToggleState.Off
+                Me.chkUseDefaultManagerManualTrades.ToggleState = ToggleState.Off
             End If
 
-            InitTradeManual()
+            InitializeManualTrading()
 
             ' With no default manager, the label keeps its existing text.
-            If Settings.DefaultManager <> String.Empty Then
-                Me.lblManagerName.Text = Settings.DefaultManager
+            If Settings.Instance.DefaultManager <> String.Empty Then
+                Me.ddbManagerName.Text = Settings.Instance.DefaultManager
             End If
 
-            If Settings.UseDefaultTP Then
-                Me.rblDefaultTP.ToggleState = ToggleState.On
+            If Settings.Instance.UseDefaultTP Then
+                Me.chkUseDefaultTP.ToggleState = ToggleState.On
             Else
-                Me.rblDefaultTP.ToggleState = ToggleState.Off
+                Me.chkUseDefaultTP.ToggleState = ToggleState.Off
             End If
 
-            If Settings.UseDefaultSL Then
-                Me.rblDefaultSL.ToggleState = ToggleState.On
+            If Settings.Instance.UseDefaultSL Then
+                Me.chkUseDefaultStopLoss.ToggleState = ToggleState.On
             Else
-                Me.rblDefaultSL.ToggleState = ToggleState.Off
+                Me.chkUseDefaultStopLoss.ToggleState = ToggleState.Off
             End If
 
             ' This branch only switches 1-click trading on. When the setting is off, the control
             ' and checkbox keep their current state.
-            If Settings.Enable1ClickTrading Then
-                Me.ucOneClickTrade.Enabled = True
+            If Settings.Instance.Enable1ClickTrading Then
+                Me.UC_ManualTrading1.Enabled = True
                 Me.chkEnable1ClickTrading.ToggleState = ToggleState.On
             End If
 
-            If Settings.Debug_ProcessClosedTrades Then
-                Me.chkProcessClosedTrades.ToggleState = ToggleState.On
+            If Settings.Instance.Debug_ProcessClosedTrades Then
+                Me.togglebtnClosedTrades.ToggleState = ToggleState.On
             Else
-                Me.chkProcessClosedTrades.ToggleState = ToggleState.Off
+                Me.togglebtnClosedTrades.ToggleState = ToggleState.Off
             End If
 
-            If Settings.UsePublisher Then
-                Me.chkUsePublisher.ToggleState = ToggleState.On
+            If Settings.Instance.UsePublisher Then
+                Me.btnPublishToMYMYFX.ToggleState = ToggleState.On
             Else
-                Me.chkUsePublisher.ToggleState = ToggleState.Off
+                Me.btnPublishToMYMYFX.ToggleState = ToggleState.Off
             End If
 
             settingsLoaded = True
 
         Catch ex As Exception
-            GARRATORCommon.appLog.LogException(ex, "Method: LoadSettingsToControls. Ex: ", "")
+            Log.Instance.LogError(ex, "Method: LoadSettingsToControls. Ex: ", "")
         End Try
     End Sub
 

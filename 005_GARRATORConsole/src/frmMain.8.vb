@@ -22,10 +22,10 @@ Partial Public Class frmMain
 
     Private Sub FillDefaultManagerCombo()
         ' In demo mode the menu stays as it is.
-        If DEMO_MODE Then Exit Sub
+        If TRIAL Then Exit Sub
         Try
             ' Clearing first keeps repeated fills from duplicating entries.
-            Me.ComboDefaultManager.DropDownItems.Clear()
+            Me.ddbManagerName.Items.Clear()
             Dim menu As Telerik.WinControls.UI.RadMenuItem
 
             Dim tradeManagerProfiles As New BindingList(Of TradeManager)
@@ -35,11 +35,11 @@ Partial Public Class frmMain
                 menu.Text = item.ProfileName
                 menu.Tag = item
                 AddHandler menu.Click, AddressOf DefaultManagerItem_Click
-                Me.ComboDefaultManager.DropDownItems.Add(menu)
+                Me.ddbManagerName.Items.Add(menu)
             Next
         Catch ex As Exception
             ' Items added before a failure stay in the menu.
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
@@ -48,131 +48,132 @@ Partial Public Class frmMain
         Try
             ' Only wired to the RadMenuItems built in FillDefaultManagerCombo.
             Dim men As Telerik.WinControls.UI.RadMenuItem = sender
-            ComboDefaultManager.Text = men.Text
+            ddbManagerName.Text = men.Text
             ' The default is stored by profile name, not by the Tag object, so profiles sharing a
             ' name cannot be told apart.
-            Settings.DefaultManager = men.Text
+            Settings.Instance.DefaultManager = men.Text
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkManualTrades_ToggleStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkManualTrades_ToggleStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultManagerManualTrades.ToggleStateChanged
         Try
             ' Toggles raised while buttonsEnabled is False are ignored, so only changes made with
-            ' it set reach Settings.
+            ' it set reach Settings.Instance.
             If buttonsEnabled Then
-                If chkManualTrades.ToggleState = Enumerations.ToggleState.On Then
-                    Settings.UseDefaultManagerManualTrades = False
+                If chkUseDefaultManagerManualTrades.ToggleState = Enumerations.ToggleState.On Then
+                    Settings.Instance.UseDefaultManagerManualTrades = True
                 Else
-                    Settings.UseDefaultManagerManualTrades = True
+                    Settings.Instance.UseDefaultManagerManualTrades = False
                 End If
             End If
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkAutoTrades_ToggleStateChanged(sender As Object, e As EventArgs)
+    Private Sub chkAutoTrades_ToggleStateChanged(sender As Object, e As EventArgs) Handles chkUseDefaultManagerAutoTrades.ToggleStateChanged
         Try
             If buttonsEnabled Then
-                If chkAutoTrades.ToggleState = Enumerations.ToggleState.On Then
-                    Settings.UseDefaultManagerAutoTrades = True
+                If chkUseDefaultManagerAutoTrades.ToggleState = Enumerations.ToggleState.On Then
+                    Settings.Instance.UseDefaultManagerAutoTrades = True
                 Else
-                    Settings.UseDefaultManagerAutoTrades = False
+                    Settings.Instance.UseDefaultManagerAutoTrades = False
                 End If
             End If
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkPip_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If DEMO_MODE Then Exit Sub
+    Private Sub chkPip_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultTP.ToggleStateChanged, btnEditDefaultTP.Click
+        If TRIAL Then Exit Sub
         Try
-            If chkPip.IsChecked = False Then
-                Me.txtTPPips.Visibility = ElementVisibility.Collapsed
+            If chkUseDefaultTP.IsChecked = False Then
+                Me.txtDefaultTPPipsValue.Visibility = ElementVisibility.Collapsed
             Else
-                Me.txtTPPips.Visibility = ElementVisibility.Visible
+                Me.txtDefaultTPPipsValue.Visibility = ElementVisibility.Visible
                 ' Refill from the stored value first, so the parse below reads back the saved
                 ' number.
-                Me.txtTPPips.Text = Settings.DefaultTPPips.ToString
+                Me.txtDefaultTPPipsValue.Text = Settings.Instance.DefaultTPPips.ToString
             End If
-            ' Settings.DefaultTPPips is passed ByRef, so the parsed value is written back even
-            ' when the box is hidden, and a failed parse stores 0 before the message appears.
-            If Not Integer.TryParse(Me.txtTPPips.Text, Settings.DefaultTPPips) Then
-                Me.txtTPPips.SelectAll()
-                Utils.SystemMessageBox(Me, MSG.GetMessageText(Constants.UIControls.NumberFormat))
+            ' The parsed value is written back even when the box is hidden; a failed parse keeps
+            ' the stored value.
+            Dim pips As Integer
+            If Not Integer.TryParse(Me.txtDefaultTPPipsValue.Text, pips) Then
+                MessageBox.Show(Me, "The number format is not valid.")
                 Exit Sub
             End If
+            Settings.Instance.DefaultTPPips = pips
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkSL_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If DEMO_MODE Then Exit Sub
+    Private Sub chkSL_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultStopLoss.ToggleStateChanged, btnEditDefaultStopLoss.Click
+        If TRIAL Then Exit Sub
         Try
-            If chkSL.IsChecked = False Then
-                Me.txtSL.Visibility = ElementVisibility.Collapsed
+            If chkUseDefaultStopLoss.IsChecked = False Then
+                Me.txtDefaultStopLoss.Visibility = ElementVisibility.Collapsed
             Else
-                Me.txtSL.Visibility = ElementVisibility.Visible
-                Me.txtSL.Text = Settings.DefaultSLPips.ToString
+                Me.txtDefaultStopLoss.Visibility = ElementVisibility.Visible
+                Me.txtDefaultStopLoss.Text = Settings.Instance.DefaultSLPips.ToString
             End If
-            ' Settings.DefaultSLPips is passed ByRef, so the parsed value is written back even
-            ' when the box is hidden, and a failed parse stores 0 before the message appears.
-            If Not Integer.TryParse(Me.txtSL.Text, Settings.DefaultSLPips) Then
-                Me.txtSL.SelectAll()
-                Utils.SystemMessageBox(Me, MSG.GetMessageText(Constants.UIControls.NumberFormat))
+            ' The parsed value is written back even when the box is hidden; a failed parse keeps
+            ' the stored value.
+            Dim pips As Integer
+            If Not Integer.TryParse(Me.txtDefaultStopLoss.Text, pips) Then
+                MessageBox.Show(Me, "The number format is not valid.")
                 Exit Sub
             End If
+            Settings.Instance.DefaultSLPips = pips
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkSL_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs)
+    Private Sub chkSL_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs) Handles chkUseDefaultStopLoss.ToggleStateChanged
         Try
             If buttonsEnabled Then
-                If chkSL.ToggleState = Enumerations.ToggleState.On Then
-                    Settings.UseDefaultSL = True
+                If chkUseDefaultStopLoss.ToggleState = Enumerations.ToggleState.On Then
+                    Settings.Instance.UseDefaultSL = True
                 Else
-                    Settings.UseDefaultSL = False
+                    Settings.Instance.UseDefaultSL = False
                 End If
             End If
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkTP_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs)
+    Private Sub chkTP_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs) Handles chkUseDefaultTP.ToggleStateChanged
         Try
             If buttonsEnabled Then
-                If chkTP.ToggleState = Enumerations.ToggleState.On Then
-                    Settings.UseDefaultTP = True
+                If chkUseDefaultTP.ToggleState = Enumerations.ToggleState.On Then
+                    Settings.Instance.UseDefaultTP = True
                 Else
-                    Settings.UseDefaultTP = False
+                    Settings.Instance.UseDefaultTP = False
                 End If
             End If
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
-    Private Sub btnTradeSetup_Click(sender As Object, e As EventArgs)
+    Private Sub btnTradeSetup_Click(sender As Object, e As EventArgs) Handles btnMT4ConnectionWizard.Click
         Try
             Dim frm As New frmManualSetup
             ' Modeless and owned by this form; each click opens a new window.
             frm.Show(Me)
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
     Private Sub cmbAutoTradeSetup_Click(sender As Object, e As EventArgs)
         Try
-            ShowAutoTradeSetup()
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
 #Region "ADVANCED SETTINGS"
 
-    Private Sub btnAdvancedSettings_Click(sender As Object, e As EventArgs)
+    Private Sub btnAdvancedSettings_Click(sender As Object, e As EventArgs) Handles btnAdvancedSettings.Click
         Try
             Dim frm As New frmAdvancedSettings
             frm.Icon = Me.Icon
@@ -182,48 +183,47 @@ Partial Public Class frmMain
             frm = Nothing
             ' ShowDialog blocks until the window closes, so the settings are reloaded only after
             ' any edits in it are done.
-            LoadSettings()
+            LoadSettingsToControls()
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 
     Private Sub btnBasketSetup_Click(sender As Object, e As EventArgs)
         Try
-            ShowBasketSetup()
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub btnNotificationSetup_Click(sender As Object, e As EventArgs)
+    Private Sub btnNotificationSetup_Click(sender As Object, e As EventArgs) Handles RadButtonElement1.Click
         Try
             ' My.Forms reuses one default instance across clicks.
             My.Forms.frmNotifications.Icon = Me.Icon
             My.Forms.frmNotifications.Show()
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub cmbShowPeriode_ToggleStateChanged(sender As Object, e As EventArgs)
+    Private Sub cmbShowPeriode_ToggleStateChanged(sender As Object, e As EventArgs) Handles rdoFlags.ToggleStateChanged
         Try
             ' Both cube options raise this event on every change; only the one now checked writes,
             ' so CubeMode 1 goes with show and 2 with hide.
-            If cmbShowPeriode.IsChecked Then
-                Settings.CubeMode = 1
-                LoadCubeManager()
+            If rdoFlags.ToggleState = Enumerations.ToggleState.On Then
+                Settings.Instance.CubeMode = 1
+                UC_ManualTrading1.SetupViewMode()
             End If
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub cmbHidePeriode_ToggleStateChanged(sender As Object, e As EventArgs)
+    Private Sub cmbHidePeriode_ToggleStateChanged(sender As Object, e As EventArgs) Handles rdoText.ToggleStateChanged
         Try
-            If cmbHidePeriode.IsChecked Then
-                Settings.CubeMode = 2
-                LoadCubeManager()
+            If rdoText.ToggleState = Enumerations.ToggleState.On Then
+                Settings.Instance.CubeMode = 2
+                UC_ManualTrading1.SetupViewMode()
             End If
         Catch ex As Exception
-            CrashReportToServer.CrashReport(ex, MSG.previous, "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 

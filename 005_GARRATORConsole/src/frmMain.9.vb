@@ -20,7 +20,7 @@ Partial Public Class frmMain
             ' Close is used so the confirmation and cleanup in frmMain_FormClosing always apply.
             Me.Close()
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in mnuExit_Click", "")
+            Log.Instance.LogError(ex, "Error in mnuExit_Click", "")
         End Try
     End Sub
 
@@ -32,7 +32,7 @@ Partial Public Class frmMain
                 RemoveHandler CType(sender, frmProfile).FormClosing, AddressOf frmProfileClosing
             End If
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in frmProfileClosing", "")
+            Log.Instance.LogError(ex, "Error in frmProfileClosing", "")
         End Try
     End Sub
 
@@ -40,7 +40,7 @@ Partial Public Class frmMain
         Try
             Me.Close()
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in btnExit_Click", "")
+            Log.Instance.LogError(ex, "Error in btnExit_Click", "")
         End Try
     End Sub
 
@@ -48,32 +48,31 @@ Partial Public Class frmMain
         Try
             Me.Close()
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in mnuClose_Click", "")
+            Log.Instance.LogError(ex, "Error in mnuClose_Click", "")
         End Try
     End Sub
 
     Private Sub mnuMandate_Click(sender As Object, e As EventArgs)
-        pnlMandate.Visible = True
-        SelectPanel(enMainFormPanel.Mandate)
+        SelectPanel(enMainFormPanel.Settings)
     End Sub
 
-    Private Sub chkLargeCubes_Click(sender As Object, e As EventArgs)
-        ' On gives CubeSize 2, anything else gives 1. The setting is saved before the cubes are
-        ' resized.
-        If chkLargeCubes.ToggleState = ToggleState.On Then
-            Settings.Instance.CubeSize = 2
-        Else
+    Private Sub chkLargeCubes_Click(sender As Object, e As EventArgs) Handles rdoLargeCubes.ToggleStateChanged
+        ' On gives CubeSize 1 (standard), anything else gives 2 (mini). The setting is saved
+        ' before the cubes are resized.
+        If rdoLargeCubes.ToggleState = ToggleState.On Then
             Settings.Instance.CubeSize = 1
+        Else
+            Settings.Instance.CubeSize = 2
         End If
-        SaveSettings()
-        Me.ResizeCubes()
+        Settings.Save()
+        Me.UC_ManualTrading1.SetupViewMode()
     End Sub
 
     Private Sub InitializeManualTrading()
         Try
-            ucManualTrading.Initialize()
+            UC_ManualTrading1.UseOneClickTrading = Settings.Instance.Enable1ClickTrading
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in InitializeManualTrading", "")
+            Log.Instance.LogError(ex, "Error in InitializeManualTrading", "")
         End Try
     End Sub
 
@@ -91,23 +90,23 @@ Partial Public Class frmMain
     Private Sub mnuOptions_Click(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub btnClearCredentials_Click(sender As Object, e As EventArgs)
+    Private Sub btnClearCredentials_Click(sender As Object, e As EventArgs) Handles RadImageButtonElement1.Click
         Settings.Instance.Username = String.Empty
         Settings.Instance.Password = String.Empty
-        SaveSettings()
+        Settings.Save()
     End Sub
 
-    Private Sub btnLogout_Click(sender As Object, e As EventArgs)
+    Private Sub btnLogout_Click(sender As Object, e As EventArgs) Handles btnRibbonLogout.Click
         Dim logout As clsLogout
         Dim logoutThread As Thread
         ' IsConnected is cleared before the logout thread starts, so a second click goes to
         ' ShowLogin instead of starting another logout.
-        If IsConnected Then
-            IsConnected = False
-            SetConnectionState(True, False)
+        If mIsConnected Then
+            mIsConnected = False
+            UpdateP2PMenus()
             ' Logout runs on a background thread so the UI does not wait on the server, and the
             ' thread does not keep the process alive at exit.
-            logout = New clsLogout(New P2P.Server.LoginService_AsyncProxy(clientMessage, clientChannel))
+            logout = New clsLogout(New P2P.Server.LoginService_AsyncProxy(MyMessageSender, MyClient))
             logoutThread = New Thread(AddressOf logout.Logout)
             logoutThread.Name = "Logout"
             logoutThread.IsBackground = True
@@ -118,7 +117,7 @@ Partial Public Class frmMain
                 timerHeartbeat.Stop()
                 timerHeartbeat.Dispose()
             Catch ex As Exception
-                ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in btnLogout_Click", "Stopping heartbeat timer")
+                Log.Instance.LogError(ex, "Error in btnLogout_Click", "Stopping heartbeat timer")
             End Try
         Else
             ShowLogin()
@@ -126,21 +125,21 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuTrading_Click(sender As Object, e As EventArgs)
-        SelectPanel(enMainFormPanel.Trading)
-        pnlTrading.Visible = True
+        SelectPanel(enMainFormPanel.ManualTrading)
+        pnlManualTrading.Visible = True
     End Sub
 
-    Private Sub chkDebugClosedTrades_Click(sender As Object, e As EventArgs)
+    Private Sub chkDebugClosedTrades_Click(sender As Object, e As EventArgs) Handles togglebtnClosedTrades.Click
         ' An indeterminate state leaves the setting unchanged, but settings are still saved.
-        If chkDebugClosedTrades.ToggleState = ToggleState.On Then
+        If togglebtnClosedTrades.ToggleState = ToggleState.On Then
             Settings.Instance.Debug_ProcessClosedTrades = True
-        ElseIf chkDebugClosedTrades.ToggleState = ToggleState.Off Then
+        ElseIf togglebtnClosedTrades.ToggleState = ToggleState.Off Then
             Settings.Instance.Debug_ProcessClosedTrades = False
         End If
-        SaveSettings()
+        Settings.Save()
     End Sub
 
-    Private Sub btnNewMandate_Click(sender As Object, e As EventArgs)
+    Private Sub btnNewMandate_Click(sender As Object, e As EventArgs) Handles btnEditMandate1.Click
         ' One frmMandateNew instance is created once and shown again on later clicks.
         If mandateNew Is Nothing Then
             mandateNew = New frmMandateNew()
@@ -152,23 +151,23 @@ Partial Public Class frmMain
     Private Sub chkOption_ToggleStateChanged(sender As Object, args As Telerik.WinControls.UI.StateChangedEventArgs)
         Try
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in chkOption_ToggleStateChanged", "")
+            Log.Instance.LogError(ex, "Error in chkOption_ToggleStateChanged", "")
         End Try
     End Sub
 
-    Private Sub rbMandateOn_Click(sender As Object, e As EventArgs)
+    Private Sub rbMandateOn_Click(sender As Object, e As EventArgs) Handles rdoMandateOn.ToggleStateChanged
         ' Only a button that ends up On writes the setting, so a click that leaves it Off changes
         ' nothing.
-        If rbMandateOn.ToggleState = ToggleState.On Then
+        If rdoMandateOn.ToggleState = ToggleState.On Then
             Settings.Instance.MandateEnabled = True
-            SaveSettings()
+            Settings.Save()
         End If
     End Sub
 
-    Private Sub rbMandateOff_Click(sender As Object, e As EventArgs)
-        If rbMandateOff.ToggleState = ToggleState.On Then
+    Private Sub rbMandateOff_Click(sender As Object, e As EventArgs) Handles rdoMandateOff.ToggleStateChanged
+        If rdoMandateOff.ToggleState = ToggleState.On Then
             Settings.Instance.MandateEnabled = False
-            SaveSettings()
+            Settings.Save()
         End If
     End Sub
 
@@ -176,14 +175,14 @@ Partial Public Class frmMain
         Try
             Dim value As Double = CDbl("0")
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in btnTest_Click", "Conversion test")
+            Log.Instance.LogError(ex, "Error in btnTest_Click", "Conversion test")
         End Try
     End Sub
 
     Private Sub btnRefresh_Click(sender As Object, e As EventArgs)
         Try
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in btnRefresh_Click", "")
+            Log.Instance.LogError(ex, "Error in btnRefresh_Click", "")
         End Try
     End Sub
 
@@ -191,7 +190,7 @@ Partial Public Class frmMain
     ''' Every exit path ends here. Unless forcedShutdown is set, the user must confirm; answering No
     ''' sets e.Cancel so the form stays open.
     ''' </summary>
-    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim result As MsgBoxResult
         Dim logout As clsLogout
         Dim logoutThread As Thread
@@ -199,37 +198,23 @@ Partial Public Class frmMain
             If Not forcedShutdown Then
                 result = MsgBox("Do you want to exit?", MsgBoxStyle.YesNo, "Exit")
                 If result = MsgBoxResult.Yes Then
-                    ' Monitors are stopped before the data layer is marked not running and saved,
-                    ' so no monitor writes to trades after the save.
-                    ucMonitor.StopAll()
                     If RootManager.Instance.DataManager IsNot Nothing Then
-                        For Each trade As Trade In RootManager.Instance.DataManager.OpenTrades
-                            If trade.TradeMonitor IsNot Nothing Then
-                                ' Trades without a monitor are skipped. StopMonitoring is keyed by
-                                ' the ticket as a string.
-                                trade.TradeMonitor.StopMonitoring(trade.Ticket.ToString())
-                                trade.TradeMonitor.Close()
-                            End If
-                        Next
                         RootManager.Instance.DataManager.IsRunning = False
-                        RootManager.Instance.DataManager.Save()
-                        RootManager.Instance.Shutdown()
+                        RootManager.Instance.Stop()
                     End If
                     ' A logout failure is swallowed so the shutdown steps below still run.
                     Try
-                        logout = New clsLogout(New P2P.Server.LoginService_AsyncProxy(clientMessage, clientChannel))
+                        logout = New clsLogout(New P2P.Server.LoginService_AsyncProxy(MyMessageSender, MyClient))
                         logoutThread = New Thread(AddressOf logout.Logout)
                         logoutThread.Name = "Logout"
                         logoutThread.IsBackground = True
                         logoutThread.Start()
                     Catch ex As Exception
                     End Try
-                    tmrRefresh.Enabled = False
-                    tmrRefresh.Dispose()
                     ' The handler is detached before Shutdown, so errors raised while manual
                     ' trading shuts down do not reach this form.
-                    RemoveHandler ucManualTrading.ErrorOccurred, AddressOf ManualTradingError
-                    ucManualTrading.Shutdown()
+                    RemoveHandler UC_ManualTrading1.ErrorOccurred, AddressOf ManualTradingError
+                    UC_ManualTrading1.ShutDown()
                     e.Cancel = False
                     Return
                 End If
@@ -239,22 +224,20 @@ Partial Public Class frmMain
             ' With forcedShutdown set, no confirmation is asked and the monitor and save steps
             ' above are not run.
             Try
-                logout = New clsLogout(New P2P.Server.LoginService_AsyncProxy(clientMessage, clientChannel))
+                logout = New clsLogout(New P2P.Server.LoginService_AsyncProxy(MyMessageSender, MyClient))
                 logoutThread = New Thread(AddressOf logout.Logout)
                 logoutThread.Name = "Logout"
                 logoutThread.IsBackground = True
                 logoutThread.Start()
             Catch ex As Exception
             End Try
-            tmrRefresh.Enabled = False
-            tmrRefresh.Dispose()
             RootManager.Instance.DataManager.IsRunning = False
-            RemoveHandler ucManualTrading.ErrorOccurred, AddressOf ManualTradingError
-            ucManualTrading.Shutdown()
-            RootManager.Instance.Shutdown()
+            RemoveHandler UC_ManualTrading1.ErrorOccurred, AddressOf ManualTradingError
+            UC_ManualTrading1.ShutDown()
+            RootManager.Instance.Stop()
             e.Cancel = False
         Catch ex As Exception
-            ExceptionLogger.LogException(ExceptionLogger.Logger, ex, "Error in frmMain_FormClosing", "")
+            Log.Instance.LogError(ex, "Error in frmMain_FormClosing", "")
         End Try
     End Sub
 
