@@ -56,8 +56,8 @@ Partial Public Class frmMain
 			Return mLoginComplete
 		End Get
 		Set(value As Boolean)
-			' Servers can be Nothing before the root manager is populated. In that case only the
-			' form state changes.
+			' DataManager is Nothing before a session starts. In that case only the form state
+			' changes.
 			If RootManager.Instance.DataManager IsNot Nothing Then
 				RootManager.Instance.DataManager.IsAuthenticated = value
 			End If

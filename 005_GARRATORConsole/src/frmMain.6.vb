@@ -219,8 +219,8 @@ Partial Public Class frmMain
     Private Sub LoadP2PSessionThread()
         Try
 
-            ' The friends lists come back through their own callbacks. Channel and socket errors
-            ' are dropped without logging.
+            ' The friends lists are read on this thread and shown on the UI thread. Channel and
+            ' socket errors are dropped without logging.
             FriendsInformationList()
 
         Catch ex As SuperChannelException

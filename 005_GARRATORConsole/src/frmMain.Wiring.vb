@@ -153,6 +153,12 @@ Partial Public Class frmMain
         UC_ManualTrading1.Symbols = Globals.GetSymbols()
     End Sub
 
+    ''' <summary>Brings the window back from the tray (Form1_Resize hides it when minimised).</summary>
+    Private Sub nfiGARRATOR_DoubleClick(sender As Object, e As EventArgs) Handles nfiGARRATOR.DoubleClick
+        Show()
+        WindowState = FormWindowState.Normal
+    End Sub
+
     Private Sub btnGoToTrading_Click(sender As Object, e As EventArgs) Handles btnGoToTrading.Click
         ribtabManualTrading.IsSelected = True
         SelectPanel(enMainFormPanel.ManualTrading)
