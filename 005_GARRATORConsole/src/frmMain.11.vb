@@ -171,7 +171,7 @@ Partial Public Class frmMain
 
         ' With auto trading off, the close is not sent and nothing is logged.
         If Settings.Instance.AutoTradingEnabled Then
-            closeSender = New clsCloseSignalSender(MyRemoteSender, RootManager.Instance.DataManager.Account.AccountNumber, signalTrade.Ticket, 0, "")
+            closeSender = New clsCloseSignalSender(MyRemoteSender, RootManager.Instance.DataManager.Account.AccountNumber, signalTrade.Ticket, signalTrade.OrderClosePrice, "")
             ' Each signal gets its own thread, so signals sent close together may reach the server
             ' in any order.
             senderThread = New Thread(AddressOf closeSender.CloseSignal)

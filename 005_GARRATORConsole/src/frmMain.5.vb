@@ -212,6 +212,7 @@ Partial Public Class frmMain
 			Try
 				' If this fails, construction continues and MyRemoteSender stays Nothing.
 				MyRemoteSender = New GARRATOR.P2P.Server.GARRATOR_P2PService_AsyncProxy(Me.MyMessageSender, Me.MyClient)
+				P2PServer = New GARRATOR.P2P.Server.P2P_PublicationService_AsyncProxy(Me.MyMessageSender, Me.MyClient)
 			Catch ex As Exception
 				Log.Instance.LogError(ex, "frmMain.New", "")
 			End Try

@@ -207,6 +207,21 @@ Partial Public Class frmMain
         RadLabelElement5.Text = account.AccountNumber.ToString()
         RadLabelElement6.Text = account.AccountCompany
         RadLabelElement7.Text = CurrentAccountType
+        ' The P2P server says whether the account may be used and which broker sites to show.
+        If mIsConnected Then
+            Dim notifier As New GARRATOR.P2P.clsAccountConnectedNotifier(MyRemoteSender, account.AccountNumber.ToString(), account.IsDemo, account.AccountCompany)
+            AddHandler notifier.AuthorizationComplete, AddressOf AccountAuthorizationComplete
+            notifier.AccountConnected()
+        End If
+    End Sub
+
+    Private Sub AccountAuthorizationComplete(isAuthorized As Boolean, allowAutoTrading As Boolean, allowEducation As Boolean, allowFriends As Boolean, allowShop As Boolean, lastTicketNumber As Integer, urlList As BrokerWebURL())
+        If InvokeRequired Then
+            BeginInvoke(New Action(Of Boolean, Boolean, Boolean, Boolean, Boolean, Integer, BrokerWebURL())(AddressOf AccountAuthorizationComplete), isAuthorized, allowAutoTrading, allowEducation, allowFriends, allowShop, lastTicketNumber, urlList)
+            Return
+        End If
+        RootManager.Instance.DataManager.IsAuthorisedBroker = isAuthorized
+        LoadCompanyWebReal(True, False, False, False, False, 0, urlList)
     End Sub
 
     Private Sub MarginChanged(margin As Double)
@@ -288,10 +303,11 @@ Partial Public Class frmMain
         If Settings.Instance.OCOIsOn Then RootManager.Instance.DataManager.AddOCO(New OrderCancelsOrder With {.Symbol = symbol, .Order1Trade = trade1, .Order2Trade = trade2})
     End Sub
 
-    ''' <summary>The account figures go to the REST server (the session timer calls this).</summary>
+    ''' <summary>The account figures and open trades go to the P2P and REST servers (the session timer calls this).</summary>
     Private Sub PublishBrokerCheckups()
         Dim dm = RootManager.Instance.DataManager
         Dim a = dm.Account
+        Call New GARRATOR.P2P.clsAccountPublisher(P2PServer, MyMessageSender, MyClient, a.Balance, a.Equity, a.Margin, a.FreeMargin, a.Profit, a.AccountNumber, a.BrokerName, dm.OpenTrades, a.dblFloatingAccountPercent, dm.GetTotalRisk(), a.AccountType, a.AccountCurrency).Publish()
         Call New GARRATOR.Base.Rest.AccountSnapshotPublisher(a.Balance, a.Equity, a.Margin, a.FreeMargin, a.Profit, a.AccountNumber, a.BrokerName, dm.OpenTrades, a.dblFloatingAccountPercent, dm.GetTotalRisk(), a.AccountType, a.AccountCurrency).Publish()
     End Sub
 
