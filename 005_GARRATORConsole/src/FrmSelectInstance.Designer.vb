@@ -85,13 +85,13 @@ Partial Class FrmSelectInstance
         GridViewCommandColumn1.TextAlignment = System.Drawing.ContentAlignment.MiddleCenter
         GridViewCommandColumn1.UseDefaultText = True
         GridViewCommandColumn1.Width = 100
-        GridViewTextBoxColumn1.FieldName = "Login"
+        GridViewTextBoxColumn1.FieldName = "AccountNumber"
         GridViewTextBoxColumn1.HeaderText = "Login"
         GridViewTextBoxColumn1.MaxWidth = 100
         GridViewTextBoxColumn1.MinWidth = 100
         GridViewTextBoxColumn1.Name = "column2"
         GridViewTextBoxColumn1.Width = 100
-        GridViewTextBoxColumn2.FieldName = "Server"
+        GridViewTextBoxColumn2.FieldName = "AccountCompany"
         GridViewTextBoxColumn2.HeaderText = "Server"
         GridViewTextBoxColumn2.MinWidth = 200
         GridViewTextBoxColumn2.Name = "column3"
@@ -103,7 +103,7 @@ Partial Class FrmSelectInstance
         GridViewTextBoxColumn3.MinWidth = 110
         GridViewTextBoxColumn3.Name = "column4"
         GridViewTextBoxColumn3.Width = 110
-        GridViewTextBoxColumn4.FieldName = "Description"
+        GridViewTextBoxColumn4.FieldName = "TerminalPath"
         GridViewTextBoxColumn4.HeaderText = "Description"
         GridViewTextBoxColumn4.MinWidth = 150
         GridViewTextBoxColumn4.Name = "column5"

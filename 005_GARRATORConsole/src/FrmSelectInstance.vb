@@ -51,16 +51,17 @@ Public Class FrmSelectInstance
     Private Sub rgAvailableInstances_CommandCellClick(sender As Object, e As EventArgs) Handles rgAvailableInstances.CommandCellClick
         Dim args As GridViewCellEventArgs = TryCast(e, GridViewCellEventArgs)
         Dim selected As MT4Gateway = CType(args.Row.DataBoundItem, MT4Gateway)
-        ' Only a Connected gateway closes the dialog with OK; any other state leaves it open.
-        If selected.State = MT4State.Connected Then
+        ' Only a free (Available) or already held (Connected) gateway closes the dialog with OK;
+        ' any other state leaves it open.
+        If selected.State = MT4State.Available OrElse selected.State = MT4State.Connected Then
             SelectedGateway = selected
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         ElseIf selected.State = MT4State.Busy Then
             MessageBox.Show("Instance is busy!", "Not Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        ElseIf selected.State = MT4State.Disconnected Then
+        ElseIf selected.State = MT4State.EaNotConnected Then
             MessageBox.Show("Instance is disconnected!", "Not Available", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        ElseIf selected.State = MT4State.Failed Then
+        ElseIf selected.State = MT4State.None Then
             MessageBox.Show("Instance is not available!", "Not Available", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub

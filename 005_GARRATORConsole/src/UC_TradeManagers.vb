@@ -193,7 +193,7 @@ Public Class UC_TradeManagers
 
         frm = New frmTradeManager
         frm.TradeManager = tm
-        fr = frm.ShowDialog(Me, enTradeManagerFormLoadMode.EditProfile)
+        fr = frm.ShowDialog(Me, enTradeManagerFormLoadMode.EditManager)
 
         If fr = DialogResult.Yes Then
           Globals.SaveTradeManagerProfile(frm.TradeManager)
@@ -212,7 +212,7 @@ Public Class UC_TradeManagers
 
     Dim frm As New frmTradeManager
 
-    frm.ShowDialog(Me, enTradeManagerFormLoadMode.AddProfile)
+    frm.ShowDialog(Me, enTradeManagerFormLoadMode.SaveManager)
 
     ' Only Yes counts as acceptance. Any other result discards the new profile without saving or
     ' raising the event.
@@ -232,7 +232,7 @@ Public Class UC_TradeManagers
       ' A fresh list on each refresh replaces the whole data source rather than patching rows.
       Dim mgrs As New System.ComponentModel.BindingList(Of TradeManager)
 
-      Dim FolderPath As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "TradeManagers")
+      Dim FolderPath As String = IO.Path.Combine(My.Application.Info.DirectoryPath, GARRATOR.Base.StringTable.TRADE_MANAGER_DIRECTORY)
       Dim di As New IO.DirectoryInfo(FolderPath)
       ' Every file in the folder becomes a row, whatever its extension. If the folder is missing,
       ' or any one file fails to load, the whole refresh stops and is logged, and the grid keeps
