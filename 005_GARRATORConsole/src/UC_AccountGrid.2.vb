@@ -20,11 +20,11 @@ Partial Public Class UC_AccountGrid
             ' File.Delete does not throw when the file is absent, so a reset also works before any
             ' layout was saved.
             System.IO.File.Delete(GARRATOR.Base.Paths.LayoutFile)
-            Me.BuildControl()
-            SaveLayout(Me, GARRATOR.Base.Paths.LayoutFile)
+            Me.SetupGrid()
+            SaveLayout()
             _BlockColumnsStore = True
         Catch ex As System.Exception
-            Log(System.Reflection.MethodBase.GetCurrentMethod(), ex, "184961", "")
+            Log.Instance.LogError(ex, "184961", "")
         End Try
     End Sub
 

@@ -19,22 +19,20 @@ Partial Public Class UC_AccountGrid
             ' If e is not a GridViewCellEventArgs, args is Nothing and the next line throws.
             ' The outer Catch then logs it.
             Dim args As GridViewCellEventArgs = TryCast(e, GridViewCellEventArgs)
-            ' CInt throws if the cell value is not numeric, so no action runs for that row.
-            ' The value is only handed to dialogs as RowIndex and is never used to look up the
-            ' trade, which comes from DataBoundItem.
-            Dim rowIndex As Integer = CInt(args.Row.Cells("").Value)
+            ' The row index is only handed to dialogs as RowIndex and is never used to look up
+            ' the trade, which comes from DataBoundItem.
+            Dim rowIndex As Integer = args.Row.Index
             Dim trd As Base.Trade = CType(args.Row.DataBoundItem, Base.Trade)
-            If (args.Column.Name = "") Then
-                TradeActionManager.Instance.Execute(New Base.TradeActions.BreakEvenTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd))
+            If (args.Column.Name = colBreakEven.Name) Then
+                Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.BreakEvenTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd))
                 Return
             End If
-            If (args.Column.Name = "") Then
+            If (args.Column.Name = colSetTPSL.Name) Then
                 ' Only buy and sell count as open market trades here. Any other direction goes
                 ' to the pending-order editor below.
                 If (trd.Direction = Base.TradeDirection.buy Or trd.Direction = Base.TradeDirection.sell) Then
                     Dim frm As frmSetTPSLPips = New frmSetTPSLPips()
                     frm.Ticket = trd.Ticket
-                    frm.SocketId = trd.SocketId
                     Dim res As DialogResult = frm.ShowDialog()
                     If (res = Windows.Forms.DialogResult.Yes) Then
                         Dim doTP As Boolean = False
@@ -51,11 +49,11 @@ Partial Public Class UC_AccountGrid
                         ' Setting both sides is sent as one combined action rather than two
                         ' separate ones.
                         If (doSL And doTP) Then
-                            TradeActionManager.Instance.Execute(New Base.TradeActions.StopLossTakeProfitTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.StopLossPipType.Pips, frm.StopLossPips, 0, Base.TakeProfitPipType.Pips, frm.TakeProfitPips, 0))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.StopLossTakeProfitTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.StopLossPipType.FromOrderOpenPrice, frm.StopLossPips, 0, Base.TakeProfitPipType.FromOrderOpenPrice, frm.TakeProfitPips, 0))
                         ElseIf (doTP And doSL = False) Then
-                            TradeActionManager.Instance.Execute(New Base.TradeActions.TakeProfitTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.TakeProfitPipType.Pips, frm.TakeProfitPips, 0))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.TakeProfitTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.TakeProfitPipType.FromOrderOpenPrice, frm.TakeProfitPips, 0))
                         ElseIf (doTP = False And doSL) Then
-                            TradeActionManager.Instance.Execute(New Base.TradeActions.StopLossTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.StopLossPipType.Pips, frm.StopLossPips, 0))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.StopLossTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.StopLossPipType.FromOrderOpenPrice, frm.StopLossPips, 0))
                         End If
                     End If
                 Else
@@ -63,27 +61,26 @@ Partial Public Class UC_AccountGrid
                     Dim newValues As frmModifyPending = New frmModifyPending()
                     newValues.RowIndex = rowIndex
                     newValues.Symbol = trd.Symbol
-                    newValues.Price = trd.OpenPrice
-                    newValues.StopLoss = trd.SL
-                    newValues.TakeProfit = trd.TP
-                    newValues.Expiration = trd.Expiration
+                    newValues.Price = trd.OrderOpenPrice
+                    newValues.StopLoss = trd.OrderStopLoss
+                    newValues.TakeProfit = trd.OrderTakeProfit
                     ' Only Yes applies the edit. Any other result, including closing the
                     ' dialog, leaves the order as it was.
                     Dim reply As DialogResult = newValues.ShowDialog(Me)
                     If (reply = Windows.Forms.DialogResult.Yes) Then
-                        TradeActionManager.Instance.Execute(New Base.TradeActions.ModifyTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd, trd.Symbol, newValues.Price, newValues.StopLoss, newValues.TakeProfit))
+                        Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.ModifyTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, trd.Symbol, newValues.Price, newValues.StopLoss, newValues.TakeProfit))
                     End If
                 End If
                 Return
             End If
-            If (args.Column.Name = "") Then
-                Dim action As Base.TradeActions.CloseTradeAction = New Base.TradeActions.CloseTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd)
+            If (args.Column.Name = colClose.Name) Then
+                Dim action As Base.TradeActions.CloseTradeAction = New Base.TradeActions.CloseTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd)
                 ' The handler is attached before Execute, so a Completed raised while Execute
                 ' runs still reaches CloseAction_Completed.
-                AddHandler action.Completed, AddressOf Me.CloseAction_Completed
+                AddHandler action.Completed, AddressOf Me.tm_TradeClosed
                 ' The cell is only disabled when Execute reports that the action was accepted.
                 ' If it was refused, the user can click again.
-                If (TradeActionManager.Instance.Execute(action)) Then
+                If (Base.TradeActions.TradeActionsManager.Instance.Enqueue(action)) Then
                     Dim cell As GridCommandCellElement = CType(sender, GridCommandCellElement)
                     ' Disabling the cell blocks a second close request on the same trade while
                     ' the first is running. IsClosing and the two property-change handlers
@@ -91,49 +88,49 @@ Partial Public Class UC_AccountGrid
                     cell.Enabled = False
                     trd.IsClosing = True
                     cell.Tag = trd
-                    trd.Element = cell
-                    AddHandler cell.RadPropertyChanged, AddressOf me_PropertyChanged
-                    AddHandler trd.PropertyChanged, AddressOf trd_PropertyChanged
+                    trd.BoundControl = cell
+                    AddHandler cell.RadPropertyChanged, AddressOf GridCommandCellElement_PropertyChanged
+                    AddHandler trd.PropertyChanged, AddressOf Trade_PropertyChanged
                 End If
                 Return
             End If
-            If (args.Column.Name = "") Then
+            If (args.Column.Name = colPartialClose.Name) Then
                 ' This inner Try also catches MT4DisconnectedException. A disconnect during a
                 ' partial close is therefore logged, unlike in the other branches.
                 Try
                     Dim act As frmPartialClose = New frmPartialClose()
-                    act.Units = trd.NetUnits
+                    act.Units = trd.LotSize
                     Dim res As DialogResult = act.ShowDialog(Me)
                     If (res = Windows.Forms.DialogResult.Yes) Then
                         ' A zero close size is rejected with a message box instead of being
                         ' sent.
                         If (act.CloseUnits > 0D) Then
-                            TradeActionManager.Instance.Execute(New Base.TradeActions.PartialCloseTradeAction(CType(Base.RootManager.Instance.ActiveBroker.MetaTrader, MetaTraderApi.MetaTrader), trd, CType(Base.RootManager.Instance.ActiveBroker.Account, Base.MetaTraderAccount), act.CloseUnits, False, False, False, False))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.PartialCloseTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, CType(Base.RootManager.Instance.DataManager.Account, Base.MetaTraderAccount), act.CloseUnits, False, False, False, False))
                         Else
                             MessageBox.Show("", "", MessageBoxButtons.OK)
                         End If
                     End If
                 Catch exp As Exception
-                    ErrorHandler.HandleException(Logging.Log, exp, "", "")
+                    Base.Log.Instance.LogError(exp, "", "")
                 End Try
                 Return
             End If
-            If (args.Column.Name = "") Then
+            If (args.Column.Name = colTradeManager.Name) Then
                 Dim act As frmTradeManager = New frmTradeManager()
                 act.RowIndex = rowIndex
-                act.Units = trd.NetUnits
+                act.Units = trd.LotSize
                 act.Symbol = trd.Symbol
                 ' MinLot comes from the gateway for this symbol, so the dialog can check lot
                 ' sizes against the broker's minimum.
-                act.MinLot = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                act.MinLot = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                 Dim res As DialogResult
-                ' A trade tied to a trade room loads its settings from that room. Otherwise
-                ' the dialog loads from SQL and preferences.
-                If (CType(args.Row.DataBoundItem, Base.Trade).TradeRoom IsNot Nothing) Then
-                    act.TradeRoom = CType(args.Row.DataBoundItem, Base.Trade).TradeRoom
-                    res = act.ShowDialog(Me, Base.enTradeManagerFormLoadMode.TradeRoom)
+                ' A trade that already has a trade manager opens it for viewing. Otherwise the
+                ' dialog sets a new manager.
+                If (CType(args.Row.DataBoundItem, Base.Trade).Manager IsNot Nothing) Then
+                    act.TradeManager = CType(args.Row.DataBoundItem, Base.Trade).Manager
+                    res = act.ShowDialog(Me, Base.enTradeManagerFormLoadMode.ViewCurrentManager)
                 Else
-                    res = act.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SQLAndPrefs)
+                    res = act.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SetManager)
                 End If
                 ' Yes applies the settings and Abort removes the trade manager from the trade.
                 ' Any other result changes nothing.
@@ -147,8 +144,8 @@ Partial Public Class UC_AccountGrid
                 End If
             ElseIf (args.Column.Name = "") Then
                 Dim TrdMng As frmTradeManager = New frmTradeManager()
-                TrdMng.Units = trd.NetUnits
-                Dim lng As Double = trd.NetUnits
+                TrdMng.Units = trd.LotSize
+                Dim lng As Double = trd.LotSize
                 Dim LotsToTPOne As Double
                 Dim LotsToTPTwo As Double
                 Dim LotsToTPThree As Double
@@ -160,9 +157,9 @@ Partial Public Class UC_AccountGrid
                 ' This is an exact Double comparison. Only a trade whose size equals the
                 ' minimum lot is left as one target, with the other three targets hidden. Any
                 ' other size, larger or not, goes through the four-way split below.
-                If (CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT) = lng) Then
+                If (Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT) = lng) Then
                     TPOne = True
-                    LotsToTPOne = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                    LotsToTPOne = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                     TrdMng.txtLot2.Visible = False
                     TrdMng.txtLot3.Visible = False
                     TrdMng.txtLot4.Visible = False
@@ -180,8 +177,8 @@ Partial Public Class UC_AccountGrid
                     ' 0.01 and 2 lot digits: 0.25 / 0.25 / 0.25, and then the remaining 0.25
                     ' is not above 0.25, so target four takes it.
                     Dim calculatedLot As Double = lng / 4
-                    If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                        LotsToTPOne = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                    If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                        LotsToTPOne = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                     Else
                         LotsToTPOne = calculatedLot
                     End If
@@ -189,46 +186,46 @@ Partial Public Class UC_AccountGrid
                     ' is a size the broker can accept. LotsLeft is reduced by the rounded
                     ' amount, which keeps the later targets consistent with what was actually
                     ' assigned.
-                    LotsToTPOne = Math.Round(LotsToTPOne, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPOne = Math.Round(LotsToTPOne, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPOne
 
                     ' Example with NetUnits 0.03 and minimum lot 0.01: a quarter is 0.0075,
                     ' below the minimum, so targets one to three take 0.01 each. Target four
                     ' gets only the floating-point residue, which rounds to 0.
                     If (LotsLeft > calculatedLot) Then
-                        If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                            LotsToTPTwo = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                        If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                            LotsToTPTwo = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                         Else
                             LotsToTPTwo = calculatedLot
                         End If
                     Else
                         LotsToTPTwo = LotsLeft
                     End If
-                    LotsToTPTwo = Math.Round(LotsToTPTwo, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPTwo = Math.Round(LotsToTPTwo, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPTwo
 
                     If (LotsLeft > calculatedLot) Then
-                        If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                            LotsToTPThree = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                        If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                            LotsToTPThree = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                         Else
                             LotsToTPThree = calculatedLot
                         End If
                     Else
                         LotsToTPThree = LotsLeft
                     End If
-                    LotsToTPThree = Math.Round(LotsToTPThree, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPThree = Math.Round(LotsToTPThree, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPThree
 
                     If (LotsLeft > calculatedLot) Then
-                        If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                            LotsToTPFour = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                        If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                            LotsToTPFour = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                         Else
                             LotsToTPFour = calculatedLot
                         End If
                     Else
                         LotsToTPFour = LotsLeft
                     End If
-                    LotsToTPFour = Math.Round(LotsToTPFour, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPFour = Math.Round(LotsToTPFour, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPFour
 
                     ' A target whose rounded lot is 0 is switched off, and its radio button is
@@ -275,9 +272,9 @@ Partial Public Class UC_AccountGrid
                     .txtComments.Text = ""
                 End With
                 TrdMng.RowIndex = rowIndex
-                ' This path always loads from SQL and preferences and never from a trade room.
+                ' This path always sets a new manager and never opens the trade's current one.
                 ' Unlike the other trade-manager branch, it has no Abort handling.
-                Dim res As DialogResult = TrdMng.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SQLAndPrefs)
+                Dim res As DialogResult = TrdMng.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SetManager)
                 If (res = Windows.Forms.DialogResult.Yes) Then
                     CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, TrdMng.TradeSettings)
                     Return
@@ -287,8 +284,8 @@ Partial Public Class UC_AccountGrid
                 ' floor, rounding at each step, and the remainder going to the first target at
                 ' or below a quarter. The two copies must be changed together to stay in step.
                 Dim TrdMng As frmTradeManager = New frmTradeManager()
-                TrdMng.Units = trd.NetUnits
-                Dim lng As Double = trd.NetUnits
+                TrdMng.Units = trd.LotSize
+                Dim lng As Double = trd.LotSize
                 Dim LotsToTPOne As Double
                 Dim LotsToTPTwo As Double
                 Dim LotsToTPThree As Double
@@ -297,9 +294,9 @@ Partial Public Class UC_AccountGrid
                 Dim TPTwo As Boolean
                 Dim TPThree As Boolean
                 Dim TPFour As Boolean
-                If (CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT) = lng) Then
+                If (Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT) = lng) Then
                     TPOne = True
-                    LotsToTPOne = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                    LotsToTPOne = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                     TrdMng.txtLot2.Visible = False
                     TrdMng.txtLot3.Visible = False
                     TrdMng.txtLot4.Visible = False
@@ -314,48 +311,48 @@ Partial Public Class UC_AccountGrid
                     ' The quarter is taken from the unrounded size, and every later step is
                     ' compared against it. It is not recomputed from LotsLeft.
                     Dim calculatedLot As Double = lng / 4
-                    If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                        LotsToTPOne = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                    If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                        LotsToTPOne = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                     Else
                         LotsToTPOne = calculatedLot
                     End If
-                    LotsToTPOne = Math.Round(LotsToTPOne, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPOne = Math.Round(LotsToTPOne, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPOne
 
                     If (LotsLeft > calculatedLot) Then
-                        If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                            LotsToTPTwo = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                        If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                            LotsToTPTwo = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                         Else
                             LotsToTPTwo = calculatedLot
                         End If
                     Else
                         LotsToTPTwo = LotsLeft
                     End If
-                    LotsToTPTwo = Math.Round(LotsToTPTwo, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPTwo = Math.Round(LotsToTPTwo, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPTwo
 
                     If (LotsLeft > calculatedLot) Then
-                        If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                            LotsToTPThree = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                        If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                            LotsToTPThree = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                         Else
                             LotsToTPThree = calculatedLot
                         End If
                     Else
                         LotsToTPThree = LotsLeft
                     End If
-                    LotsToTPThree = Math.Round(LotsToTPThree, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPThree = Math.Round(LotsToTPThree, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPThree
 
                     If (LotsLeft > calculatedLot) Then
-                        If (calculatedLot < CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)) Then
-                            LotsToTPFour = CType(Me.ParentForm, frmMain).GatewayAPIConnector.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MODE_MINLOT)
+                        If (calculatedLot < Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)) Then
+                            LotsToTPFour = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
                         Else
                             LotsToTPFour = calculatedLot
                         End If
                     Else
                         LotsToTPFour = LotsLeft
                     End If
-                    LotsToTPFour = Math.Round(LotsToTPFour, Me.GetLotDigits(trd.Symbol), MidpointRounding.AwayFromZero)
+                    LotsToTPFour = Math.Round(LotsToTPFour, Me.GetMinLotDecimalPlace(trd.Symbol), MidpointRounding.AwayFromZero)
                     LotsLeft -= LotsToTPFour
 
                     If (LotsToTPOne > 0) Then TPOne = True Else TPOne = False
@@ -399,14 +396,14 @@ Partial Public Class UC_AccountGrid
                 TrdMng.RowIndex = rowIndex
                 ' Only Yes applies the settings. Any other result leaves the trade without a
                 ' trade manager change.
-                Dim res As DialogResult = TrdMng.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SQLAndPrefs)
+                Dim res As DialogResult = TrdMng.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SetManager)
                 If (res = Windows.Forms.DialogResult.Yes) Then
                     CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, TrdMng.TradeSettings)
                 End If
             End If
         Catch ex As Base.MT4DisconnectedException
         Catch ex As Exception
-            ErrorHandler.HandleException(Logging.Log, ex, "", "")
+            Base.Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 End Class

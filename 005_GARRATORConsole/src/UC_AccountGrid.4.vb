@@ -8,7 +8,7 @@ Partial Public Class UC_AccountGrid
     ''' <summary>
     ''' Maps each symbol list to the command cell disabled while its close is queued.
     ''' </summary>
-    Private _CommandCellElements As Dictionary(Of TicketsBySymbolList, GridCommandCellElement)
+    Private _CommandCellElements As New Dictionary(Of TicketsBySymbolList, GridCommandCellElement)
 
 #End Region
 
@@ -17,17 +17,17 @@ Partial Public Class UC_AccountGrid
 
         Try
 
-            pnlHeader.ForeColor = SystemColors.ControlText
+            pageNetPosition.ForeColor = SystemColors.ControlText
 
             ' The grid is a read-only list with no header row, grouping or filter row.
-            Dim template As MasterGridViewTemplate = grid.MasterGridViewTemplate
+            Dim template As MasterGridViewTemplate = RG_SymbolSummary.MasterGridViewTemplate
             template.AllowAddNewRow = False
             template.AllowDeleteRow = False
             template.EnableGrouping = False
             template.ShowFilteringRow = False
             template.ShowColumnHeaders = False
 
-            grid.DataSource = Nothing
+            RG_SymbolSummary.DataSource = Nothing
 
             Dim vecSymbol As GridViewTextBoxColumn = New GridViewTextBoxColumn
             vecSymbol.FieldName = ""
@@ -37,7 +37,7 @@ Partial Public Class UC_AccountGrid
             vecSymbol.MaxWidth = 80
             vecSymbol.Width = 60
             vecSymbol.HeaderTextAlignment = ContentAlignment.MiddleCenter
-            grid.MasterGridViewTemplate.Columns.Add(vecSymbol)
+            RG_SymbolSummary.MasterGridViewTemplate.Columns.Add(vecSymbol)
 
             Dim vecLots As GridViewDecimalColumn = New GridViewDecimalColumn
             vecLots.FieldName = ""
@@ -47,7 +47,7 @@ Partial Public Class UC_AccountGrid
             vecLots.MinWidth = 60
             vecLots.Width = 60
             vecLots.HeaderTextAlignment = ContentAlignment.MiddleCenter
-            grid.MasterGridViewTemplate.Columns.Add(vecLots)
+            RG_SymbolSummary.MasterGridViewTemplate.Columns.Add(vecLots)
 
             Dim vecComment As GridViewTextBoxColumn = New GridViewTextBoxColumn
             vecComment.FieldName = ""
@@ -56,7 +56,7 @@ Partial Public Class UC_AccountGrid
             vecComment.MinWidth = 60
             vecComment.Width = 60
             vecComment.HeaderTextAlignment = ContentAlignment.MiddleCenter
-            grid.MasterGridViewTemplate.Columns.Add(vecComment)
+            RG_SymbolSummary.MasterGridViewTemplate.Columns.Add(vecComment)
 
             Dim vecCommand As GridViewCommandColumn = New GridViewCommandColumn
             vecCommand.FieldName = ""
@@ -67,10 +67,10 @@ Partial Public Class UC_AccountGrid
             vecCommand.MinWidth = 25
             vecCommand.Width = 80
             vecCommand.HeaderTextAlignment = ContentAlignment.MiddleCenter
-            grid.MasterGridViewTemplate.Columns.Add(vecCommand)
+            RG_SymbolSummary.MasterGridViewTemplate.Columns.Add(vecCommand)
 
         Catch ex As Exception
-            Program.AppException.Process(Logging.ExceptionPolicyEnum.UIPolicy, ex, "", "")
+            Log.Instance.LogError(ex, "", "")
 
         End Try
 
@@ -89,17 +89,17 @@ Partial Public Class UC_AccountGrid
             Else
                 ' A disposed header is logged rather than touched, and the grid and footer are
                 ' still disabled.
-                If pnlHeader.IsDisposed Then
+                If pageNetPosition.IsDisposed Then
                     RaiseEvent LogItemEntity(LogItemType.Warning, "")
                 Else
-                    pnlHeader.Enabled = False
+                    pageNetPosition.Enabled = False
                 End If
-                grid.Enabled = False
-                pnlFooter.Enabled = False
+                RG_SymbolSummary.Enabled = False
+                pageNetPosition.Enabled = False
             End If
 
         Catch ex As Exception
-            Program.AppException.Process(Logging.ExceptionPolicyEnum.UIPolicy, ex, "", String.Format("", Me.IsDisposed))
+            Log.Instance.LogError(ex, "", String.Format("", Me.IsDisposed))
 
         End Try
 
@@ -112,15 +112,15 @@ Partial Public Class UC_AccountGrid
             If Me.InvokeRequired Then
                 Me.Invoke(New Enable_Delegate(AddressOf Enable))
             Else
-                If Not pnlHeader.IsDisposed Then
-                    pnlHeader.Enabled = True
+                If Not pageNetPosition.IsDisposed Then
+                    pageNetPosition.Enabled = True
                 End If
-                grid.Enabled = True
-                pnlFooter.Enabled = True
+                RG_SymbolSummary.Enabled = True
+                pageNetPosition.Enabled = True
             End If
 
         Catch ex As Exception
-            Program.AppException.Process(Logging.ExceptionPolicyEnum.UIPolicy, ex, "", String.Format("", Me.IsDisposed))
+            Log.Instance.LogError(ex, "", String.Format("", Me.IsDisposed))
 
         End Try
 
@@ -130,8 +130,8 @@ Partial Public Class UC_AccountGrid
 
         Try
 
-            ' ParentForm must be a frmMain, otherwise the cast throws and 0 is returned.
-            Dim minLot As Double = CType(Me.ParentForm, frmMain).MetaTraderApi.MarketInfo(Symbol, 23) ' MODE_MINLOT
+            ' Without a session the call throws and 0 is returned.
+            Dim minLot As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, 23) ' MODE_MINLOT
 
             ' The invariant culture makes "." the separator: 0.01 gives "0.01" and 2 places, and 1
             ' gives "1" and 0 places.
@@ -142,7 +142,7 @@ Partial Public Class UC_AccountGrid
             Return minLotText.Substring(pointIndex + 1).Length()
 
         Catch ex As Exception
-            Program.AppException.Process(Logging.ExceptionPolicyEnum.UIPolicy, ex, "", String.Format("Symbol: {0}", Symbol))
+            Log.Instance.LogError(ex, "", String.Format("Symbol: {0}", Symbol))
 
         End Try
 
@@ -177,13 +177,13 @@ Partial Public Class UC_AccountGrid
             If Not closeConfirmed Then Return
 
             Dim act As GARRATOR.Base.TradeActions.CloseBySymbolTradeAction = New GARRATOR.Base.TradeActions.CloseBySymbolTradeAction(
-                    CType(RootManager.Instance.DataManager.MetaTraderApi, MetaTraderApi.MetaTrader),
+                    CType(RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader),
                     CType(RootManager.Instance.DataManager, DataManager).OpenTrades, symbolList)
             ' The handler is attached before queueing, so the action already has a subscriber
             ' whenever it completes.
-            AddHandler act.TradeActionInvokeCompleted, AddressOf action_TradeActionInvokeCompleted
+            AddHandler act.Completed, AddressOf tm_TradeClosedBySymbol
 
-            Dim queued As Boolean = TradeManager.Instance.QueueAction(act)
+            Dim queued As Boolean = TradeActions.TradeActionsManager.Instance.Enqueue(act)
 
             ' The cell is disabled and stored only when the queue accepts the action, so a
             ' rejected close leaves the button usable for another try.
@@ -194,11 +194,11 @@ Partial Public Class UC_AccountGrid
                 ' one pending cell until its entry is removed.
                 _CommandCellElements.Add(symbolList, cell)
                 cell.Enabled = False
-                symbolList.CanClose = False
+                symbolList.IsClosing = True
             End If
 
         Catch ex As Exception
-            Program.AppException.Process(Logging.ExceptionPolicyEnum.UIPolicy, ex, "", "")
+            Log.Instance.LogError(ex, "", "")
 
         End Try
 

@@ -445,7 +445,7 @@ Partial Public Class UC_AccountGrid
         Catch ex As Exception
             ' The exception is logged together with the current method and then swallowed. The
             ' caller carries on with whatever columns were added before the failure.
-            SendMessageDebug.ProcessReportError(MethodBase.GetCurrentMethod(), ex, "", "")
+            Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
 

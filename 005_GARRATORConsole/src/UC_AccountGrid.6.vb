@@ -46,7 +46,7 @@ Partial Public Class UC_AccountGrid
         Catch ex As Exception
             ' The error is logged and swallowed. If the switch fails, the grid still shows
             ' whatever menu e.ContextMenu held.
-            LogError(MethodBase.GetCurrentMethod(), ex, "Context menu", "")
+            Log.Instance.LogError(ex, "Context menu", "")
         End Try
     End Sub
 
@@ -161,7 +161,7 @@ Partial Public Class UC_AccountGrid
         Catch ex As Exception
             ' An exception partway through leaves any menus already cleared holding only the items
             ' added before the failure.
-            LogError(MethodBase.GetCurrentMethod(), ex, "Context menu", "")
+            Log.Instance.LogError(ex, "Context menu", "")
         End Try
     End Sub
 

@@ -13,13 +13,13 @@ Partial Class UC_AccountGrid
             Dim trade As GARRATOR.Base.OrderCancelsOrder
             If interestingdata.Column.Name = "cmd" Then
                 ' The bound row item must be an OrderCancelsOrder. Both legs and the symbol are
-                ' passed together, so the paired orders are closed as one group.
+                ' passed together, so the pairing is removed from the OCO list as one group.
                 trade = CType(interestingdata.Row.DataBoundItem, GARRATOR.Base.OrderCancelsOrder)
-                GARRATOR.Base.RootManager.Instance.Dealer.CloseOrder(trade.Order1Trade, trade.Order2Trade, trade.Symbol)
+                GARRATOR.Base.RootManager.Instance.DataManager.DeleteOCO(trade.Order1Trade, trade.Order2Trade, trade.Symbol)
             End If
 
         Catch ex As Exception
-            Trace.WriteExceptionEvent(ex, "tradeCloseMenuItem_Click() failed", "")
+            GARRATOR.Base.Log.Instance.LogError(ex, "tradeCloseMenuItem_Click() failed", "")
         End Try
     End Sub
 
@@ -39,12 +39,12 @@ Partial Class UC_AccountGrid
 
                 ' Clearing first lets buildGrid run more than once without adding duplicate
                 ' columns.
-                gridV.Columns.Clear()
+                RadGridView1.Columns.Clear()
 
                 '
-                'gridV.MasterGridViewTemplate
+                'RadGridView1.MasterGridViewTemplate
                 '
-                With gridV.MasterTemplate
+                With RadGridView1.MasterTemplate
                     .AllowAddNewRow = False
                     .AllowDeleteRow = False
                     .AllowEditRow = False
@@ -54,7 +54,7 @@ Partial Class UC_AccountGrid
                 End With
                 ' This drops any earlier binding, so the caller has to set DataSource again after
                 ' the columns are built.
-                gridV.DataSource = Nothing
+                RadGridView1.DataSource = Nothing
 
                 '
                 'column1
@@ -71,7 +71,7 @@ Partial Class UC_AccountGrid
                     .Width = 100
                     .TextAlignment = System.Drawing.ContentAlignment.MiddleCenter
                 End With
-                gridV.MasterTemplate.Columns.Add(column1)
+                RadGridView1.MasterTemplate.Columns.Add(column1)
                 '
                 'column2
                 '
@@ -85,7 +85,7 @@ Partial Class UC_AccountGrid
                     .Width = 100
                     .TextAlignment = System.Drawing.ContentAlignment.MiddleCenter
                 End With
-                gridV.MasterTemplate.Columns.Add(column2)
+                RadGridView1.MasterTemplate.Columns.Add(column2)
                 '
                 'column3
                 '
@@ -99,7 +99,7 @@ Partial Class UC_AccountGrid
                     .Width = 100
                     .TextAlignment = System.Drawing.ContentAlignment.MiddleCenter
                 End With
-                gridV.MasterTemplate.Columns.Add(column3)
+                RadGridView1.MasterTemplate.Columns.Add(column3)
                 '
                 'commandColumn
                 '
@@ -113,10 +113,10 @@ Partial Class UC_AccountGrid
                     .Width = 90
                     .TextAlignment = System.Drawing.ContentAlignment.MiddleCenter
                 End With
-                gridV.MasterTemplate.Columns.Add(commandColumn)
+                RadGridView1.MasterTemplate.Columns.Add(commandColumn)
 
             Catch ex As Exception
-                Trace.WriteExceptionEvent(ex, "buildGrid() failed", "")
+                GARRATOR.Base.Log.Instance.LogError(ex, "buildGrid() failed", "")
             End Try
         End If
     End Sub
@@ -127,29 +127,28 @@ Partial Class UC_AccountGrid
             Dim trade As GARRATOR.Base.Trade
 
             ' Runs only with exactly one selected row. With none or several, nothing happens.
-            If gridV.SelectedRows.Count <> 1 Then Exit Sub
+            If RG_OpenPositions.SelectedRows.Count <> 1 Then Exit Sub
 
             ' The selected row must be bound to a Trade. Any other type makes CType throw, and the
             ' Catch logs it.
-            trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+            trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
 
             Dim frm As New frmSetTPSL
-            frm.SLPrice = trade.StopLoss
-            frm.TPPrice = trade.TakeProfit
+            frm.SLPrice = trade.OrderStopLoss
+            frm.TPPrice = trade.OrderTakeProfit
 
             Dim result As DialogResult = frm.ShowDialog
 
             ' Only DialogResult.Yes submits. Any other dialog result leaves the trade unchanged.
             If result = Windows.Forms.DialogResult.Yes Then
 
-                ' The pip distances come from frm.Pips and frm.TPPips, not from the SLPrice and
-                ' TPPrice values given to the dialog. DealerInterface must be a
-                ' MetaTraderApi.MetaTrader, or the cast throws and the Catch logs it.
-                RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.VisiblePullback, 0, frm.Pips, GARRATOR.Base.TakeProfitPipType.VisiblePullback, 0, frm.TPPips))
+                ' Both levels are set to the prices the user left in the dialog, which started
+                ' from the trade's current levels.
+                GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
 
             End If
         Catch ex As Exception
-            Trace.WriteExceptionEvent(ex, "onContextSLTPCustom() failed", "")
+            GARRATOR.Base.Log.Instance.LogError(ex, "onContextSLTPCustom() failed", "")
         End Try
     End Sub
 
@@ -161,23 +160,23 @@ Partial Class UC_AccountGrid
         Try
             Dim trade As GARRATOR.Base.Trade
 
-            If gridV.SelectedRows.Count <> 1 Then Exit Sub
+            If RG_OpenPositions.SelectedRows.Count <> 1 Then Exit Sub
 
-            trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+            trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
 
             Dim frm As New frmSetTPSL
-            frm.SLPrice = trade.StopLoss
-            frm.TPPrice = trade.TakeProfit
+            frm.SLPrice = trade.OrderStopLoss
+            frm.TPPrice = trade.OrderTakeProfit
 
             Dim result As DialogResult = frm.ShowDialog
 
             If result = Windows.Forms.DialogResult.Yes Then
 
-                RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.VisiblePullback, 0, frm.Pips, GARRATOR.Base.TakeProfitPipType.VisiblePullback, 0, frm.TPPips))
+                GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
 
             End If
         Catch ex As Exception
-            Trace.WriteExceptionEvent(ex, "onContextTPSLCustom() failed", "")
+            GARRATOR.Base.Log.Instance.LogError(ex, "onContextTPSLCustom() failed", "")
         End Try
     End Sub
 
@@ -189,60 +188,60 @@ Partial Class UC_AccountGrid
     ''' </summary>
     Private Sub OnContextSLTP90(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        ' StopLossPipType.Fixed with 90 sets the stop-loss a fixed 90 pips away. The take-profit
-        ' is not changed.
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 90, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        ' StopLossPipType.FromOrderOpenPrice with 90 sets the stop-loss 90 pips from the open
+        ' price. The take-profit is not changed.
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 90, 0))
     End Sub
 
     Private Sub OnContextSLTP80(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 80, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 80, 0))
     End Sub
 
     Private Sub OnContextSLTP70(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 70, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 70, 0))
     End Sub
 
     Private Sub OnContextSLTP60(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 60, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 60, 0))
     End Sub
 
     Private Sub OnContextSLTP50(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 50, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 50, 0))
     End Sub
 
     Private Sub OnContextSLTP40(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 40, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 40, 0))
     End Sub
 
     Private Sub OnContextSLTP30(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 30, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 30, 0))
     End Sub
 
 
     Private Sub OnContextSLTP20(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 20, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 20, 0))
     End Sub
 
 
     Private Sub onContextSLTP10(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
-        trade = CType(gridV.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        RootManager.AddTradeAction(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.Dealer.DealerInterface, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.Fixed, 10, 0))
+        trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 10, 0))
     End Sub
 
 End Class

@@ -36,7 +36,7 @@ Partial Public Class UC_AccountGrid
             t = CType(Me.RG_OpenPositions.SelectedRows.Item(0).DataBoundItem, Trade)
             r = New frmSetTPSLPips
             r.Symbol = t.Symbol
-            r.OpenPrice = t.OpenPrice
+            r.OpenPrice = t.OrderOpenPrice
             ' Only a Yes result applies levels; any other result discards the dialog values.
             result = r.ShowDialog()
 
@@ -44,21 +44,21 @@ Partial Public Class UC_AccountGrid
                 hasTP = False
                 hasSL = False
                 ' Zero or negative means the level was left unset.
-                If r.TP > 0 Then
+                If r.TakeProfitPips > 0 Then
                     hasTP = True
                 End If
-                If r.SL > 0 Then
+                If r.StopLossPips > 0 Then
                     hasSL = True
                 End If
 
                 ' Both levels go in one combined action rather than two requests, both measured
                 ' from the open price; with neither set, nothing is sent.
                 If hasSL And hasTP Then
-                    RootManager.Instance.TradeManager.RunTradeAction(New StopLossTakeProfitTradeAction(RootManager.Instance.API.MetaTrader, t, GARRATOR.Base.StopLossPipType.FromOpen, r.SL, 0, GARRATOR.Base.TakeProfitPipType.FromOpen, r.TP, 0))
+                    TradeActionsManager.Instance.Enqueue(New StopLossTakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, r.StopLossPips, 0, GARRATOR.Base.TakeProfitPipType.FromOrderOpenPrice, r.TakeProfitPips, 0))
                 ElseIf hasTP And Not hasSL Then
-                    RootManager.Instance.TradeManager.RunTradeAction(New TakeProfitTradeAction(RootManager.Instance.API.MetaTrader, t, GARRATOR.Base.TakeProfitPipType.FromOpen, r.TP, 0))
+                    TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, GARRATOR.Base.TakeProfitPipType.FromOrderOpenPrice, r.TakeProfitPips, 0))
                 ElseIf Not hasTP And hasSL Then
-                    RootManager.Instance.TradeManager.RunTradeAction(New StopLossTradeAction(RootManager.Instance.API.MetaTrader, t, GARRATOR.Base.StopLossPipType.FromOpen, r.SL, 0))
+                    TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, r.StopLossPips, 0))
                 End If
             End If
         End If
@@ -79,7 +79,7 @@ Partial Public Class UC_AccountGrid
 
             ' Binds every history row, unlike UC_AccountGrid_Load_1, which filters by the
             ' connected account.
-            Me.bndgSymbolSummary.DataSource = qry
+            Me.gvAccountHistory.DataSource = qry
 
             db.Dispose()
         Catch ex As Exception
@@ -119,15 +119,11 @@ Partial Public Class UC_AccountGrid
 
             Me.eLvHNEOFoa = True
 
-            ' Reached only if setup and layout loading did not throw; a bad layout file leaves
-            ' close results unsubscribed.
-            AddHandler RootManager.Instance.TradeManager.TradeClosed, AddressOf Me.tm_TradeClosed
-            AddHandler RootManager.Instance.TradeManager.TradeClosedBySymbol, AddressOf Me.tm_TradeClosedBySymbol
 
         Catch ex As System.Xml.XmlException
-            DialogUtil.ShowError(RadMessageBox.Instance, ex, "Grid View Load Layout Error:", "A valid grid layout file is required to load. Please make sure the correct layout file is present and is a valid format.")
+            Log.Instance.LogError(ex, "Grid View Load Layout Error:", "A valid grid layout file is required to load. Please make sure the correct layout file is present and is a valid format.")
         Catch ex As Exception
-            DialogUtil.ShowError(RadMessageBox.Instance, ex, "Grid View Load Layout Error.", "")
+            Log.Instance.LogError(ex, "Grid View Load Layout Error.", "")
         End Try
 
     End Sub
@@ -138,7 +134,7 @@ Partial Public Class UC_AccountGrid
             ' Writes the same file the constructor reads.
             Me.RG_OpenPositions.SaveLayout(Paths.LayoutFile)
         Catch ex As Exception
-            DialogUtil.ShowError(RadMessageBox.Instance, ex, "Grid View Save Layout Error.", "")
+            Log.Instance.LogError(ex, "Grid View Save Layout Error.", "")
         End Try
 
     End Sub
@@ -150,11 +146,11 @@ Partial Public Class UC_AccountGrid
             Dim qry = From o In db.TicketHistoryEntities
                 Where o.AccountID = Settings.Instance.ConnectedAccountID
 
-            Me.bndgSymbolSummary.DataSource = qry
+            Me.gvAccountHistory.DataSource = qry
 
             db.Dispose()
         Catch ex As Exception
-            DialogUtil.ShowError(RadMessageBox.Instance, ex, "Account History Load Error.", "")
+            Log.Instance.LogError(ex, "Account History Load Error.", "")
         End Try
 
     End Sub
@@ -175,8 +171,8 @@ Partial Public Class UC_AccountGrid
         If t1 Is t.Tag Then
             Return
         End If
-        ' A multi-ticket trade keeps the cell disabled and subscribed.
-        If t1.IsMultiTicket Then
+        ' A trade that is closing keeps the cell disabled and subscribed.
+        If t1.IsClosing Then
             Return
         End If
         ' Both links are removed together so the cell and trade handlers are released once.
@@ -189,8 +185,8 @@ Partial Public Class UC_AccountGrid
         Dim t As Trade
         Dim cell As GridCommandCellElement
         t = TryCast(sender, Trade)
-        If e.PropertyName = "IsMultiTicket" And Not t.IsMultiTicket Then
-            cell = CType(t.Tag, GridCommandCellElement)
+        If e.PropertyName = "IsClosing" And Not t.IsClosing Then
+            cell = CType(t.BoundControl, GridCommandCellElement)
             RemoveHandler cell.RadPropertyChanged, AddressOf Me.GridCommandCellElement_PropertyChanged
             RemoveHandler t.PropertyChanged, AddressOf Me.Trade_PropertyChanged
             cell.Enabled = True
@@ -201,27 +197,27 @@ Partial Public Class UC_AccountGrid
         Dim t As Trade
         ' A successful close needs no reset; only failures clear IsClosing and re-enable the
         ' button.
-        If a.Success Then
+        If a.IsSuccessful Then
             Return
         End If
         t = DirectCast(a, CloseTradeAction).Trade
         t.IsClosing = False
-        If t.Tag IsNot Nothing Then
-            CType(t.Tag, GridCommandCellElement).Enabled = True
+        If t.BoundControl IsNot Nothing Then
+            CType(t.BoundControl, GridCommandCellElement).Enabled = True
         End If
     End Sub
 
     Private Sub tm_TradeClosedBySymbol(ByVal ta As TradeAction, ByVal ex As Exception)
-        Dim ticketsBySymbolList As TicketsBySymbolList = DirectCast(ta, CloseBySymbolTradeAction).TicketList
+        Dim ticketsBySymbolList As TicketsBySymbolList = DirectCast(ta, CloseBySymbolTradeAction).List
         ' IsClosing is reset only on failure, but the button is re-enabled and its entry removed
         ' either way.
-        If Not ta.Success Then
+        If Not ta.IsSuccessful Then
             ticketsBySymbolList.IsClosing = False
         End If
         ' Lists with no registered cell, or already handled, are skipped.
-        If Me.eyqHf5VR7M.ContainsKey(ticketsBySymbolList) Then
-            Me.eyqHf5VR7M(ticketsBySymbolList).Enabled = True
-            Me.eyqHf5VR7M.Remove(ticketsBySymbolList)
+        If Me._CommandCellElements.ContainsKey(ticketsBySymbolList) Then
+            Me._CommandCellElements(ticketsBySymbolList).Enabled = True
+            Me._CommandCellElements.Remove(ticketsBySymbolList)
         End If
     End Sub
 

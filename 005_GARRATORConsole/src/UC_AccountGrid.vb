@@ -56,6 +56,77 @@ Partial Public Class UC_AccountGrid
     Friend WithEvents pageControls As Telerik.WinControls.UI.RadPageViewPage
     Friend WithEvents RadCtxDefault As Telerik.WinControls.UI.RadContextMenu
     Friend WithEvents RadButton2 As Telerik.WinControls.UI.RadButton
+    ' Columns of RG_OpenPositions that the row commands and the context menus test; SetupGrid
+    ' builds them.
+    Friend colStopLoss, colTakeProfit As Telerik.WinControls.UI.GridViewDataColumn
+    Friend colBreakEven, colSetTPSL, colClose, colPartialClose, colTradeManager As Telerik.WinControls.UI.GridViewCommandColumn
+    Friend radContextMenu_EditAddRemRights, radContextMenu_Enabled, radContextMenu_Group As Telerik.WinControls.UI.RadContextMenu
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.tabstripMain = New Telerik.WinControls.UI.RadPageView()
+        Me.pageOpenPositions = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.pageNetPosition = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.pageOCO = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.pageAccountHistory = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.pageControls = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.RG_OpenPositions = New Telerik.WinControls.UI.RadGridView()
+        Me.RG_SymbolSummary = New Telerik.WinControls.UI.RadGridView()
+        Me.RadGridView1 = New Telerik.WinControls.UI.RadGridView()
+        Me.gvAccountHistory = New Telerik.WinControls.UI.RadGridView()
+        Me.bndngOpenPositions = New System.Windows.Forms.BindingSource(Me.components)
+        Me.bndgSymbolSummary = New System.Windows.Forms.BindingSource(Me.components)
+        Me.bndgOCO = New System.Windows.Forms.BindingSource(Me.components)
+        Me.RadCtxStopLoss = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.RadCtxTakeProfit = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.RadCtxDefault = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.radctxAccountHistory = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.radContextMenu_EditAddRemRights = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.radContextMenu_Enabled = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.radContextMenu_Group = New Telerik.WinControls.UI.RadContextMenu(Me.components)
+        Me.RadMnuSLFromOpen = New Telerik.WinControls.UI.RadMenuItem("From open price")
+        Me.RadMnuSLFromCurrent = New Telerik.WinControls.UI.RadMenuItem("From current price")
+        Me.RadMnuSLDirectPrice = New Telerik.WinControls.UI.RadMenuItem("Direct price...")
+        Me.RadMnuSLSpecifyPips = New Telerik.WinControls.UI.RadMenuItem("Specify pips...")
+        Me.RadMnuSLRemove = New Telerik.WinControls.UI.RadMenuItem("Remove stop loss")
+        Me.RadMnuTP_Pip = New Telerik.WinControls.UI.RadMenuItem("From open price")
+        Me.RadMnuTP_DirectPrice = New Telerik.WinControls.UI.RadMenuItem("Direct price...")
+        Me.RadMnuTPSpecifyPips = New Telerik.WinControls.UI.RadMenuItem("Specify pips...")
+        Me.radmnuRemoveTP = New Telerik.WinControls.UI.RadMenuItem("Remove take profit")
+        Me.mnuPurgeTradeHistory = New Telerik.WinControls.UI.RadMenuItem("Purge trade history")
+        Me.RadButton1 = New Telerik.WinControls.UI.RadButton()
+        Me.RadButton2 = New Telerik.WinControls.UI.RadButton()
+        Me.RadCtxStopLoss.Items.AddRange(Me.RadMnuSLFromOpen, Me.RadMnuSLFromCurrent, Me.RadMnuSLDirectPrice, Me.RadMnuSLSpecifyPips, Me.RadMnuSLRemove)
+        Me.RadCtxTakeProfit.Items.AddRange(Me.RadMnuTP_Pip, Me.RadMnuTP_DirectPrice, Me.RadMnuTPSpecifyPips, Me.radmnuRemoveTP)
+        Me.radctxAccountHistory.Items.Add(Me.mnuPurgeTradeHistory)
+        For Each grid As Telerik.WinControls.UI.RadGridView In New Telerik.WinControls.UI.RadGridView() {Me.RG_OpenPositions, Me.RG_SymbolSummary, Me.RadGridView1, Me.gvAccountHistory}
+            grid.Dock = System.Windows.Forms.DockStyle.Fill
+            grid.ReadOnly = True
+            grid.MasterTemplate.AllowAddNewRow = False
+        Next
+        Me.gvAccountHistory.ContextMenuStrip = Me.radctxAccountHistory.DropDown
+        Me.pageOpenPositions.Text = "Open Positions"
+        Me.pageOpenPositions.Controls.Add(Me.RG_OpenPositions)
+        Me.pageNetPosition.Text = "Net Position"
+        Me.pageNetPosition.Controls.Add(Me.RG_SymbolSummary)
+        Me.pageOCO.Text = "OCO"
+        Me.pageOCO.Controls.Add(Me.RadGridView1)
+        Me.pageAccountHistory.Text = "Account History"
+        Me.pageAccountHistory.Controls.Add(Me.gvAccountHistory)
+        Me.pageControls.Text = "Controls"
+        Me.RadButton1.Location = New System.Drawing.Point(8, 8)
+        Me.RadButton1.Text = "RadButton1"
+        Me.RadButton2.Location = New System.Drawing.Point(8, 40)
+        Me.RadButton2.Text = "RadButton2"
+        Me.pageControls.Controls.AddRange(New System.Windows.Forms.Control() {Me.RadButton1, Me.RadButton2})
+        Me.tabstripMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tabstripMain.Pages.AddRange(New System.Windows.Forms.TabPage() {Me.pageOpenPositions, Me.pageNetPosition, Me.pageOCO, Me.pageAccountHistory, Me.pageControls})
+        Me.Controls.Add(Me.tabstripMain)
+        Me.Name = "UC_AccountGrid"
+        Me.Size = New System.Drawing.Size(800, 300)
+    End Sub
 
     Private isDBGridVisible As Boolean
 
