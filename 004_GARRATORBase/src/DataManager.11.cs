@@ -22,9 +22,12 @@ namespace GARRATOR.Base
         {
             do
             {
+                // A terminal that went away fails the pass, not the process; the failure is logged
+                // while the session still counts as connected.
+                try {
                 // The terminal object is locked for the whole pass. Other callers that lock the
-                // same MetaTrader instance wait here, for up to one full sweep of TradeList
-                // including every retry sleep.
+                // same MetaTrader instance (the session's refresh pass) wait here, for up to one
+                // full sweep of TradeList including every retry sleep.
                 lock (this.MetaTrader)
                 {
                     // If the trade context is busy, this pass is skipped entirely. The loop sleeps
@@ -551,10 +554,11 @@ namespace GARRATOR.Base
                         }
                     }
                 }
-                // The pass repeats every 2 seconds for as long as the process runs, because this
-                // is a background thread with no exit condition other than the early return.
+                } catch (Exception ex) { if (this.bConnected) HandleException(MethodBase.GetCurrentMethod(), ex, "", ""); }
+                // The pass repeats every 2 seconds for as long as this is the session's manager
+                // (RootManager's), or until the early return.
                 Thread.Sleep(2000);
-            } while (true);
+            } while (RootManager.Instance.DataManager == this);
         }
         #endregion
 

@@ -133,6 +133,13 @@ namespace GARRATOR.Base {
             // Returns null when no trade has this ticket. Then nothing below runs: no signal
             // report, no pairing, and no stop-loss or take-profit.
             ThisTrade = this.GetTrade(MT4TradeTicket);
+            // The action completes in the same pass, before the next refresh lists the new order.
+            if (ThisTrade == null && MT4TradeTicket > 0)
+            {
+                lock (this._MetaTrader)
+                    this.RefreshOpenTrades();
+                ThisTrade = this.GetTrade(MT4TradeTicket);
+            }
             if (ThisTrade == null)
                 return;
             if ((SendOrder.P2PSignalID > 0) && (this._SignalTradeFollowed != null))
@@ -172,7 +179,7 @@ namespace GARRATOR.Base {
                             ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
                         // The take-profit currently on the order is passed back unchanged, so only
                         // the stop-loss moves.
-                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, this._MetaTrader.OrderTakeProfit(), DateTime.Now);
+                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, this._MetaTrader.OrderTakeProfit(), Globals.NULL_EXPIRATION_DATE());
                     } // if
                     if (Success)
                         break;
@@ -193,7 +200,7 @@ namespace GARRATOR.Base {
                             ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
                         // The stop-loss currently on the order is passed back unchanged, so only
                         // the take-profit moves.
-                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), this._MetaTrader.OrderStopLoss(), SendOrder.TPPrice, DateTime.Now);
+                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), this._MetaTrader.OrderStopLoss(), SendOrder.TPPrice, Globals.NULL_EXPIRATION_DATE());
                     } // if
                     if (Success)
                         break;
@@ -210,7 +217,7 @@ namespace GARRATOR.Base {
                     // No status message is sent to the user interface in this branch, unlike the
                     // two single-level branches.
                     if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET))
-                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, SendOrder.TPPrice, DateTime.Now);
+                        Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, SendOrder.TPPrice, Globals.NULL_EXPIRATION_DATE());
                     if (Success)
                         break;
                     if (this._MetaTrader.GetLastError() == 1)

@@ -99,6 +99,9 @@ namespace GARRATOR.Base
             log4net.Config.XmlConfigurator.Configure();
             Logger.Info(Thread.CurrentThread.ManagedThreadId.ToString() + "");
 
+            // The trade-manager monitor (DataManager.11) runs beside the refresh pass.
+            new Thread(this.MonitorOpenTicketsThread) { Priority = ThreadPriority.Lowest, IsBackground = true }.Start();
+
             this.bReady = true;
         }
 
@@ -128,7 +131,10 @@ namespace GARRATOR.Base
                 this._MetaTrader = this._Gateway.MetaTrader;
                 if (this.bProcessingEnabled == true && this._MetaTrader != null && this._MetaTrader.IsConnected())
                 {
-                    RefreshData();
+                    // The trade monitor takes the same lock for its pass: both select orders on the
+                    // terminal and walk the open-trade list that this refresh changes.
+                    lock (this._MetaTrader)
+                        RefreshData();
                     // Set only after RefreshData returns, so a refresh that throws counts as not
                     // connected for this pass.
                     bMTConnected = true;
@@ -164,6 +170,8 @@ namespace GARRATOR.Base
                 {
                     this.bConnected = true;
                     OnMT4ConnectionStatusChanged(enConnectionStatus.Connected);
+                    // The session has reached the terminal: register its account (Connect).
+                    Connect();
                 }
             }
             else if (this.bConnected == true)

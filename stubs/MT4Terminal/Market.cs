@@ -1,7 +1,10 @@
 // Stand-in for the MetaTrader 4 terminal (see Terminal.cs): the symbols, their quotes moving as a
-// seeded random walk, and the price history built from those ticks.
+// seeded random walk (or, given a tick file, as its lines say), and the price history built from
+// those ticks.
 using System;
 using System.Collections.Generic;
+using System.IO;
+using System.Text;
 
 namespace MT4Terminal
 {
@@ -27,6 +30,8 @@ namespace MT4Terminal
         readonly List<Symbol> Symbols = new List<Symbol>();
         Random Rnd;
         int Now, LastTickMs, Ticks, TicksAtRefresh;
+        string TickFile;
+        long TickFileOffset;
 
         void AddSymbol(string name, int digits, double contract, double price, int spread, int stopLevel, double minLot)
         {
@@ -53,7 +58,12 @@ namespace MT4Terminal
 
         void Tick(Symbol s, int time)
         {
-            s.Bid = Math.Round(s.Bid + Rnd.Next(-3, 4) * s.Point, s.Digits);
+            Tick(s, time, s.Bid + Rnd.Next(-3, 4) * s.Point);
+        }
+
+        void Tick(Symbol s, int time, double bid)
+        {
+            s.Bid = Math.Round(bid, s.Digits);
             s.Ask = Math.Round(s.Bid + s.Spread * s.Point, s.Digits);
             int minute = time - time % 60;
             Bar last = s.M1.Count > 0 ? s.M1[s.M1.Count - 1] : null;
@@ -73,10 +83,37 @@ namespace MT4Terminal
                 return;
             LastTickMs = Environment.TickCount;
             Now = ToMt(DateTime.UtcNow);
-            foreach (Symbol s in Symbols)
-                Tick(s, Now);
+            if (TickFile != null)
+                ReadTicks();
+            else
+                foreach (Symbol s in Symbols)
+                    Tick(s, Now);
             Ticks++;
             CheckOrders();
+        }
+
+        /// <summary>
+        /// Tick-file mode: the quotes stand still except where a line "SYMBOL BID" (invariant
+        /// number) was appended to the file since the last tick; each such line moves that
+        /// symbol's bid there (the ask follows at its spread).
+        /// </summary>
+        void ReadTicks()
+        {
+            string text;
+            using (FileStream stream = new FileStream(TickFile, FileMode.OpenOrCreate, FileAccess.Read, FileShare.ReadWrite))
+            {
+                stream.Seek(TickFileOffset, SeekOrigin.Begin);
+                text = new StreamReader(stream, Encoding.ASCII).ReadToEnd();
+            }
+            text = text.Substring(0, text.LastIndexOf('\n') + 1); // complete lines only
+            TickFileOffset += text.Length;
+            foreach (string line in text.Split('\n'))
+            {
+                string[] fields = line.Trim().Split(' ');
+                Symbol s = fields.Length == 2 ? Find(fields[0]) : null;
+                if (s != null)
+                    Tick(s, Now, double.Parse(fields[1], Invariant));
+            }
         }
 
         Symbol Find(string name)

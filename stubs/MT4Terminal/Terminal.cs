@@ -2,7 +2,7 @@
 // is a Windows host program that can't be had here). It loads the real MetaTraderApiInternal.dll,
 // opens its endpoint with Server.initInstance(port) and answers, one at a time, the requests that
 // MetaTrader clients send, from a small simulated account and market of its own.
-// Usage: mono MT4Terminal.exe [port=55555] [terminal folder] [random seed]
+// Usage: mono MT4Terminal.exe [port=55555] [terminal folder] [random seed] [tick file]
 using System;
 using System.Globalization;
 using System.IO;
@@ -33,6 +33,7 @@ namespace MT4Terminal
             string folder = Path.GetFullPath(args.Length > 1 ? args[1] : Path.Combine(Path.GetTempPath(), "MT4Terminal-" + port));
             Terminal terminal = new Terminal(folder);
             terminal.StartMarket(args.Length > 2 ? int.Parse(args[2]) : 1);
+            terminal.TickFile = args.Length > 3 ? Path.GetFullPath(args[3]) : null;
             terminal.WriteSymbolsFile();
             terminal.Srv = Server.getInstance(Server.initInstance(port));
             Console.WriteLine("MT4Terminal listening on port " + port + ", terminal folder " + folder);

@@ -2,7 +2,8 @@
 // be had). A small HTTP server on 127.0.0.1 that takes the form-encoded POSTs of
 // 003_GARRATORAPIClient, checks apiKey and apiSig as the client computes them, keeps in memory
 // what is published and answers JSON with stat/code/message/publish as the client reads them.
-// Licence requests (garrator.auth.license) are always refused.
+// Licence requests (garrator.auth.license) are always refused. Each request is printed on stdout
+// as one line: the method and the JSON answer.
 // Usage: mono RestApiServer.exe <port> <users file: one "email:password" a line> [latest version]
 using System;
 using System.Collections.Generic;
@@ -66,7 +67,11 @@ namespace RestApiServer
                     string body;
                     using (var reader = new StreamReader(context.Request.InputStream, Encoding.ASCII))
                         body = reader.ReadToEnd();
-                    answer = Json.Serialize(Handle(ParseForm(body)));
+                    var form = ParseForm(body);
+                    answer = Json.Serialize(Handle(form));
+                    // One line per request on stdout: the method and the answer.
+                    Console.WriteLine(form.Find(f => f.Key == "method").Value + " " + answer);
+                    Console.Out.Flush();
                 }
                 catch (Exception ex)
                 {

@@ -13,14 +13,17 @@ public class MT4TerminalFixture : IDisposable
     public const int Port = 55590;
     readonly Process terminal;
 
-    public MT4TerminalFixture()
+    public MT4TerminalFixture() : this(Port, "") { }
+
+    /// <summary>The stand-in on the given port; more arguments (seed, tick file) may follow its folder.</summary>
+    protected MT4TerminalFixture(int port, string moreArguments)
     {
         string root = Path.GetDirectoryName(typeof(MT4TerminalFixture).Assembly.Location);
         while (!Directory.Exists(Path.Combine(root, "stubs", "MT4Terminal")))
             root = Path.GetDirectoryName(root);
         string exe = Path.Combine(root, "stubs", "MT4Terminal", "bin", "Debug", "MT4Terminal.exe");
-        string folder = Path.Combine(Path.GetTempPath(), "MT4TerminalTests");
-        terminal = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" " + Port + " \"" + folder + "\"")
+        string folder = Path.Combine(Path.GetTempPath(), "MT4TerminalTests" + (port == Port ? "" : "-" + port));
+        terminal = Process.Start(new ProcessStartInfo("mono", "\"" + exe + "\" " + port + " \"" + folder + "\" " + moreArguments)
             { UseShellExecute = false, RedirectStandardOutput = true });
         ManualResetEvent ready = new ManualResetEvent(false);
         new Thread(() =>

@@ -6,12 +6,25 @@ using System.Threading.Tasks;
 using GARRATOR.APIClient;
 using Xunit;
 
-/// <summary>Starts stubs/RestApiServer on the port that app.config's RestApiUrl names, with one user, and stops it after.</summary>
+/// <summary>
+/// Starts stubs/RestApiServer on the port that app.config's RestApiUrl names, with one user, and stops it after;
+/// Requests holds the lines it prints, one per request handled (method and answer).
+/// </summary>
 public sealed class RestApiServerFixture : IDisposable
 {
     public const string Email = "trader@example.com", Password = "s3cret: pass";
     readonly Process server;
     readonly string usersFile = Path.GetTempFileName();
+    public readonly System.Collections.Concurrent.ConcurrentQueue<string> Requests = new System.Collections.Concurrent.ConcurrentQueue<string>();
+
+    /// <summary>The first request line starting with the method, waiting up to 30 s for it.</summary>
+    public string WaitForRequest(string method)
+    {
+        for (int i = 0; i < 300; i++, System.Threading.Thread.Sleep(100))
+            foreach (string line in Requests)
+                if (line.StartsWith(method + " ")) return line;
+        throw new TimeoutException(method + " did not reach the REST stand-in");
+    }
 
     public RestApiServerFixture()
     {
@@ -23,6 +36,7 @@ public sealed class RestApiServerFixture : IDisposable
         var ready = Task.Run(() => server.StandardOutput.ReadLine());
         if (!ready.Wait(30000) || ready.Result == null || !ready.Result.Contains("ready"))
             throw new InvalidOperationException("RestApiServer did not start");
+        Task.Run(() => { string line; while ((line = server.StandardOutput.ReadLine()) != null) Requests.Enqueue(line); });
     }
 
     public void Dispose()

@@ -39,7 +39,10 @@ namespace GARRATOR.Base.Rest
             // not throw on a failed send.
             try
             {
-                global::GARRATOR.APIClient.GARRATOR_Rest_API.CallReportError(this.Location, this.Exception, this.Broker, this.AddittionalMessage, this.OS, this.Memory, this.Username, this.Version);
+                var sent = (global::GARRATOR.APIClient.AuthPacket)global::GARRATOR.APIClient.GARRATOR_Rest_API.CallReportError(this.Location, this.Exception, this.Broker, this.AddittionalMessage, this.OS, this.Memory, this.Username, this.Version);
+                // The client hands a failed send back in its packet instead of throwing it.
+                if (sent.Exception != null)
+                    throw sent.Exception;
             }
             catch
             {
