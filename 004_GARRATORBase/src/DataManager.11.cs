@@ -271,14 +271,14 @@ namespace GARRATOR.Base
                                         // slippage argument of OrderClose.
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP4LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP4Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
                                         sleepCount++;
                                     } while (this.MetaTrader.GetLastError() == MetaTraderErrorCode.ERR_SERVER_BUSY && sleepCount < 5);
-                                    // TP4Executed is never set in this block. If the price stays
-                                    // past the trigger, a further TP4 partial close can be
-                                    // attempted on every pass.
+                                    // TP4Executed is set once the close went through, so the rest
+                                    // of the order (which takes this manager) is not closed again.
                                     t.Manager.TP4Executing = false;
 
                                     // Remove one rows from TP
@@ -301,6 +301,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP4LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP4Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
@@ -312,11 +313,9 @@ namespace GARRATOR.Base
                             #endregion
 
                             #region Close trade when hitting TP3 (non absolute)
-                            // TP3 to TP1 are gated only by their Executing flags, which are always
-                            // false again by the end of each block. A trigger that stays hit
-                            // therefore fires a partial close on every 2-second pass until the
-                            // order is closed or selection fails.
-                            if ((t.Manager.UseTP3 && !t.Manager.TP3Executing))
+                            // TP3 to TP1 are gated by their Executing flags and, once a close went
+                            // through, by their Executed flags, so each level closes its lots once.
+                            if ((t.Manager.UseTP3 && !t.Manager.TP3Executing && !t.Manager.TP3Executed))
                             {
                                 double tp3Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP3PipsUpTrigger);
                                 if (t.Direction == TradeDirection.Buy
@@ -331,6 +330,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP3LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP3Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
@@ -361,6 +361,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP3LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP3Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
@@ -372,7 +373,7 @@ namespace GARRATOR.Base
                             #endregion
 
                             #region Close trade when hitting TP2 (non absolute)
-                            if ((t.Manager.UseTP2 && !t.Manager.TP2Executing))
+                            if ((t.Manager.UseTP2 && !t.Manager.TP2Executing && !t.Manager.TP2Executed))
                             {
                                 double tp2Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP2PipsUpTrigger);
                                 if (t.Direction == TradeDirection.Buy
@@ -386,6 +387,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP2LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP2Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
@@ -412,6 +414,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP2LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP2Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
@@ -425,7 +428,7 @@ namespace GARRATOR.Base
                             #region Close trade when hitting TP1 (non absolute)
                             // TP1 neither checks its lot size nor records a TP slot on either
                             // side.
-                            if ((t.Manager.UseTP1 && !t.Manager.TP1Executing))
+                            if ((t.Manager.UseTP1 && !t.Manager.TP1Executing && !t.Manager.TP1Executed))
                             {
                                 double tp1Pips = Globals.GetPriceAsPipsFromPrice(this.MetaTrader, t.Symbol, t.Manager.TP1PipsUpTrigger);
                                 if (t.Direction == TradeDirection.Buy
@@ -439,6 +442,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP1LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.BID), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP1Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);
@@ -456,6 +460,7 @@ namespace GARRATOR.Base
                                     {
                                         if (this.MetaTrader.OrderSelect(t.Ticket, SelectMode.BY_TICKET) && this.MetaTrader.OrderClose(t.Ticket, t.Manager.TP1LotSize, this.MetaTrader.MarketInfo(this.MetaTrader.OrderSymbol(), InfoMode.ASK), 4, Globals.CloseArrow))
                                         {
+                                            t.Manager.TP1Executed = true;
                                             break;
                                         }
                                         Thread.Sleep(100);

@@ -131,8 +131,8 @@ namespace GARRATOR.Base
         /// <summary>
         /// Gives a trade that just joined the list its manager: the one handed over to its ticket
         /// (an order opened with a manager), or to the ticket it was split from (MT4 names that in
-        /// the comment of the rest of a partly closed order, "from #1234"); otherwise, when the
-        /// settings ask for it, the default manager profile.
+        /// the comment of the rest of a partly closed order, "from #1234"), or that trade's own;
+        /// otherwise, when the settings ask for it, the default manager profile.
         /// </summary>
         private void AssignManager(Trade trade, object comment, object symbol)
         {
@@ -143,9 +143,13 @@ namespace GARRATOR.Base
             if (comment != null && StartsWith(comment, "from #"))
                 fromTicket = ParseInt(ReplaceText(comment, "from #", ""));
             TradeManager manager;
-            if (this.TradeManagerList.TryGetValue(fromTicket, out manager))
+            // The trade monitor closes parts itself: the rest then takes the manager of the trade
+            // it was split from, which is still listed at this point.
+            if (this.TradeManagerList.TryGetValue(fromTicket, out manager) || (fromTicket != GetTradeTicket(trade) && (manager = this.GetTrade(fromTicket)?.Manager) != null))
             {
                 SetTradeManager(trade, manager);
+                // Taken: a partial close hands the manager over under the same ticket again.
+                this.TradeManagerList.Remove(fromTicket);
                 return;
             }
             if (IsTradeManaged(trade) || string.IsNullOrEmpty(settings.DefaultManager))

@@ -162,4 +162,224 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         WaitFor(() => !Trades().Any(t => t.Ticket == first.Ticket || t.Ticket == second.Ticket));
         Assert.Empty(session.OCO);
     }
+
+    [Fact]
+    public void StopLossTakeProfitAndBoth_AreSetFromPipsOrPriceAndRemoved()
+    {
+        Trade trade = Open("EURUSD", Op.BUY, 0.1);
+        double open = trade.OrderOpenPrice;
+
+        Run(new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.FromOrderOpenPrice, 20, 0));
+        WaitFor(() => Math.Abs(trade.OrderStopLoss - (open - 20 * Pip)) < 1e-6);
+        Run(new TakeProfitTradeAction(session.MetaTrader, trade, TakeProfitPipType.FromOrderOpenPrice, 40, 0));
+        WaitFor(() => Math.Abs(trade.OrderTakeProfit - (open + 40 * Pip)) < 1e-6);
+        Run(new StopLossTakeProfitTradeAction(session.MetaTrader, trade, StopLossPipType.DirectPrice, 0, Math.Round(open - 35 * Pip, 5), TakeProfitPipType.DirectPrice, 0, Math.Round(open + 70 * Pip, 5)));
+        WaitFor(() => Math.Abs(trade.OrderStopLoss - (open - 35 * Pip)) < 1e-6 && Math.Abs(trade.OrderTakeProfit - (open + 70 * Pip)) < 1e-6);
+        Run(new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.Remove, 0, 0));
+        WaitFor(() => trade.OrderStopLoss == 0);
+        Assert.Equal(open + 70 * Pip, trade.OrderTakeProfit, 5);
+    }
+
+    [Fact]
+    public void BreakEven_MovesTheStopOfATradeInProfitToItsOpenPrice()
+    {
+        Trade trade = Open("EURUSD", Op.SELL, 0.1);
+        terminal.Quote("EURUSD", trade.OrderOpenPrice - 30 * Pip);
+        Run(new BreakEvenTradeAction(session.MetaTrader, trade));
+        WaitFor(() => trade.OrderStopLoss > 0);
+        Assert.Equal(trade.OrderOpenPrice, trade.OrderStopLoss, 5);
+    }
+
+    [Fact]
+    public void PartialCloseAtTP1_LeavesTheRestWithTheManager_AndPublishesTheTradeEvent()
+    {
+        var manager = new TradeManager { ProfileName = "Partial", UseTP1 = true, TP1LotSize = 0.1 };
+        Trade trade = Open("EURUSD", Op.BUY, 0.3, manager);
+        Assert.Same(manager, trade.Manager);
+
+        var partial = new PartialCloseTradeAction(session.MetaTrader, trade, session.Account, 0.1, true, false, false, false);
+        Run(partial);
+        Assert.True(partial.IsSuccessful);
+        WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + trade.Ticket));
+        Trade rest = Trades().Single(t => t.OrderComment == "from #" + trade.Ticket);
+        Assert.Equal(0.2, rest.LotSize, 5);
+        Assert.Same(manager, rest.Manager);
+        Assert.True(manager.TP1Executed);
+        Assert.Contains("\"stat\":\"ok\"", this.rest.WaitForRequest("garrator.publish.tradeEvent"));
+    }
+
+    [Fact]
+    public void ModifiedPendingOrder_TakesTheNewPriceAndStops()
+    {
+        double bid = terminal.Bid("EURUSD");
+        Trade pending = Listed(((Func<int>)(() => { var a = new OpenTradeAction(session.MetaTrader, 0, "EURUSD", Op.SELLLIMIT, 0.1, Math.Round(bid + 40 * Pip, 5), 0, 0); Run(a); return a.Ticket; }))());
+        double price = Math.Round(bid + 50 * Pip, 5);
+        Run(new ModifyTradeAction(session.MetaTrader, pending, "EURUSD", price, Math.Round(price + 20 * Pip, 5), Math.Round(price - 40 * Pip, 5)));
+        WaitFor(() => Math.Abs(pending.OrderOpenPrice - price) < 1e-6);
+        Assert.Equal(price + 20 * Pip, pending.OrderStopLoss, 5);
+        Assert.Equal(price - 40 * Pip, pending.OrderTakeProfit, 5);
+    }
+
+    [Fact]
+    public void CloseBySymbol_ClosesThatSymbolOnly_AndCloseAllTheRest()
+    {
+        Open("GBPUSD", Op.BUY, 0.1);
+        Open("GBPUSD", Op.SELL, 0.1);
+        Trade other = Open("EURUSD", Op.BUY, 0.1);
+        TicketsBySymbolList gbp = null;
+        WaitFor(() => (gbp = session.NewSymbolList.FirstOrDefault(l => l.Symbol == "GBPUSD" && l.Count == 2)) != null);
+
+        var bySymbol = new CloseBySymbolTradeAction(session.MetaTrader, Trades(), gbp);
+        Run(bySymbol);
+        Assert.True(bySymbol.IsSuccessful);
+        WaitFor(() => Trades().All(t => t.Symbol != "GBPUSD"));
+        Assert.Contains(Trades(), t => t.Ticket == other.Ticket);
+
+        Run(new CloseAllTradeAction(session.MetaTrader, Trades()));
+        WaitFor(() => Trades().Count == 0);
+    }
+
+    [Fact]
+    public void FloatingLossMandate_ClosesItsPercentageOfEachTrade()
+    {
+        Trade trade = Open("EURUSD", Op.BUY, 0.4);
+        Settings settings = Settings.Instance;
+        // A fresh buy is down by the spread, so any loss trigger above zero is reached.
+        settings.FloatingLossPercentTrigger = 1e-9;
+        settings.FloatingLossUseClosePartial = true;
+        settings.FloatingLossClosePartialPercent = 50;
+        settings.MandateEnabled = true;
+        try
+        {
+            WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + trade.Ticket));
+            Assert.Equal(0.2, Trades().Single(t => t.OrderComment == "from #" + trade.Ticket).LotSize, 5);
+        }
+        finally
+        {
+            settings.MandateEnabled = false;
+            settings.FloatingLossPercentTrigger = 0;
+        }
+    }
+
+    [Fact]
+    public void FloatingProfitMandate_IsReported_AndClosesTheTrades()
+    {
+        Trade trade = Open("EURUSD", Op.BUY, 0.2);
+        Settings settings = Settings.Instance;
+        double reached = 0;
+        FloatingProfitTriggerReachedEventHandler report = (equity, balance, profit, percent) => reached = percent;
+        session.FloatingProfitTriggerReached += report;
+        settings.FloatingProfitPercentTrigger = 1;
+        settings.FloatingProfitUseClosePartial = true;
+        settings.FloatingProfitClosePartialPercent = 100;
+        settings.MandateEnabled = true;
+        try
+        {
+            terminal.Quote("EURUSD", trade.OrderOpenPrice + 80 * Pip); // 0.2 lots * 80 pips = 160 on 10000
+            WaitFor(() => Trades().All(t => t.Ticket != trade.Ticket));
+            Assert.True(reached >= 0.01);
+            Assert.DoesNotContain(Trades(), t => t.OrderComment == "from #" + trade.Ticket);
+        }
+        finally
+        {
+            settings.MandateEnabled = false;
+            settings.FloatingProfitPercentTrigger = 0;
+        }
+    }
+
+    [Fact]
+    public void TradeMonitor_SetsBreakEven_ThenClosesEachTakeProfitLevelOnce()
+    {
+        Trade trade = Open("EURUSD", Op.BUY, 0.3);
+        var manager = new TradeManager { ProfileName = "Monitor", UseBE = true, BEAtPips = 10, UseTP1 = true, TP1PipsUpTrigger = 20, TP1LotSize = 0.1, UseTP2 = true, TP2PipsUpTrigger = 40, TP2LotSize = 0.1 };
+        trade.Manager = manager; // as the console applies a profile to an open trade
+        double open = trade.OrderOpenPrice;
+
+        terminal.Quote("EURUSD", open + 15 * Pip);
+        WaitFor(() => trade.OrderStopLoss > 0);
+        Assert.Equal(open + 10 * Pip, trade.OrderStopLoss, 5);
+
+        terminal.Quote("EURUSD", open + 25 * Pip);
+        Trade rest = null;
+        WaitFor(() => (rest = Trades().FirstOrDefault(t => t.OrderComment == "from #" + trade.Ticket)) != null);
+        Assert.Same(manager, rest.Manager);
+        Thread.Sleep(4500); // two more monitor passes at the TP1 price
+        Assert.Equal(0.2, Listed(rest.Ticket).LotSize, 5);
+
+        terminal.Quote("EURUSD", open + 45 * Pip);
+        WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + rest.Ticket && Math.Abs(t.LotSize - 0.1) < 1e-6));
+    }
+
+    [Fact]
+    public void FailedActions_AreLoggedAsMessagesAndBrokerErrors_AndAFailedReadAsAnError()
+    {
+        var messages = new List<string>();
+        var brokerErrors = new List<int>();
+        var errors = new List<string>();
+        MessageEventLoggedHandler onMessage = (type, message) => { if (type == LogItemType.Error) lock (messages) messages.Add(message); };
+        BrokerErrorLoggedEventHandler onBrokerError = (ticket, list, message, operation, location) => { lock (brokerErrors) brokerErrors.AddRange(list.Select(e => e.Code)); };
+        ErrorLoggedEventHandler onError = (ex, location, more) => { lock (errors) errors.Add(location); };
+        Log.Instance.MessageLogged += onMessage;
+        Log.Instance.BrokerErrorLogged += onBrokerError;
+        Log.Instance.ErrorLogged += onError;
+        try
+        {
+            var unknown = new CloseTradeAction(session.MetaTrader, new Trade(999999, "USD") { Symbol = "EURUSD", Direction = TradeDirection.Buy, LotSize = 0.1 });
+            Run(unknown);
+            Assert.False(unknown.IsSuccessful);
+            Assert.Contains(messages, m => m.StartsWith("Close order failed: 999999"));
+
+            Trade trade = Open("EURUSD", Op.BUY, 0.1);
+            Run(new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.DirectPrice, 0, trade.OrderOpenPrice + 50 * Pip));
+            Assert.Equal(new[] { 130, 130 }, brokerErrors);
+
+            Assert.Null(Globals.ReadBinaryFile(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())));
+            Assert.Contains("Globals.ReadBinaryFile", errors);
+        }
+        finally
+        {
+            Log.Instance.MessageLogged -= onMessage;
+            Log.Instance.BrokerErrorLogged -= onBrokerError;
+            Log.Instance.ErrorLogged -= onError;
+        }
+    }
+
+    [Fact]
+    public void RestPublishers_SendTheAccountSnapshot_OpenTradesAndClosedTrades()
+    {
+        Trade trade = Open("EURUSD", Op.BUY, 0.1);
+        MT4Gateway gateway = session.Gateway;
+        new AccountSnapshotPublisher(1000, 1010, 11, 999, 10, gateway.AccountNumber, gateway.AccountCompany, session.OpenTrades, 0.01, 1, "demo", "USD").Publish();
+        Assert.Contains("\"stat\":\"ok\"", rest.WaitForRequest("garrator.publish.accountSnapshot"));
+
+        new OpenTradesPublisher(gateway.AccountNumber, gateway.AccountCompany, Trades(), "demo", "USD").Publish();
+        Assert.Contains("\"tickets\":[" + trade.Ticket + "]", rest.WaitForRequest("garrator.publish.openTrades"));
+
+        var closed = new TicketHistoryEntity { TicketNumber = 77, Symbol = "EURUSD", Direction = (int)TradeDirection.Sell, LotSize = 0.1, OpenPrice = 1.1, ClosePrice = 1.09, Profit = 100, StopLossPrice = 0, TakeProfitPrice = 0, MagicNumber = 0, Comment = "", OpenDateTime = DateTime.Now.AddHours(-1), CloseDateTime = DateTime.Now };
+        var publisher = new ClosedTradesPublisher(gateway.AccountNumber, gateway.AccountCompany, new List<TicketHistoryEntity> { closed }, "demo", "USD");
+        System.Collections.ArrayList published = null;
+        publisher.ClosedTradesPublished += tickets => published = tickets;
+        publisher.Publish();
+        Assert.Equal(new object[] { "77" }, published.Cast<object>());
+    }
+
+    [Fact]
+    public void Enqueue_WhileLoggedOut_IsRefusedAndReported_WhenTheConsoleListens()
+    {
+        TradeAction refused = null;
+        TradeActionsManager.EnqueueLoggedOutEventHandler onLoggedOut = action => refused = action;
+        TradeActionsManager.Instance.EnqueueLoggedOut += onLoggedOut;
+        try
+        {
+            var close = new CloseAllTradeAction(session.MetaTrader, new Trade[0]);
+            Assert.False(TradeActionsManager.Instance.Enqueue(close));
+            Assert.Same(close, refused);
+            session.IsAuthenticated = true;
+            Run(close);
+        }
+        finally
+        {
+            TradeActionsManager.Instance.EnqueueLoggedOut -= onLoggedOut;
+        }
+    }
 }
