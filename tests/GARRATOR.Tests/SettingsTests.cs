@@ -7,20 +7,22 @@ public class SettingsTests
     public SettingsTests() { BaseTestSetup.Enable(); }
 
     [Fact]
-    public void SavedSettings_AreLoadedBack()
+    public void SavedSettings_AreLoadedBackFromTheDataFolder()
     {
-        string file = Path.Combine(Paths.DataDirectory, "SettingsTests.xml");
         Settings.Instance.DefaultOneClickLotSize = 0.37;
         Settings.Instance.DefaultManager = "Scalp";
         Settings.Instance.FloatingLossPercentTrigger = 5;
-        Settings.Save(file);
+        Settings.Save();
+        Assert.True(File.Exists(Path.Combine(Paths.DataDirectory, "Settings.xml")));
 
         Settings.Instance.DefaultOneClickLotSize = 1;
-        Settings.Load(file);
+        Settings.Load();
 
         Assert.Equal(0.37, Settings.Instance.DefaultOneClickLotSize);
         Assert.Equal("Scalp", Settings.Instance.DefaultManager);
         Assert.Equal(5, Settings.Instance.FloatingLossPercentTrigger);
         Assert.EndsWith(".sdf", Settings.Instance.ConnectionString);
+        Settings.Instance.FloatingLossPercentTrigger = 0;
+        Settings.Instance.DefaultManager = "";
     }
 }

@@ -100,9 +100,9 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         return Trades().Single(t => t.Ticket == ticket);
     }
 
-    Trade Open(string symbol, Op type, double lots, TradeManager manager = null)
+    Trade Open(string symbol, Op type, double lots, TradeManager manager = null, double price = 0)
     {
-        var open = new OpenTradeAction(session.MetaTrader, 0, symbol, type, lots, 0, 0, 0, manager);
+        var open = new OpenTradeAction(session.MetaTrader, 0, symbol, type, lots, price, 0, 0, manager);
         Run(open);
         Assert.True(open.Ticket > 0);
         return Listed(open.Ticket);
@@ -212,12 +212,10 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
     public void ModifiedPendingOrder_TakesTheNewPriceAndStops()
     {
         double bid = terminal.Bid("EURUSD");
-        Trade pending = Listed(((Func<int>)(() => { var a = new OpenTradeAction(session.MetaTrader, 0, "EURUSD", Op.SELLLIMIT, 0.1, Math.Round(bid + 40 * Pip, 5), 0, 0); Run(a); return a.Ticket; }))());
+        Trade pending = Open("EURUSD", Op.SELLLIMIT, 0.1, price: Math.Round(bid + 40 * Pip, 5));
         double price = Math.Round(bid + 50 * Pip, 5);
         Run(new ModifyTradeAction(session.MetaTrader, pending, "EURUSD", price, Math.Round(price + 20 * Pip, 5), Math.Round(price - 40 * Pip, 5)));
-        WaitFor(() => Math.Abs(pending.OrderOpenPrice - price) < 1e-6);
-        Assert.Equal(price + 20 * Pip, pending.OrderStopLoss, 5);
-        Assert.Equal(price - 40 * Pip, pending.OrderTakeProfit, 5);
+        WaitFor(() => Math.Abs(pending.OrderOpenPrice - price) < 1e-6 && Math.Abs(pending.OrderStopLoss - (price + 20 * Pip)) < 1e-6 && Math.Abs(pending.OrderTakeProfit - (price - 40 * Pip)) < 1e-6);
     }
 
     [Fact]

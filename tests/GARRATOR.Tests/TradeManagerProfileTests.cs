@@ -4,12 +4,18 @@ using System.Windows.Forms;
 using GARRATOR.Base;
 using Xunit;
 
-public class TradeManagerProfileTests
+public class TradeManagerProfileTests : IClassFixture<RestApiServerFixture>
 {
-    public TradeManagerProfileTests() { BaseTestSetup.Enable(); }
+    readonly RestApiServerFixture rest;
+
+    public TradeManagerProfileTests(RestApiServerFixture rest)
+    {
+        BaseTestSetup.Enable();
+        this.rest = rest;
+    }
 
     [Fact]
-    public void SavedProfile_IsListedLoadedAndDeleted()
+    public void SavedProfile_IsListedFoundPublishedAndDeleted()
     {
         var manager = new TradeManager { ProfileName = "ProfileTest", UseBE = true, BEAtPips = 12, UseTP1 = true, TP1PipsUpTrigger = 20, TP1LotPercentage = 50, TrailingStop = 15 };
 
@@ -21,6 +27,8 @@ public class TradeManagerProfileTests
         Assert.Equal(20, loaded.TP1PipsUpTrigger);
         Assert.Equal(50, loaded.TP1LotPercentage);
         Assert.Equal(15, loaded.TrailingStop);
+        Assert.Equal(12, Globals.GetTradeManagerProfileByName("ProfileTest").BEAtPips);
+        Assert.Contains("\"stat\":\"ok\"", rest.WaitForRequest("garrator.tradeManager.add"));
 
         Globals.DeleteTradeManager("ProfileTest");
         Assert.DoesNotContain(Globals.LoadTradeManagerProfiles(false), m => m.ProfileName == "ProfileTest");
