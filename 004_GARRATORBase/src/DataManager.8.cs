@@ -261,6 +261,10 @@ namespace GARRATOR.Base
 				// The state is set to Connected before the link is checked, so it stays Connected
 				// even when IsConnected returns false below.
 				this.State = MT4State.Connected;
+				// The link is claimed for this process, so its gateway shows Connected here and Busy
+				// to other consoles; DisconnectThreadRun releases it (state 0).
+				this._MetaTrader.SetClientPid(System.Diagnostics.Process.GetCurrentProcess().Id);
+				this._MetaTrader.SetMT4State(System.Diagnostics.Process.GetCurrentProcess().Id);
 				
 				// These values are pushed once before the connection check. fireAccountChange then
 				// pushes them again when connected.

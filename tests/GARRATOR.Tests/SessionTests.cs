@@ -70,5 +70,6 @@ public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
         Assert.Equal(1.0, (double)figures["risk"]); // no stop loss: the whole balance is at risk
         Assert.Equal(1, figures["positions"]);
         Assert.Equal(MT4State.Connected, session.State);
+        WaitFor(() => gateway.State == MT4State.Connected); // the link is claimed by this process
     }
 }

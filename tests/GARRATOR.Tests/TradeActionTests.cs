@@ -343,7 +343,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
     }
 
     [Fact]
-    public void RestPublishers_SendTheAccountSnapshot_OpenTradesAndClosedTrades()
+    public void RestPublishers_SendTheAccountSnapshot_OpenAndClosedTrades_AndAnErrorReport()
     {
         Trade trade = Open("EURUSD", Op.BUY, 0.1);
         MT4Gateway gateway = session.Gateway;
@@ -359,6 +359,9 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         publisher.ClosedTradesPublished += tickets => published = tickets;
         publisher.Publish();
         Assert.Equal(new object[] { "77" }, published.Cast<object>());
+
+        new ReportError("TradeActionTests", new InvalidOperationException("report me"), gateway.AccountCompany, "", "Unix", "512 MB", "", "1.0").Report();
+        Assert.Contains("\"stat\":\"ok\"", rest.WaitForRequest("garrator.publish.error"));
     }
 
     [Fact]
