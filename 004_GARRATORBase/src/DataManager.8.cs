@@ -238,8 +238,6 @@ namespace GARRATOR.Base
 				this.SaveAccountEntity(acct.AccountNumber, acct.AccountCompany, acct.IsDemo);
 			
 			Settings.Instance.ConnectedAccountID = this.GetAccountEntityID(acct.AccountNumber, acct.AccountCompany, acct.IsDemo);
-			// The refresh pass follows this account from now on (closed trades, account changes).
-			SetAccountNumber(this._Account, acct.AccountNumber);
 			
 			if (!(this.AccountConnected == null))
 				SyncManager.Instance.BeginInvoke(this.AccountConnected, new object[] {acct});

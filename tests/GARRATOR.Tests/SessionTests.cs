@@ -16,7 +16,8 @@ public class MT4ScannedPortFixture : MT4TerminalFixture
 
 /// <summary>
 /// The session as the console starts it: MtConnectionManager finds the terminal, a DataManager on
-/// the chosen gateway runs in RootManager's loop and raises the account figures.
+/// the chosen gateway runs in RootManager's loop, registers the account and raises the account
+/// figures.
 /// </summary>
 public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
 {
@@ -59,16 +60,19 @@ public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
         session.ServerTimeChanged += time => figures["server time"] = time;
         session.TotalRiskPercentChanged += risk => figures["risk"] = risk;
         session.OpenPositionsCountChanged += count => figures["positions"] = count;
+        session.AccountConnected += account => figures["account"] = account.AccountNumber;
         RootManager.Instance.DataManager = session;
         RootManager.Instance.Start();
 
-        WaitFor(() => figures.Count == 9);
+        WaitFor(() => figures.Count == 10);
         Assert.Equal(enConnectionStatus.Connected, figures["status"]);
         Assert.Equal(terminal.AccountBalance(), (double)figures["balance"]);
         Assert.True((double)figures["margin"] > 0);
         Assert.NotEqual(0.0, (double)figures["profit"]);
         Assert.Equal(1.0, (double)figures["risk"]); // no stop loss: the whole balance is at risk
         Assert.Equal(1, figures["positions"]);
+        Assert.Equal(gateway.AccountNumber, figures["account"]); // registered in the local database
+        Assert.True(Settings.Instance.ConnectedAccountID > 0);
         Assert.Equal(MT4State.Connected, session.State);
         WaitFor(() => gateway.State == MT4State.Connected); // the link is claimed by this process
     }
