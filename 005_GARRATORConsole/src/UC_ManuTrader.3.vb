@@ -36,29 +36,29 @@ Public Sub SetupViewMode()
         ' Codes come from the first six characters, so anything after them is dropped: "ABCDEFx"
         ' gives base "ABC" and quote "DEF". A shorter symbol makes the two codes overlap ("ABCD"
         ' gives "ABC" and "BCD"). An empty symbol gives empty codes, which fall to Case Else.
-        If Len(mSymbol) <= 6 Then
-            _symbolPair = mSymbol
+        If Len(Symbol) <= 6 Then
+            _symbolPair = Symbol
         Else
-            _symbolPair = Strings.Left(mSymbol, 6)
+            _symbolPair = Strings.Left(Symbol, 6)
         End If
 
         Dim _base As String = Strings.Left(_symbolPair, 3)
         Dim _quote As String = Strings.Right(_symbolPair, 3)
 
-        Dim _settings As GARRATOR.Base.Settings = UC_Dashboard.Instance.Settings
+        Dim _settings As GARRATOR.Base.Settings = GARRATOR.Base.Settings.Instance
 
         ' Any CubeMode other than 1 or 2 leaves the display style unchanged. Mode 2 still sets the
         ' text from txtLots even though only the image is shown.
         If _settings.CubeMode = 1 Then
-            Me.btnBase.DisplayStyle = DisplayStyle.Text
-            Me.btnQuote.DisplayStyle = DisplayStyle.Text
+            Me.radbtnSell.DisplayStyle = DisplayStyle.Text
+            Me.radbtnBuy.DisplayStyle = DisplayStyle.Text
         ElseIf _settings.CubeMode = 2 Then
-            Me.btnBase.DisplayStyle = DisplayStyle.Image
-            Me.btnQuote.DisplayStyle = DisplayStyle.Image
-            Me.btnBase.ImageAlignment = ContentAlignment.MiddleCenter
-            Me.btnQuote.ImageAlignment = ContentAlignment.MiddleCenter
-            Me.btnQuote.Text = "Qte: " & Me.txtLots.Text
-            Me.btnBase.Text = "Base: " & Me.txtLots.Text
+            Me.radbtnSell.DisplayStyle = DisplayStyle.Image
+            Me.radbtnBuy.DisplayStyle = DisplayStyle.Image
+            Me.radbtnSell.ImageAlignment = ContentAlignment.MiddleCenter
+            Me.radbtnBuy.ImageAlignment = ContentAlignment.MiddleCenter
+            Me.radbtnBuy.Text = "Qte: " & Me.txtLotSize.Text
+            Me.radbtnSell.Text = "Base: " & Me.txtLotSize.Text
         End If
 
         ' Any CubeSize other than 1 or 2 changes neither flags nor sizes, but UpdateView still
@@ -67,96 +67,96 @@ Public Sub SetupViewMode()
             ' Base currency flag
             Select Case _base
                 Case "A01"
-                    Me.btnBase.ImageIndex = 0
+                    Me.radbtnSell.ImageIndex = 0
                 Case "A02"
-                    Me.btnBase.ImageIndex = 4
+                    Me.radbtnSell.ImageIndex = 4
                 Case "A03"
-                    Me.btnBase.ImageIndex = 1
+                    Me.radbtnSell.ImageIndex = 1
                 Case "A04"
-                    Me.btnBase.ImageIndex = 2
+                    Me.radbtnSell.ImageIndex = 2
                 Case "A05"
-                    Me.btnBase.ImageIndex = 6
+                    Me.radbtnSell.ImageIndex = 6
                 Case "A06"
-                    Me.btnBase.ImageIndex = 24
+                    Me.radbtnSell.ImageIndex = 24
                 Case "A07"
-                    Me.btnBase.ImageIndex = 25
+                    Me.radbtnSell.ImageIndex = 25
                 Case "A08"
-                    Me.btnBase.ImageIndex = 7
+                    Me.radbtnSell.ImageIndex = 7
                 Case "A09"
-                    Me.btnBase.ImageIndex = 8
+                    Me.radbtnSell.ImageIndex = 8
                 Case "A10"
-                    Me.btnBase.ImageIndex = 12
+                    Me.radbtnSell.ImageIndex = 12
                 Case "A11"
-                    Me.btnBase.ImageIndex = 21
+                    Me.radbtnSell.ImageIndex = 21
                 Case "A12"
-                    Me.btnBase.ImageIndex = 22
+                    Me.radbtnSell.ImageIndex = 22
                 Case "A13"
-                    Me.btnBase.ImageIndex = 23
+                    Me.radbtnSell.ImageIndex = 23
                 Case "A14"
-                    Me.btnBase.ImageIndex = 5
+                    Me.radbtnSell.ImageIndex = 5
                 ' Unknown codes show fallback image 27 for the base and 28 for the quote. These
                 ' indexes must exist in imlFlagsLarge.
                 Case Else
-                    Me.btnBase.ImageIndex = 27
+                    Me.radbtnSell.ImageIndex = 27
             End Select
 
             ' Quote currency flag
             Select Case _quote
                 Case "B01"
-                    Me.btnQuote.ImageIndex = 3
+                    Me.radbtnBuy.ImageIndex = 3
                 Case "B02"
-                    Me.btnQuote.ImageIndex = 2
+                    Me.radbtnBuy.ImageIndex = 2
                 Case "B03"
-                    Me.btnQuote.ImageIndex = 6
+                    Me.radbtnBuy.ImageIndex = 6
                 Case "B04"
-                    Me.btnQuote.ImageIndex = 5
+                    Me.radbtnBuy.ImageIndex = 5
                 Case "B05"
-                    Me.btnQuote.ImageIndex = 0
+                    Me.radbtnBuy.ImageIndex = 0
                 Case "B06"
-                    Me.btnQuote.ImageIndex = 24
+                    Me.radbtnBuy.ImageIndex = 24
                 Case "B07"
-                    Me.btnQuote.ImageIndex = 4
+                    Me.radbtnBuy.ImageIndex = 4
                 Case "B08"
-                    Me.btnQuote.ImageIndex = 25
+                    Me.radbtnBuy.ImageIndex = 25
                 Case "B09"
-                    Me.btnQuote.ImageIndex = 7
+                    Me.radbtnBuy.ImageIndex = 7
                 Case "B10"
-                    Me.btnQuote.ImageIndex = 8
+                    Me.radbtnBuy.ImageIndex = 8
                 Case "B11"
-                    Me.btnQuote.ImageIndex = 12
+                    Me.radbtnBuy.ImageIndex = 12
                 Case "B12"
-                    Me.btnQuote.ImageIndex = 21
+                    Me.radbtnBuy.ImageIndex = 21
                 Case "B13"
-                    Me.btnQuote.ImageIndex = 22
+                    Me.radbtnBuy.ImageIndex = 22
                 Case "B14"
-                    Me.btnQuote.ImageIndex = 23
+                    Me.radbtnBuy.ImageIndex = 23
                 Case Else
-                    Me.btnQuote.ImageIndex = 28
+                    Me.radbtnBuy.ImageIndex = 28
             End Select
 
             '--- Set large layout
             Me.Width = 200
             Me.Height = 210
 
-            Me.btnQuote.Font = New Font("Tahoma", 10)
-            Me.btnQuote.ImageList = Me.imlFlagsLarge
-            Me.btnQuote.Width = 90
-            Me.btnQuote.Height = 81
-            Me.btnBase.Font = New Font("Tahoma", 10)
-            Me.btnBase.ImageList = Me.imlFlagsLarge
-            Me.btnBase.Height = 81
-            Me.btnBase.Width = 90
+            Me.radbtnBuy.Font = New Font("Tahoma", 10)
+            Me.radbtnBuy.ImageList = Me.il80
+            Me.radbtnBuy.Width = 90
+            Me.radbtnBuy.Height = 81
+            Me.radbtnSell.Font = New Font("Tahoma", 10)
+            Me.radbtnSell.ImageList = Me.il80
+            Me.radbtnSell.Height = 81
+            Me.radbtnSell.Width = 90
 
             Me.lblBase.Height = 37
             Me.lblQuote.Height = 37
             Me.lblBase.Width = 90
             Me.lblQuote.Width = 90
 
-            Me.tlpMain.RowStyles(0).Height = 40
-            Me.tlpMain.RowStyles(0).SizeType = SizeType.Absolute
+            Me.TableLayout.RowStyles(0).Height = 40
+            Me.TableLayout.RowStyles(0).SizeType = SizeType.Absolute
             Me.pnlButtons.Location = New Point(0, 0)
             Me.pnlInfo.Location = New Point(Me.lblBase.Width - 13, 13)
-            Me.lblSymbol.Font = New Font("Tahoma", 12, FontStyle.Bold)
+            Me.radlblSymbol.Font = New Font("Tahoma", 12, FontStyle.Bold)
             Me.pnlSpread.Location = New Point(37, 3)
             Me.pnlLeft.Visible = True
             Me.pnlRight.Visible = True
@@ -181,65 +181,65 @@ Public Sub SetupViewMode()
             ' Base currency flag
             Select Case _base
                 Case "C01"
-                    Me.btnBase.ImageIndex = 0
+                    Me.radbtnSell.ImageIndex = 0
                 Case "C02"
-                    Me.btnBase.ImageIndex = 4
+                    Me.radbtnSell.ImageIndex = 4
                 Case "C03"
-                    Me.btnBase.ImageIndex = 1
+                    Me.radbtnSell.ImageIndex = 1
                 Case "C04"
-                    Me.btnBase.ImageIndex = 2
+                    Me.radbtnSell.ImageIndex = 2
                 Case "C05"
-                    Me.btnBase.ImageIndex = 9
+                    Me.radbtnSell.ImageIndex = 9
                 Case "C06"
-                    Me.btnBase.ImageIndex = 10
+                    Me.radbtnSell.ImageIndex = 10
                 Case "C07"
-                    Me.btnBase.ImageIndex = 12
+                    Me.radbtnSell.ImageIndex = 12
                 Case "C08"
-                    Me.btnBase.ImageIndex = 17
+                    Me.radbtnSell.ImageIndex = 17
                 Case "C09"
-                    Me.btnBase.ImageIndex = 14
+                    Me.radbtnSell.ImageIndex = 14
                 Case "C10"
-                    Me.btnBase.ImageIndex = 13
+                    Me.radbtnSell.ImageIndex = 13
                 Case "C11"
-                    Me.btnBase.ImageIndex = 11
+                    Me.radbtnSell.ImageIndex = 11
                 Case "C12"
-                    Me.btnBase.ImageIndex = 5
+                    Me.radbtnSell.ImageIndex = 5
                 Case Else
-                    Me.btnBase.ImageIndex = 16
+                    Me.radbtnSell.ImageIndex = 16
             End Select
 
             ' Quote currency flag
             Select Case _quote
                 Case "D01"
-                    Me.btnQuote.ImageIndex = 3
+                    Me.radbtnBuy.ImageIndex = 3
                 Case "D02"
-                    Me.btnQuote.ImageIndex = 2
+                    Me.radbtnBuy.ImageIndex = 2
                 Case "D03"
-                    Me.btnQuote.ImageIndex = 9
+                    Me.radbtnBuy.ImageIndex = 9
                 Case "D04"
-                    Me.btnQuote.ImageIndex = 5
+                    Me.radbtnBuy.ImageIndex = 5
                 Case "D05"
-                    Me.btnQuote.ImageIndex = 0
+                    Me.radbtnBuy.ImageIndex = 0
                 Case "D06"
-                    Me.btnQuote.ImageIndex = 10
+                    Me.radbtnBuy.ImageIndex = 10
                 Case "D07"
-                    Me.btnQuote.ImageIndex = 4
+                    Me.radbtnBuy.ImageIndex = 4
                 Case "D08"
-                    Me.btnQuote.ImageIndex = 17
+                    Me.radbtnBuy.ImageIndex = 17
                 Case "D09"
-                    Me.btnQuote.ImageIndex = 7
+                    Me.radbtnBuy.ImageIndex = 7
                 Case "D10"
-                    Me.btnQuote.ImageIndex = 8
+                    Me.radbtnBuy.ImageIndex = 8
                 Case "D11"
-                    Me.btnQuote.ImageIndex = 12
+                    Me.radbtnBuy.ImageIndex = 12
                 Case "D12"
-                    Me.btnQuote.ImageIndex = 21
+                    Me.radbtnBuy.ImageIndex = 21
                 Case "D13"
-                    Me.btnQuote.ImageIndex = 22
+                    Me.radbtnBuy.ImageIndex = 22
                 Case "D14"
-                    Me.btnQuote.ImageIndex = 23
+                    Me.radbtnBuy.ImageIndex = 23
                 Case Else
-                    Me.btnQuote.ImageIndex = 15
+                    Me.radbtnBuy.ImageIndex = 15
             End Select
 
             '--- Set small layout
@@ -248,15 +248,15 @@ Public Sub SetupViewMode()
 
             Me.pnlLeft.Visible = False
             Me.pnlRight.Visible = False
-            Me.lblSymbol.Font = SYMBOL_FONT
-            Me.lblSymbol.Anchor = AnchorStyles.Top
+            Me.radlblSymbol.Font = SYMBOL_FONT
+            Me.radlblSymbol.Anchor = AnchorStyles.Top
 
-            Me.btnQuote.Width = BTN_WIDTH
-            Me.btnQuote.Height = BTN_HEIGHT
-            Me.btnQuote.Font = BTN_FONT
-            Me.btnBase.Height = BTN_HEIGHT
-            Me.btnBase.Width = BTN_WIDTH
-            Me.btnBase.Font = BTN_FONT
+            Me.radbtnBuy.Width = BTN_WIDTH
+            Me.radbtnBuy.Height = BTN_HEIGHT
+            Me.radbtnBuy.Font = BTN_FONT
+            Me.radbtnSell.Height = BTN_HEIGHT
+            Me.radbtnSell.Width = BTN_WIDTH
+            Me.radbtnSell.Font = BTN_FONT
 
             Me.lblBase.Height = LBL_HEIGHT
             Me.lblBase.Width = LBL_WIDTH
@@ -266,32 +266,32 @@ Public Sub SetupViewMode()
             If _settings.CubeMode = 1 Then
                 ' The image list changes only in mode 1. In mode 2 the buttons keep whatever list
                 ' they already hold, and the indexes chosen above must fit that list.
-                Me.btnQuote.ImageList = Me.imlFlagsSmall
-                Me.btnQuote.Text = ""
-                Me.btnQuote.DisplayStyle = DisplayStyle.Text
-                Me.btnQuote.TextAlignment = ContentAlignment.MiddleCenter
-                Me.btnBase.ImageList = Me.imlFlagsSmall
-                Me.btnBase.Text = ""
-                Me.btnBase.DisplayStyle = DisplayStyle.Text
-                Me.btnBase.TextAlignment = ContentAlignment.MiddleCenter
+                Me.radbtnBuy.ImageList = Me.il45
+                Me.radbtnBuy.Text = ""
+                Me.radbtnBuy.DisplayStyle = DisplayStyle.Text
+                Me.radbtnBuy.TextAlignment = ContentAlignment.MiddleCenter
+                Me.radbtnSell.ImageList = Me.il45
+                Me.radbtnSell.Text = ""
+                Me.radbtnSell.DisplayStyle = DisplayStyle.Text
+                Me.radbtnSell.TextAlignment = ContentAlignment.MiddleCenter
             ElseIf _settings.CubeMode = 2 Then
-                Me.btnBase.DisplayStyle = DisplayStyle.Image
-                Me.btnQuote.DisplayStyle = DisplayStyle.Image
-                Me.btnBase.ImageAlignment = ContentAlignment.MiddleCenter
-                Me.btnQuote.ImageAlignment = ContentAlignment.MiddleCenter
-                Me.btnQuote.Text = "Qte: " & Me.txtLots.Text
-                Me.btnBase.Text = "Base: " & Me.txtLots.Text
+                Me.radbtnSell.DisplayStyle = DisplayStyle.Image
+                Me.radbtnBuy.DisplayStyle = DisplayStyle.Image
+                Me.radbtnSell.ImageAlignment = ContentAlignment.MiddleCenter
+                Me.radbtnBuy.ImageAlignment = ContentAlignment.MiddleCenter
+                Me.radbtnBuy.Text = "Qte: " & Me.txtLotSize.Text
+                Me.radbtnSell.Text = "Base: " & Me.txtLotSize.Text
             End If
 
             Me.pnlInfo.Location = New Point(0, 0)
             Me.pnlSpread.Location = New Point(0, 0)
             Me.pnlSpread.Margin = New Padding(0)
             Me.pnlSpread.Width = 40
-            Me.tlpMain.Margin = New Padding(0)
-            Me.tlpMain.Padding = New Padding(0)
+            Me.TableLayout.Margin = New Padding(0)
+            Me.TableLayout.Padding = New Padding(0)
             ' The large layout sets this row to Absolute sizing. This branch changes only its
             ' height.
-            Me.tlpMain.RowStyles(0).Height = 0
+            Me.TableLayout.RowStyles(0).Height = 0
 
             ' The small columns sum to 24 + 42 + 30 + 25 = 121 pixels within the 150-pixel width.
             ' Their SizeType is not set here, so it keeps its earlier value.
@@ -303,9 +303,9 @@ Public Sub SetupViewMode()
         End If
 
         ' Runs after all sizes and lists are set, so the refresh sees the new layout.
-        UpdateView()
+        Me.Refresh()
       Catch ex As Exception
-        WriteLog(System.Reflection.MethodBase.GetCurrentMethod(), ex, "SetupViewMode", "")
+        GARRATOR.Base.Log.Instance.LogError(ex, "UC_ManuTrader.SetupViewMode", "")
       End Try
    End If
 End Sub

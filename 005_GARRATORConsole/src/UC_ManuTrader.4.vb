@@ -28,8 +28,8 @@ Partial Public Class UC_ManuTrader
 		txtLotSize.Enabled = True
 
 		' The size labels are enabled only when CubeSize is 1.
-		lblSizeLabel.Enabled = CType(Settings, GARRATOR.Base.Settings).CubeSize = 1
-		RadLabel1.Enabled = CType(Settings, GARRATOR.Base.Settings).CubeSize = 1
+		lblSizeLabel.Enabled = Settings.Instance.CubeSize = 1
+		RadLabel1.Enabled = Settings.Instance.CubeSize = 1
 
 		' Buying fills at the ask and selling at the bid, so each button shows its own side's
 		' price.
@@ -50,9 +50,9 @@ Partial Public Class UC_ManuTrader
 		InitializeComponent()
 
 		' Add any initialization after the InitializeComponent() call.
-		Me.ejgHNAYJQ = Replace(Symbol, "", "")
+		Me._symbol = Replace(Symbol, "", "")
 
-		radlblSymbol.Text = ejgHNAYJQ
+		radlblSymbol.Text = _symbol
 	End Sub
 
 	Public Sub New()
@@ -61,12 +61,12 @@ Partial Public Class UC_ManuTrader
 
 	Private Sub _OnSellClicked(ByVal sender As Object, ByVal e As System.EventArgs)
 		If e6hCNLuH2 Then
-			_OpenNewPosition(Op.OP_SELL)
+			_OpenNewPosition(Op.SELL)
 		End If
 	End Sub
 	Private Sub _OnBuyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
 		If e6hCNLuH2 Then
-			_OpenNewPosition(Op.OP_BUY)
+			_OpenNewPosition(Op.BUY)
 		End If
 	End Sub
 
@@ -78,7 +78,7 @@ Partial Public Class UC_ManuTrader
 
 	Private Sub _InvokeUpdateCode(ByVal code As Integer)
 		If Me.InvokeRequired Then
-			Me.Invoke(New e1ftNtjSWULT7egfGo(AddressOf _InvokeUpdate), code)
+			Me.Invoke(New e1ftNtjSWULT7egfGo(AddressOf _InvokeUpdate), code, "", 0.0, 0.0)
 		End If
 	End Sub
 
@@ -101,13 +101,13 @@ Partial Public Class UC_ManuTrader
 
 		order.Lots = lots
 		order.OrderComment = ""
-		If tradeType = Op.OP_BUY Then
-			order.Symbol = ejgHNAYJQ
-			order.TradeType = Op.OP_BUY
+		If tradeType = Op.BUY Then
+			order.Symbol = _symbol
+			order.TradeType = Op.BUY
 			RaiseEvent OpenNewPosition(order)
-		ElseIf tradeType = Op.OP_SELL Then
-			order.Symbol = ejgHNAYJQ
-			order.TradeType = Op.OP_SELL
+		ElseIf tradeType = Op.SELL Then
+			order.Symbol = _symbol
+			order.TradeType = Op.SELL
 			RaiseEvent OpenNewPosition(order)
 		End If
 
@@ -132,13 +132,13 @@ Partial Public Class UC_ManuTrader
 		Dim form As New frmNewTrade
 		' Attached before Show so that closing the dialog is always observed.
 		AddHandler form.FormClosing, AddressOf _OnNewTradeClosing
-		form.Init(Symbol, Me.Symbol, Op.OP_SELL, CType(Settings, GARRATOR.Base.Settings).DefaultTPPips, CType(Settings, GARRATOR.Base.Settings).DefaultSLPips)
+		form.Init(Symbol, _GetLotSize(), Op.SELL, Settings.Instance.DefaultTPPips, Settings.Instance.DefaultSLPips)
 		form.Show(Me)
 	End Sub
 
 	Private Sub _OnPlusRightClick(sender As Object, e As EventArgs)
 		Dim form As New frmNewTrade
-		form.Init(Symbol, Me.Symbol, Op.OP_BUY, CType(Settings, GARRATOR.Base.Settings).DefaultTPPips, CType(Settings, GARRATOR.Base.Settings).DefaultSLPips)
+		form.Init(Symbol, _GetLotSize(), Op.BUY, Settings.Instance.DefaultTPPips, Settings.Instance.DefaultSLPips)
 		AddHandler form.FormClosing, AddressOf _OnNewTradeClosing
 
 		form.Show(Me)
@@ -149,7 +149,7 @@ Partial Public Class UC_ManuTrader
 		Dim result As DialogResult = form.DialogResult
 		' Only a Yes result raises OpenNewPosition. Any other close discards the dialog's order.
 		If result = DialogResult.Yes Then
-			Dim order As Order = form.NewOrder
+			Dim order As Order = form.Order
 			RaiseEvent OpenNewPosition(order)
 		End If
 	End Sub

@@ -17,4 +17,10 @@ Partial Public Class UC_ManuTrader
 
     Public Delegate Sub Disable1_Delegate()
     Public Delegate Sub Enable1_Delegate()
+    Private Delegate Sub e1ftNtjSWULT7egfGo(ByVal code As Integer, ByVal message As String, ByVal value1 As Double, ByVal value2 As Double)
+
+    ''' <summary>
+    ''' The cube layouts (SetupViewMode: cube size, flags or prices) are this screen's own view.
+    ''' </summary>
+    Private Const VIEW_APP_TRADE_SA As Boolean = True
 End Class

@@ -238,6 +238,8 @@ Public Class UC_ManualTrading
 
 			' The feeder takes the symbol list as it is now. Later changes to Symbols need Stop
 			' and Start.
+			' The owner may hand in a terminal; otherwise the running session's one is used.
+			If Me._MetaTrader Is Nothing Then Me._MetaTrader = RootManager.Instance.DataManager.MetaTrader
 			Me._Feeder = New TickFeeder(Me._MetaTrader, Me._Symbols)
 
 			RemoveHandler Me._Feeder.Tick, AddressOf Feeder_Tick
@@ -260,8 +262,8 @@ Public Class UC_ManualTrading
 	''' <summary>
 	''' Hidden so the designer never serializes the list into generated code.
 	''' </summary>
-	<ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-	<ComponentModel.Browsable(False)> _
+	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
+	<System.ComponentModel.Browsable(False)> _
   Public Property Symbols() As List(Of String)
 		Get
 			Return Me._Symbols
@@ -403,11 +405,11 @@ Public Class UC_ManualTrading
 			MyMenuItem = New RadMenuItem()
 			With MyMenuItem
 				.Name = String.Format("Set {0} traders in one line.", i)
-				.Text = String.Format("Set {0} traders in one line.", i)
+				.Text = String.Format("Set {0} trader in one line.", i)
 				.Visibility = ElementVisibility.Visible
 				.Tag = i
 				If i > 1 Then
-					.Text = .Text & "s"
+					.Text = .Text.Replace(" trader ", " traders ")
 				End If
 			End With
 
@@ -417,3 +419,11 @@ Public Class UC_ManualTrading
 	End Sub
 
 End Class
+
+''' <summary>
+''' Cube sizes as Settings.CubeSize stores them: 1 the standard (large) cube, 2 the small one.
+''' </summary>
+Public Enum ViewCubeSize
+	Standard = 1
+	Small = 2
+End Enum
