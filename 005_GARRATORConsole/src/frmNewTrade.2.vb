@@ -28,7 +28,7 @@ Partial Public Class frmNewTrade
   Public ReadOnly Property Symbol As String
     Get
       Try
-        Dim item As RadListDataItem = Me.cbSymbol.SelectedItem
+        Dim item As RadListDataItem = Me.cboSymbol.SelectedItem
         Return item.Value
       Catch ex As Exception
         ' No selection gives an empty string instead of an error.
@@ -42,7 +42,7 @@ Partial Public Class frmNewTrade
       Dim pt As Double
       Dim point As Double
       Try
-        point = Me._frmMain.MT4Account.MarketInfo(Me.Symbol, InfoMode.MODE_POINT)
+        point = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.POINT)
       Catch ex As Exception
       End Try
 
@@ -64,7 +64,7 @@ Partial Public Class frmNewTrade
       Dim p As Double
       Dim digits As Double
       Try
-        digits = Me._frmMain.MT4Account.MarketInfo(Me.Symbol, InfoMode.MODE_DIGITS)
+        digits = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.DIGITS)
       Catch ex As Exception
       End Try
 
@@ -81,7 +81,7 @@ Partial Public Class frmNewTrade
   End Property
 
   Private Sub btnCancel_Click(sender As Object, e As EventArgs)
-    Me.CloseGUI()
+    Me.Close()
   End Sub
 
   ''' <summary>
@@ -104,51 +104,51 @@ Partial Public Class frmNewTrade
 
       Dim lots As Double
       Try
-        lots = Double.Parse(Me.txtLots.Text)
+        lots = Double.Parse(Me.txtLotSize.Text)
       Catch ex As Exception
         res = False
-        MsgBox(StringTable.GetText(136740), MsgBoxStyle.OkOnly)
+        MsgBox(StringTable.Get(136740), MsgBoxStyle.OkOnly)
       End Try
 
       ' At least one of the six order-type buttons must be on, otherwise validation fails without
       ' a message.
-      If Me.rbBuy.ToggleState <> Enumerations.ToggleState.On And
-        Me.rbSell.ToggleState <> Enumerations.ToggleState.On And
-        Me.rbBuyLimit.ToggleState <> Enumerations.ToggleState.On And
-        Me.rbBuyStop.ToggleState <> Enumerations.ToggleState.On And
-        Me.rbSellLimit.ToggleState <> Enumerations.ToggleState.On And
-        Me.rbSellStop.ToggleState <> Enumerations.ToggleState.On Then res = False
+      If Me.rdoMarketBuy.ToggleState <> Enumerations.ToggleState.On And
+        Me.rdoMarketSell.ToggleState <> Enumerations.ToggleState.On And
+        Me.rdoBuyLimit.ToggleState <> Enumerations.ToggleState.On And
+        Me.rdoBuyStop.ToggleState <> Enumerations.ToggleState.On And
+        Me.rdoSellLimit.ToggleState <> Enumerations.ToggleState.On And
+        Me.rdoSellStop.ToggleState <> Enumerations.ToggleState.On Then res = False
 
-      If Me.rbPendingOrder.ToggleState = Enumerations.ToggleState.On Then
-        If Me.rbBuyLimit.ToggleState <> Enumerations.ToggleState.On And
-          Me.rbBuyStop.ToggleState <> Enumerations.ToggleState.On And
-          Me.rbSellLimit.ToggleState <> Enumerations.ToggleState.On And
-          Me.rbSellStop.ToggleState <> Enumerations.ToggleState.On Then
+      If Me.rdoPending.ToggleState = Enumerations.ToggleState.On Then
+        If Me.rdoBuyLimit.ToggleState <> Enumerations.ToggleState.On And
+          Me.rdoBuyStop.ToggleState <> Enumerations.ToggleState.On And
+          Me.rdoSellLimit.ToggleState <> Enumerations.ToggleState.On And
+          Me.rdoSellStop.ToggleState <> Enumerations.ToggleState.On Then
           res = False
-          MessageBox.Show(StringTable.GetText(136794), StringTable.GetText(136906), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+          MessageBox.Show(StringTable.Get(136794), StringTable.Get(136906), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
 
         Try
           ' The value is only checked for parsing here; it is parsed again below when stored on
           ' the order.
-          Double.Parse(Me.txtOpenPrice.Text)
+          Double.Parse(Me.txtPendingOrderPrice.Text)
         Catch ex As Exception
           res = False
-          MessageBox.Show(StringTable.GetText(136938), StringTable.GetText(137042), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+          MessageBox.Show(StringTable.Get(136938), StringTable.Get(137042), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
       End If
 
       ' SL and TP are optional: text that does not parse leaves the order's existing SL or TP
       ' value as it was.
       Try
-        tp = CDbl(Me.txtTPPrice.Text)
+        tp = CDbl(Me.txtTakeProfit.Text)
         isTPValue = True
       Catch ex As Exception
         isTPValue = False
       End Try
 
       Try
-        sl = CDbl(Me.txtSLPrice.Text)
+        sl = CDbl(Me.txtStopLoss.Text)
         isSLValue = True
       Catch ex As Exception
         isSLValue = False
@@ -158,18 +158,14 @@ Partial Public Class frmNewTrade
         With Me.mOrder
           ' The combo's display text is stored, not the selected item's Value used by the Symbol
           ' property.
-          .Symbol = Me.cbSymbol.Text
-          .Lots = CDbl(Me.txtLots.Text)
+          .Symbol = Me.cboSymbol.Text
+          .Lots = CDbl(Me.txtLotSize.Text)
           .OrderComment = Me.txtComment.Text
           Try
-            .MagicNumber = CInt(Me.txtOrderNumber.Text)
+            .MagicNumber = CInt(Me.txtMagicNumber.Text)
           Catch ex As Exception
             .MagicNumber = 0
           End Try
-
-          ' TryParse runs last, so its result wins over CInt; for text it cannot parse, such as
-          ' "12.7", it sets 0.
-          Integer.TryParse(Me.txtOrderNumber.Text, .MagicNumber)
 
           If isSLValue Then
             .SLPrice = sl
@@ -177,18 +173,18 @@ Partial Public Class frmNewTrade
           If isTPValue Then
             .TPPrice = tp
           End If
-          .TradeType = Me.getOp()
+          .TradeType = Me.GetOrderType()
           ' Open price is only copied for the four pending types; market orders keep the order's
           ' existing value.
-          If .TradeType = Op.OP_BUYLIMIT Or .TradeType = Op.OP_BUYSTOP Or
-          .TradeType = Op.OP_SELLLIMIT Or .TradeType = Op.OP_SELLSTOP Then .OpenPrice = CDbl(Me.txtOpenPrice.Text)
+          If .TradeType = Op.BUYLIMIT Or .TradeType = Op.BUYSTOP Or
+          .TradeType = Op.SELLLIMIT Or .TradeType = Op.SELLSTOP Then .OpenPrice = CDbl(Me.txtPendingOrderPrice.Text)
         End With
         ' DialogResult is set before closing so the caller can read Order.
         Me.DialogResult = DialogResult.Yes
-        Me.CloseGUI()
+        Me.Close()
       End If
     Catch ex As Exception
-      ErrorHandler.ShowError(System.Reflection.MethodBase.GetCurrentMethod(), ex, StringTable.GetText(137074), "")
+      Log.Instance.LogError(ex, "frmNewTrade.Submit", StringTable.Get(137074))
     End Try
   End Sub
 
@@ -196,10 +192,10 @@ Partial Public Class frmNewTrade
     ' System.Timers.Timer raises Elapsed on a pool thread, so the handler re-enters itself on the
     ' UI thread.
     If Me.InvokeRequired Then
-      Me.Invoke(New InfoTimerElapsedCallback(AddressOf _infoTimer_Elapsed), sender, e)
+      Me.Invoke(New myCallInvokeOnInit(AddressOf _infoTimer_Elapsed), sender, e)
     Else
       Try
-        If cbSymbol.SelectedItem.Text <> String.Empty Then
+        If cboSymbol.SelectedItem.Text <> String.Empty Then
 
           Dim ask As Double
           Dim bid As Double
@@ -209,11 +205,11 @@ Partial Public Class frmNewTrade
           Dim accountCurrency As String = ""
 
           Try
-            ask = _frmMain.MT4Account.MarketInfo(Me.Symbol, InfoMode.MODE_ASK)
-            bid = _frmMain.MT4Account.MarketInfo(Me.Symbol, InfoMode.MODE_BID)
-            digits = _frmMain.MT4Account.MarketInfo(Me.Symbol, InfoMode.MODE_DIGITS)
-            spread = _frmMain.MT4Account.MarketInfo(Me.Symbol, InfoMode.MODE_SPREAD)
-            accountCurrency = _frmMain.MT4Account.AccountCurrency
+            ask = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.ASK)
+            bid = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.BID)
+            digits = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.DIGITS)
+            spread = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.SPREAD)
+            accountCurrency = RootManager.Instance.DataManager.Account.AccountCurrency
           Catch ex As Exception
             ' Any query failure stops the refresh; the fields left at 0 are still written to the
             ' labels below.
@@ -223,8 +219,8 @@ Partial Public Class frmNewTrade
             End If
           End Try
 
-          Me.lbPointSymbol.Text = ask.ToString
-          Me.lbBidSymbol.Text = bid.ToString
+          Me.txtAsk.Text = ask.ToString
+          Me.txtBid.Text = bid.ToString
           ' Five- and three-digit quotes count spread in tenths of a pip, e.g. 15 points shows as
           ' 1.5.
           If digits = 5 Then
@@ -234,7 +230,7 @@ Partial Public Class frmNewTrade
             digits = 2
             spread /= 10
           End If
-          Me.lbSpread.Text = FormatNumber(spread.ToString, 1)
+          Me.txtSpread.Text = FormatNumber(spread.ToString, 1)
 
           Me.UpdatePipValue(Me.Symbol, accountCurrency)
 
@@ -255,13 +251,13 @@ Partial Public Class frmNewTrade
   End Sub
 
   Private Sub cbSymbol_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs)
-    Me.SetTitle(StringTable.GetText(137132))
-    Me.cbSymbol_SelectedItemChanged()
+    Me.SetTitle(StringTable.Get(137132))
+    Me.UpdateAll()
   End Sub
 
   Private Sub rbSell_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs)
-    Me.SetTitle(StringTable.GetText(137184))
-    Me.cbSymbol_SelectedItemChanged()
+    Me.SetTitle(StringTable.Get(137184))
+    Me.UpdateAll()
   End Sub
 
   Private Sub rbBuy_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs)
@@ -270,24 +266,24 @@ Partial Public Class frmNewTrade
 
   Private Sub rbSetSize_PercentOfAccount_StateChanged(sender As Object, e As Telerik.WinControls.UI.StateChangedEventArgs)
 
-    If Me.rbSetSize_PercentOfAccount.ToggleState = Enumerations.ToggleState.On Then
-      Me.mSetSizeMode = enNewTradeSetSizeMode.PercentOfAccount
+    If Me.rdoRisk.ToggleState = Enumerations.ToggleState.On Then
+      Me.mSetSizeMode = enNewTradeSetSizeMode.Risk
 
       ' The lot size is recalculated from the percentage before lots entry is disabled.
-      Me.CalculateLot()
+      Me.CalculateLotSize()
 
-      Me.txtTradeSize.Enabled = True
-      Me.txtLots.Enabled = False
+      Me.numRisk.Enabled = True
+      Me.txtLotSize.Enabled = False
     Else
-      Me.mSetSizeMode = enNewTradeSetSizeMode.Lots
+      Me.mSetSizeMode = enNewTradeSetSizeMode.StaticLots
 
-      Me.txtTradeSize.Enabled = False
-      Me.txtLots.Enabled = True
+      Me.numRisk.Enabled = False
+      Me.txtLotSize.Enabled = True
     End If
   End Sub
 
   Private Sub AddInfoLine(text As String)
-    Me.lstInfo.Items.Insert(0, text)
+    Me.lstEvents.Items.Insert(0, text)
   End Sub
 
   Private Sub txtLots_TextChanged(sender As Object, e As EventArgs)
@@ -295,24 +291,24 @@ Partial Public Class frmNewTrade
     If mIsLoading Then Exit Sub
 
     If mIsLock Then
-      Me.SetTitle(StringTable.GetText(137238))
+      Me.SetTitle(StringTable.Get(137238))
     End If
-    Me.CalculateValues()
+    Me.UpdateAll()
   End Sub
 
   Private Sub txtSLPrice_TextChanged(sender As Object, e As EventArgs)
     If mIsLoading Then Exit Sub
 
     If mIsLock Then
-      Me.SetTitle(StringTable.GetText(137294))
+      Me.SetTitle(StringTable.Get(137294))
     End If
-    Me.CalculateValues()
+    Me.UpdateAll()
 
     ' The size field the user is not editing is the one recomputed from the new stop loss.
-    If mSetSizeMode = enNewTradeSetSizeMode.Lots Then
-      Me.CalculatePercent()
-    ElseIf mSetSizeMode = enNewTradeSetSizeMode.PercentOfAccount Then
-      Me.CalculateLot()
+    If mSetSizeMode = enNewTradeSetSizeMode.StaticLots Then
+      Me.UpdateRiskPercent()
+    ElseIf mSetSizeMode = enNewTradeSetSizeMode.Risk Then
+      Me.CalculateLotSize()
     End If
   End Sub
 
@@ -320,8 +316,8 @@ Partial Public Class frmNewTrade
     Try
       ' While the default value is shown with no selection, the caret moves after the first
       ' character; text that cannot be converted is ignored.
-      If CDec(txtSLPrice.Text) = txtSLPrice.DefaultValue And txtSLPrice.SelectedText = "" Then
-        txtSLPrice.SelectionStart = 1
+      If CDec(txtStopLoss.Text) = 0 And txtStopLoss.SelectedText = "" Then
+        txtStopLoss.SelectionStart = 1
       End If
     Catch ex As Exception
     End Try

@@ -13,8 +13,8 @@ Partial Public Class frmNewTrade
     Private _setSizeMode As enNewTradeSetSizeMode
     Private _skipedSLTP As Boolean
     ''' <summary>
-    ''' Turns the stop-loss price back into a distance in points and writes it to radSLSets.
-    ''' Example: Buy with cSell 1.10500, SL 1.10300 and GetPoint() of 5 gives 0.002 × 100000 = 200.
+    ''' Turns the stop-loss price back into a distance in points and writes it to cboStopLossPips.
+    ''' Example: Buy with a bid of 1.10500, SL 1.10300 and MyDigits of 4 gives 0.002 × 10000 = 20.
     ''' </summary>
     Private Sub numSL_ValueChanged(sender As Object, e As EventArgs)
         Dim res As Double = 0
@@ -32,31 +32,31 @@ Partial Public Class frmNewTrade
             End If
             ' Buy-side types measure from cSell and sell-side types from cBuy. Pending orders also
             ' use the live quote here, not numOpenPrice.
-            Select Case tradeType
+            Select Case GetOrderType()
                 Case Op.Buy
-                    res = ((Val(cSell.Text) - Val(numSL.Text)) * Math.Pow(10, GetPoint()))
+                    res = ((Val(txtBid.Text) - Val(txtStopLoss.Text)) * Math.Pow(10, MyDigits))
                 Case Op.Sell
-                    res = ((Val(numSL.Text) - Val(cBuy.Text)) * Math.Pow(10, GetPoint()))
+                    res = ((Val(txtStopLoss.Text) - Val(txtAsk.Text)) * Math.Pow(10, MyDigits))
                 Case Op.BuyLimit
-                    res = ((Val(cSell.Text) - Val(numSL.Text)) * Math.Pow(10, GetPoint()))
+                    res = ((Val(txtBid.Text) - Val(txtStopLoss.Text)) * Math.Pow(10, MyDigits))
                 Case Op.BuyStop
-                    res = ((Val(cSell.Text) - Val(numSL.Text)) * Math.Pow(10, GetPoint()))
+                    res = ((Val(txtBid.Text) - Val(txtStopLoss.Text)) * Math.Pow(10, MyDigits))
                 Case Op.SellLimit
-                    res = ((Val(numSL.Text) - Val(cBuy.Text)) * Math.Pow(10, GetPoint()))
+                    res = ((Val(txtStopLoss.Text) - Val(txtAsk.Text)) * Math.Pow(10, MyDigits))
                 Case Op.SellStop
-                    res = ((Val(numSL.Text) - Val(cBuy.Text)) * Math.Pow(10, GetPoint()))
+                    res = ((Val(txtStopLoss.Text) - Val(txtAsk.Text)) * Math.Pow(10, MyDigits))
             End Select
             res = Math.Round(res, 2)
-            ' The flag is raised only while radSLSets.Text is written, so code that reads
+            ' The flag is raised only while cboStopLossPips.Text is written, so code that reads
             ' _skipedSLTP can tell this change came from here.
             _skipedSLTP = True
-            radSLSets.Text = res.ToString()
+            cboStopLossPips.Text = res.ToString()
             _skipedSLTP = False
             ' The size is recalculated only in the Normal and Risk modes.
-            If _setSizeMode = enNewTradeSetSizeMode.Normal Then
-                NewTrade_SetNormalSize()
-            ElseIf _setSizeMode = enNewTradeSetSizeMode.Risk Then
-                NewTrade_SetRiskSize()
+            If mSetSizeMode = enNewTradeSetSizeMode.StaticLots Then
+                UpdateRiskPercent()
+            ElseIf mSetSizeMode = enNewTradeSetSizeMode.Risk Then
+                CalculateLotSize()
             End If
         Catch ex As Exception
         End Try
@@ -83,7 +83,7 @@ Partial Public Class frmNewTrade
             For Each val In collections
                 tItem = New RadListDataItem()
                 tItem.Text = val
-                radSLSets.Items.Add(tItem)
+                cboStopLossPips.Items.Add(tItem)
             Next val
         Catch ex As Exception
         End Try
@@ -95,16 +95,16 @@ Partial Public Class frmNewTrade
     ''' </summary>
     Private Sub NewTrade_NormalStop()
         Try
-            If SymbolName <> String.Empty Then
+            If Symbol <> String.Empty Then
                 If _isCancel Then
                     SetTitle("_isCancel = True")
                 End If
                 _isWork = True
-                Dim item As RadListDataItem = DirectCast(radSLSets.SelectedItem, RadListDataItem)
+                Dim item As RadListDataItem = DirectCast(cboStopLossPips.SelectedItem, RadListDataItem)
                 Dim point As Integer
                 Try
                     ' Text that is not a number counts as 0, and a 0 leaves the stop unchanged.
-                    point = Int32.Parse(radSLSets.Text)
+                    point = Int32.Parse(cboStopLossPips.Text)
                 Catch exParse As Exception
                     point = 0
                 End Try
@@ -114,25 +114,25 @@ Partial Public Class frmNewTrade
                     Return
                 End If
                 Try
-                    Select Case Me.tradeType
+                    Select Case Me.GetOrderType()
                         Case Op.Buy
                             ' Market orders read the live quote from the owner. The owner must be
                             ' a frmMain, or the cast throws and the SL is left as it was.
-                            Me.numSL.Text = (DirectCast(Me.Owner, frmMain).MTApi.GetOrderInfo(SymbolName, InfoMode.CloseBid) - point * nudStep).ToString()
+                            Me.txtStopLoss.Text = (RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.BID) - point * MyPoint).ToString()
                         Case Op.Sell
-                            Me.numSL.Text = (DirectCast(Me.Owner, frmMain).MTApi.GetOrderInfo(SymbolName, InfoMode.CloseAsk) + point * nudStep).ToString()
+                            Me.txtStopLoss.Text = (RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.ASK) + point * MyPoint).ToString()
                         Case Op.BuyLimit
-                            Me.numSL.Text = (Val(numOpenPrice.Text) - point * nudStep).ToString()
+                            Me.txtStopLoss.Text = (Val(txtPendingOrderPrice.Text) - point * MyPoint).ToString()
                         Case Op.BuyStop
-                            Me.numSL.Text = (Val(numOpenPrice.Text) - point * nudStep).ToString()
+                            Me.txtStopLoss.Text = (Val(txtPendingOrderPrice.Text) - point * MyPoint).ToString()
                         Case Op.SellLimit
-                            Me.numSL.Text = (Val(numOpenPrice.Text) + point * nudStep).ToString()
+                            Me.txtStopLoss.Text = (Val(txtPendingOrderPrice.Text) + point * MyPoint).ToString()
                         Case Op.SellStop
-                            Me.numSL.Text = (Val(numOpenPrice.Text) + point * nudStep).ToString()
+                            Me.txtStopLoss.Text = (Val(txtPendingOrderPrice.Text) + point * MyPoint).ToString()
                     End Select
-                    ' Value is set from the same text, so the control's value and its display
-                    ' agree.
-                    Me.numSL.Value = CDec(Me.numSL.Text)
+                    ' The text is set again from its own value, so the box shows the number as
+                    ' parsed.
+                    Me.txtStopLoss.Text = CDec(Me.txtStopLoss.Text).ToString()
                 Catch exSet As Exception
                 Finally
                     ' _isWork is cleared on every path, even when the quote lookup throws.
@@ -169,7 +169,7 @@ Partial Public Class frmNewTrade
             For Each val In collections
                 tItem = New RadListDataItem()
                 tItem.Text = val
-                radTPSets.Items.Add(tItem)
+                cboTakeProfitPips.Items.Add(tItem)
             Next val
         Catch ex As Exception
         End Try
@@ -181,28 +181,28 @@ Partial Public Class frmNewTrade
     ''' </summary>
     Private Sub NewTrade_NormalProfit()
         Try
-            If SymbolName <> String.Empty Then
-                Dim item As RadListDataItem = DirectCast(radTPSets.SelectedItem, RadListDataItem)
+            If Symbol <> String.Empty Then
+                Dim item As RadListDataItem = DirectCast(cboTakeProfitPips.SelectedItem, RadListDataItem)
                 Dim point As Integer
                 Try
-                    point = Int32.Parse(radTPSets.Text)
+                    point = Int32.Parse(cboTakeProfitPips.Text)
                 Catch exParse As Exception
                     point = 0
                     Return
                 End Try
-                Select Case Me.tradeType
+                Select Case Me.GetOrderType()
                     Case Op.Buy
-                        Me.numTP.Text = (DirectCast(Me.Owner, frmMain).MTApi.GetOrderInfo(SymbolName, InfoMode.CloseBid) + point * nudStep).ToString()
+                        Me.txtTakeProfit.Text = (RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.BID) + point * MyPoint).ToString()
                     Case Op.Sell
-                        Me.numTP.Text = (DirectCast(Me.Owner, frmMain).MTApi.GetOrderInfo(SymbolName, InfoMode.CloseAsk) - point * nudStep).ToString()
+                        Me.txtTakeProfit.Text = (RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.ASK) - point * MyPoint).ToString()
                     Case Op.BuyLimit
-                        Me.numTP.Text = (Val(numOpenPrice.Text) + point * nudStep).ToString()
+                        Me.txtTakeProfit.Text = (Val(txtPendingOrderPrice.Text) + point * MyPoint).ToString()
                     Case Op.BuyStop
-                        Me.numTP.Text = (Val(numOpenPrice.Text) + point * nudStep).ToString()
+                        Me.txtTakeProfit.Text = (Val(txtPendingOrderPrice.Text) + point * MyPoint).ToString()
                     Case Op.SellLimit
-                        Me.numTP.Text = (Val(numOpenPrice.Text) - point * nudStep).ToString()
+                        Me.txtTakeProfit.Text = (Val(txtPendingOrderPrice.Text) - point * MyPoint).ToString()
                     Case Op.SellStop
-                        Me.numTP.Text = (Val(numOpenPrice.Text) - point * nudStep).ToString()
+                        Me.txtTakeProfit.Text = (Val(txtPendingOrderPrice.Text) - point * MyPoint).ToString()
                 End Select
             End If
         Catch ex As Exception
@@ -214,12 +214,11 @@ Partial Public Class frmNewTrade
             Symbols = Globals.GetSymbols()
             Dim val As String
             Dim tItem As RadListDataItem
-            ' If _cSymbols is Nothing, the loop throws, the error is swallowed and the box stays
-            ' empty.
-            For Each val In _cSymbols
+            For Each val In Symbols
                 tItem = New RadListDataItem()
                 tItem.Text = val
-                radCurrencies.Items.Add(tItem)
+                tItem.Value = val
+                cboSymbol.Items.Add(tItem)
             Next val
         Catch ex As Exception
         End Try
@@ -233,7 +232,7 @@ Partial Public Class frmNewTrade
             If _timerSource IsNot Nothing Then
                 ' The handler is detached before Stop and Dispose, so later ticks do not reach a
                 ' closing form.
-                RemoveHandler _timerSource.Elapsed, AddressOf timerSource_Elapsed
+                RemoveHandler _timerSource.Elapsed, AddressOf _infoTimer_Elapsed
                 _timerSource.[Stop]()
                 _timerSource.Dispose()
             End If
@@ -246,21 +245,23 @@ Partial Public Class frmNewTrade
             SetTitle("")
             If Not _isClose Then
                 SetTitle("")
-                init()
+                If Not _InitComplete Then InitForm()
             End If
             _isWork = False
-            rdoBuy.ToggleState = ToggleState.On
+            ' Buy is the default only when Init chose no order type.
+            If GetOrderType() = NO_ORDER_TYPE Then rdoMarketBuy.ToggleState = ToggleState.On
             ' System.Timers.Timer raises Elapsed on a thread-pool thread, so its handler cannot
             ' touch controls directly.
             _timerSource = New Timers.Timer()
+            mInfoTimer = _timerSource
             _timerSource.Interval = 1000
             _timerSource.Start()
             ' The handler is attached after Start. The first tick comes 1000 ms later, so no tick
             ' is lost.
-            AddHandler _timerSource.Elapsed, AddressOf timerSource_Elapsed
+            AddHandler _timerSource.Elapsed, AddressOf _infoTimer_Elapsed
         Catch ex As Exception
             ' Only Load logs its exceptions. The other handlers here swallow them silently.
-            Globals.Logger.LogException(ex, "", "")
+            Log.Instance.LogError(ex, "frmNewTrade.Load", "")
         End Try
     End Sub
 

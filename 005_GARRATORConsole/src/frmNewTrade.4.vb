@@ -28,21 +28,21 @@ Partial Public Class frmNewTrade
     Private Sub ddlPendingPips_TextChanged(sender As Object, e As EventArgs)
         Dim isPending As Boolean = False
 
-        If pbSellStop.ToggleState = ToggleState.On Then
+        If rdoSellStop.ToggleState = ToggleState.On Then
             isPending = True
         End If
-        If pbSellLimit.ToggleState = ToggleState.On Then
+        If rdoSellLimit.ToggleState = ToggleState.On Then
             isPending = True
         End If
-        If pbBuyLimit.ToggleState = ToggleState.On Then
+        If rdoBuyLimit.ToggleState = ToggleState.On Then
             isPending = True
         End If
-        If pbBuyStop.ToggleState = ToggleState.On Then
+        If rdoBuyStop.ToggleState = ToggleState.On Then
             isPending = True
         End If
 
         If isPending Then
-            UpdateOrderPrice()
+            UpdatePendingPrice()
         Else
             MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
@@ -55,21 +55,21 @@ Partial Public Class frmNewTrade
     Private Sub ddlPendingPips_SelectedValueChanged(sender As Object, e As EventArgs)
         Dim isPending As Boolean = False
 
-        If pbSellStop.ToggleState = ToggleState.On Then
+        If rdoSellStop.ToggleState = ToggleState.On Then
             isPending = True
         End If
-        If pbSellLimit.ToggleState = ToggleState.On Then
+        If rdoSellLimit.ToggleState = ToggleState.On Then
             isPending = True
         End If
-        If pbBuyLimit.ToggleState = ToggleState.On Then
+        If rdoBuyLimit.ToggleState = ToggleState.On Then
             isPending = True
         End If
-        If pbBuyStop.ToggleState = ToggleState.On Then
+        If rdoBuyStop.ToggleState = ToggleState.On Then
             isPending = True
         End If
 
         If isPending Then
-            UpdateOrderPrice()
+            UpdatePendingPrice()
         Else
             MessageBox.Show("", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
@@ -80,30 +80,30 @@ Partial Public Class frmNewTrade
     ''' recalculates, so the handlers react to the newly chosen button only.
     ''' </summary>
     Private Sub pbBuyLimit_StateChanged(ByVal sender As Object, ByVal args As Telerik.WinControls.UI.StateChangedEventArgs)
-        If pbBuyLimit.ToggleState = ToggleState.On Then
-            SetPendingOrderMode()
-            UpdateOrderPrice()
+        If rdoBuyLimit.ToggleState = ToggleState.On Then
+            UpdateOrderControls()
+            UpdatePendingPrice()
         End If
     End Sub
 
     Private Sub pbBuyStop_StateChanged(ByVal sender As Object, ByVal args As Telerik.WinControls.UI.StateChangedEventArgs)
-        If pbBuyStop.ToggleState = ToggleState.On Then
-            SetPendingOrderMode()
-            UpdateOrderPrice()
+        If rdoBuyStop.ToggleState = ToggleState.On Then
+            UpdateOrderControls()
+            UpdatePendingPrice()
         End If
     End Sub
 
     Private Sub pbSellLimit_StateChanged(ByVal sender As Object, ByVal args As Telerik.WinControls.UI.StateChangedEventArgs)
-        If pbSellLimit.ToggleState = ToggleState.On Then
-            SetPendingOrderMode()
-            UpdateOrderPrice()
+        If rdoSellLimit.ToggleState = ToggleState.On Then
+            UpdateOrderControls()
+            UpdatePendingPrice()
         End If
     End Sub
 
     Private Sub pbSellStop_StateChanged(ByVal sender As Object, ByVal args As Telerik.WinControls.UI.StateChangedEventArgs)
-        If pbSellStop.ToggleState = ToggleState.On Then
-            SetPendingOrderMode()
-            UpdateOrderPrice()
+        If rdoSellStop.ToggleState = ToggleState.On Then
+            UpdateOrderControls()
+            UpdatePendingPrice()
         End If
     End Sub
 
@@ -112,10 +112,10 @@ Partial Public Class frmNewTrade
         Dim price As Double
         Dim item As RadListDataItem
 
-        item = CType(ddlPendingPips.SelectedItem, RadListDataItem)
+        item = CType(cboPendingPips.SelectedItem, RadListDataItem)
 
         Try
-            pips = CInt(ddlPendingPips.Text)
+            pips = CInt(cboPendingPips.Text)
         Catch ex As Exception
             pips = 0
         End Try
@@ -128,20 +128,20 @@ Partial Public Class frmNewTrade
         ' sell limit go above Ask, and sell stop and buy limit go below Bid. For example, an
         ' Ask of 1.10500 with 20 pips and a Pip of 0.0001 gives 1.10700. If several toggles
         ' are on, the last matching check wins. If none is on, price stays 0.
-        If pbBuyStop.ToggleState = ToggleState.On Then
-            price = CType(Me.Owner, frmMain).FConnection.InfoData(Me.Symbol, InfoMode.Ask) + pips * Me.Pip
+        If rdoBuyStop.ToggleState = ToggleState.On Then
+            price = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.ASK) + pips * Me.MyPoint
         End If
-        If pbSellStop.ToggleState = ToggleState.On Then
-            price = CType(Me.Owner, frmMain).FConnection.InfoData(Me.Symbol, InfoMode.Bid) - pips * Me.Pip
+        If rdoSellStop.ToggleState = ToggleState.On Then
+            price = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.BID) - pips * Me.MyPoint
         End If
-        If pbSellLimit.ToggleState = ToggleState.On Then
-            price = CType(Me.Owner, frmMain).FConnection.InfoData(Me.Symbol, InfoMode.Ask) + pips * Me.Pip
+        If rdoSellLimit.ToggleState = ToggleState.On Then
+            price = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.ASK) + pips * Me.MyPoint
         End If
-        If pbBuyLimit.ToggleState = ToggleState.On Then
-            price = CType(Me.Owner, frmMain).FConnection.InfoData(Me.Symbol, InfoMode.Bid) - pips * Me.Pip
+        If rdoBuyLimit.ToggleState = ToggleState.On Then
+            price = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Me.Symbol, InfoMode.BID) - pips * Me.MyPoint
         End If
 
-        txtPendingPriceCoin.TextCoin = price.ToString
+        txtPendingOrderPrice.Text = price.ToString
     End Sub
 
     ''' <summary>
@@ -149,10 +149,10 @@ Partial Public Class frmNewTrade
     ''' triggers no price update.
     ''' </summary>
     Private Sub UpdateUIToDefault()
-        pbBuyStop.ToggleState = ToggleState.Off
-        pbBuyLimit.ToggleState = ToggleState.Off
-        pbSellLimit.ToggleState = ToggleState.Off
-        pbSellStop.ToggleState = ToggleState.Off
+        rdoBuyStop.ToggleState = ToggleState.Off
+        rdoBuyLimit.ToggleState = ToggleState.Off
+        rdoSellLimit.ToggleState = ToggleState.Off
+        rdoSellStop.ToggleState = ToggleState.Off
     End Sub
 
     Private Sub cboSymbol_TextChanged(sender As Object, e As EventArgs)
@@ -182,8 +182,8 @@ Partial Public Class frmNewTrade
                 Try
                     ' A failed quote or rate lookup leaves the values at 0, and the
                     ' calculation below still runs with them.
-                    bid = CType(Me.Owner, frmMain).FConnection.InfoData(symbol, InfoMode.Bid)
-                    rate = CType(Me.Owner, frmMain).FConnection.ConversionRate(symbol)
+                    bid = RootManager.Instance.DataManager.MetaTrader.MarketInfo(symbol, InfoMode.BID)
+                    rate = Globals.GetBaseCalculatorRate(RootManager.Instance.DataManager.MetaTrader, currency, baseCurrency, "")
                 Catch ex As Exception
                     MsgBox("", MsgBoxStyle.OkOnly)
                 End Try
@@ -193,23 +193,23 @@ Partial Public Class frmNewTrade
 
             ' An unparsable lot size leaves lots at 0.
             Try
-                lots = CDbl(txtLotSizeCoin.TextCoin)
+                lots = CDbl(txtLotSize.Text)
             Catch ex As Exception
             End Try
 
-            contractSize = CType(Me.Owner, frmMain).FConnection.InfoData(symbol, InfoMode.LotSize)
+            contractSize = RootManager.Instance.DataManager.MetaTrader.MarketInfo(symbol, InfoMode.LOTSIZE)
             total = rateRatio * (lots * contractSize) * bid
 
             ' On disconnect, the margin text keeps its previous value without an error
             ' message.
             Try
-                margin = CType(Me.Owner, frmMain).FConnection.CalculateMargin(symbol, contractSize, lots, currency)
+                margin = RootManager.Instance.DataManager.MetaTrader.MarketInfo(symbol, InfoMode.MARGINREQUIRED) * lots
                 ' FormatNumber rounds to two decimals with grouping, so 1234.5 shows as
                 ' "1,234.50" followed by the currency.
-                txtMarginCoin.TextCoin = FormatNumber(margin, 2) & "" & currency
+                txtMarginCoin.Text = FormatNumber(margin, 2) & "" & currency
             Catch ex As MT4DisconnectedException
             Catch ex As Exception
-                Call ShowError(MethodBase.GetCurrentMethod(), ex, "", "")
+                Log.Instance.LogError(ex, MethodBase.GetCurrentMethod().Name, "")
             End Try
 
         Catch ex As MT4DisconnectedException
@@ -228,12 +228,12 @@ Partial Public Class frmNewTrade
             Me.Localize()
             Me.SetupControls()
 
-            Me._Order = New Order
+            Me.mOrder = New Order
 
             Return True
 
         Catch ex As Exception
-            Call ShowError(MethodBase.GetCurrentMethod(), ex, "", "")
+            Log.Instance.LogError(ex, MethodBase.GetCurrentMethod().Name, "")
 
         End Try
     End Function
@@ -247,41 +247,45 @@ Partial Public Class frmNewTrade
                 Me.InitForm()
             End If
 
-            Me.txtSymbol.Text = Symbol
+            Me.cboSymbol.Text = Symbol
 
-            Me.txtLotSizeCoin.TextCoin = LotSize.ToString
+            Me.txtLotSize.Text = LotSize.ToString
 
             ' Each trade type turns on both its own button and its market or pending group.
             ' Any other Op value leaves the toggles as they are.
             Select Case TradeType
                 Case MetaTraderApi.Op.Buy
-                    Me.pbTradeBuy.ToggleState = ToggleState.On
-                    Me.pbMarketOrder.ToggleState = ToggleState.On
+                    Me.rdoMarketBuy.ToggleState = ToggleState.On
+                    Me.rdoMarket.ToggleState = ToggleState.On
                 Case MetaTraderApi.Op.Sell
-                    Me.pbTradeSell.ToggleState = ToggleState.On
-                    Me.pbMarketOrder.ToggleState = ToggleState.On
+                    Me.rdoMarketSell.ToggleState = ToggleState.On
+                    Me.rdoMarket.ToggleState = ToggleState.On
                 Case MetaTraderApi.Op.BuyLimit
-                    Me.pbBuyLimit.ToggleState = ToggleState.On
-                    Me.pbPendingOrder.ToggleState = ToggleState.On
+                    Me.rdoBuyLimit.ToggleState = ToggleState.On
+                    Me.rdoPending.ToggleState = ToggleState.On
                 Case MetaTraderApi.Op.SellLimit
-                    Me.pbSellLimit.ToggleState = ToggleState.On
-                    Me.pbPendingOrder.ToggleState = ToggleState.On
+                    Me.rdoSellLimit.ToggleState = ToggleState.On
+                    Me.rdoPending.ToggleState = ToggleState.On
                 Case MetaTraderApi.Op.BuyStop
-                    Me.pbBuyStop.ToggleState = ToggleState.On
-                    Me.pbPendingOrder.ToggleState = ToggleState.On
+                    Me.rdoBuyStop.ToggleState = ToggleState.On
+                    Me.rdoPending.ToggleState = ToggleState.On
                 Case MetaTraderApi.Op.SellStop
-                    Me.pbSellStop.ToggleState = ToggleState.On
-                    Me.pbPendingOrder.ToggleState = ToggleState.On
+                    Me.rdoSellStop.ToggleState = ToggleState.On
+                    Me.rdoPending.ToggleState = ToggleState.On
             End Select
 
             ' This runs after the toggles so that the recalculation sees the requested order
             ' type.
             Call UpdateAll()
 
+            ' The default stop loss and take profit, in pips, are set as the presets.
+            If SLPips > 0 Then Me.cboStopLossPips.Text = SLPips.ToString : NewTrade_NormalStop()
+            If TPPips > 0 Then Me.cboTakeProfitPips.Text = TPPips.ToString : NewTrade_NormalProfit()
+
             Call ResetWindow()
 
         Catch ex As Exception
-            Call ShowError(MethodBase.GetCurrentMethod(), ex, "", "")
+            Log.Instance.LogError(ex, MethodBase.GetCurrentMethod().Name, "")
 
         End Try
     End Sub

@@ -16,26 +16,27 @@ Partial Public Class frmNewTrade
     End Sub
 
     ''' <summary>
-    ''' If no button is on, the function returns the default value of Op.
+    ''' If no button is on, the function returns NO_ORDER_TYPE, which is no Op value.
     ''' </summary>
     Private Function GetOrderType() As Op
-        If rbBuy.ToggleState = ToggleState.On Then Return Op.Buy
-        If rbSell.ToggleState = ToggleState.On Then Return Op.Sell
-        If rbSellLimit.ToggleState = ToggleState.On Then Return Op.SellLimit
-        If rbBuyLimit.ToggleState = ToggleState.On Then Return Op.BuyLimit
-        If rbBuyStop.ToggleState = ToggleState.On Then Return Op.BuyStop
-        If rbSellStop.ToggleState = ToggleState.On Then Return Op.SellStop
+        If rdoMarketBuy.ToggleState = ToggleState.On Then Return Op.Buy
+        If rdoMarketSell.ToggleState = ToggleState.On Then Return Op.Sell
+        If rdoSellLimit.ToggleState = ToggleState.On Then Return Op.SellLimit
+        If rdoBuyLimit.ToggleState = ToggleState.On Then Return Op.BuyLimit
+        If rdoBuyStop.ToggleState = ToggleState.On Then Return Op.BuyStop
+        If rdoSellStop.ToggleState = ToggleState.On Then Return Op.SellStop
+        Return NO_ORDER_TYPE
     End Function
 
     Private Sub UpdateSizeModePanels()
         '
         '    Show either the risk based or the manual size view
         '
-        If rbRiskSize.ToggleState = ToggleState.On Then
+        If rdoRisk.ToggleState = ToggleState.On Then
             pnlRiskSize.Visible = True
             pnlManualSize.Visible = False
             Me.Text = ""
-        ElseIf rbManualSize.ToggleState = ToggleState.On Then
+        ElseIf rdoLots.ToggleState = ToggleState.On Then
             pnlManualSize.Visible = True
             pnlRiskSize.Visible = False
             Me.Text = ""
@@ -45,14 +46,14 @@ Partial Public Class frmNewTrade
     Private Sub rbBuy_ToggleStateChanged(ByVal sender As Object, ByVal e As StateChangedEventArgs)
         ' The event also fires when the button turns off, so quotes refresh only when it turns
         ' on.
-        If rbBuy.ToggleState = ToggleState.On Then
-            RefreshQuote()
+        If rdoMarketBuy.ToggleState = ToggleState.On Then
+            UpdateAll()
         End If
     End Sub
 
     Private Sub rbSell_ToggleStateChanged(ByVal sender As Object, ByVal e As StateChangedEventArgs)
-        If rbSell.ToggleState = ToggleState.On Then
-            RefreshQuote()
+        If rdoMarketSell.ToggleState = ToggleState.On Then
+            UpdateAll()
         End If
         UpdateOrderControls()
     End Sub
@@ -62,8 +63,8 @@ Partial Public Class frmNewTrade
     ''' button turns on.
     ''' </summary>
     Private Sub ClearMarketOrderRadios()
-        rbBuy.ToggleState = ToggleState.Off
-        rbSell.ToggleState = ToggleState.Off
+        rdoMarketBuy.ToggleState = ToggleState.Off
+        rdoMarketSell.ToggleState = ToggleState.Off
     End Sub
 
     Private Sub spnRiskPercent_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
@@ -83,7 +84,7 @@ Partial Public Class frmNewTrade
 
             ' Non-numeric text throws into the Catch. A zero or negative stop shows a message
             ' and leaves the lot size unchanged.
-            Dim stopLossPips As Double = CDbl(spnStopLossPips.Text)
+            Dim stopLossPips As Double = CDbl(cboStopLossPips.Text)
             If stopLossPips > 0 Then
                 CalculateLotSize()
             Else
@@ -98,7 +99,7 @@ Partial Public Class frmNewTrade
         Try
             ' Only manual sizing derives the risk percent from the price fields. Parse errors
             ' are swallowed here.
-            If e2TiouhRMe = enNewTradeSetSizeMode.Manual Then
+            If mSetSizeMode = enNewTradeSetSizeMode.StaticLots Then
                 UpdateRiskPercent()
             End If
         Catch ex As Exception
@@ -116,7 +117,7 @@ Partial Public Class frmNewTrade
             Try
                 ' An unparsable stop clears the lot size and stops, so no stale size is left
                 ' showing.
-                stopLossPips = CDbl(spnStopLossPips.Text)
+                stopLossPips = CDbl(cboStopLossPips.Text)
             Catch ex As Exception
                 If eSCi1JTbFA Then
                     Me.Text = ""
@@ -138,8 +139,8 @@ Partial Public Class frmNewTrade
                 Try
                     ' The form must be owned by frmMain. If this fails, the message shows and
                     ' bidPrice stays 0.
-                    bidPrice = DirectCast(Me.Owner, frmMain).Wrapper.MarketInfo(Symbol, InfoMode.Bid)
-                    pointSize = DirectCast(Me.Owner, frmMain).Wrapper.Point(Symbol)
+                    bidPrice = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.Bid)
+                    pointSize = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.POINT)
                 Catch ex As Exception
                     MsgBox("")
                 End Try
@@ -155,21 +156,21 @@ Partial Public Class frmNewTrade
 
             Dim positionValue As Double = pointPerPrice * (lotSize * contractSize) * bidPrice
 
-            Dim accountCurrency As String = DirectCast(Me.Owner, frmMain).Wrapper.AccountCurrency
+            Dim accountCurrency As String = RootManager.Instance.DataManager.MetaTrader.AccountCurrency
             Try
-                Dim pipValue As Double = DirectCast(Me.Owner, frmMain).Wrapper.GetPipValue(Symbol, contractSize, lotSize, accountCurrency)
+                Dim pipValue As Double = Globals.GetPipValue(RootManager.Instance.DataManager.MetaTrader, Symbol, contractSize, lotSize, accountCurrency)
                 txtPipValue.Text = FormatNumber(pipValue, 2) & "" & accountCurrency
             Catch ex As Exception
-                LogError(Log, ex, "", "")
+                Log.Instance.LogError(ex, "frmNewTrade", "")
             End Try
 
             '
             '       SL/TP Side..
             '
-            Dim balance As Double = DirectCast(Me.Owner, frmMain).Wrapper.AccountBalance
-            Dim riskFraction As Double = CDbl(spnRiskPercent.Value) / 100
-            Dim tickValue As Double = DirectCast(Me.Owner, frmMain).Wrapper.MarketInfo(Symbol, InfoMode.TickValue)
-            Dim tickSize As Double = DirectCast(Me.Owner, frmMain).Wrapper.MarketInfo(Symbol, InfoMode.TickSize)
+            Dim balance As Double = RootManager.Instance.DataManager.MetaTrader.AccountBalance
+            Dim riskFraction As Double = CDbl(numRisk.Value) / 100
+            Dim tickValue As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.TickValue)
+            Dim tickSize As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.TickSize)
             ' Decimal division throws when tickSize is 0, so the outer Try exits and the lot
             ' size field keeps its old text.
             Dim valuePerPoint As Decimal = CDec(tickValue) / CDec(tickSize)
@@ -183,7 +184,7 @@ Partial Public Class frmNewTrade
                 maxLots = balance * riskFraction / stopLossPips * 0.001 / CDbl(valuePerUnit)
             End If
 
-            Dim lotStep As Double = DirectCast(Me.Owner, frmMain).Wrapper.MarketInfo(Symbol, InfoMode.LotStep)
+            Dim lotStep As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.LotStep)
             ' Only steps of 0.1 and 0.01 are rounded. Math.Round rounds midpoints to even, so
             ' 0.125 becomes 0.12.
             If lotStep = 0.1 Then
@@ -206,7 +207,7 @@ Partial Public Class frmNewTrade
         Dim tickValue As Double
         Try
             Dim stopLossPrice As Double
-            If Double.TryParse(txtStopLossPrice.Text, stopLossPrice) AndAlso stopLossPrice > 0 Then
+            If Double.TryParse(txtStopLoss.Text, stopLossPrice) AndAlso stopLossPrice > 0 Then
                 If eSCi1JTbFA Then
                     Me.Text = ""
                 End If
@@ -215,27 +216,27 @@ Partial Public Class frmNewTrade
                     ' Price distance scaled by 10^Digits. Example: ask 1.10250, stop 1.10000
                     ' and 5 digits give 250. Order types other than Buy and Sell leave it at
                     ' 0.
-                    pipDistance = (CDbl(txtAsk.Text) - CDbl(txtStopLossPrice.Text)) * 10 ^ Digits
+                    pipDistance = (CDbl(txtAsk.Text) - CDbl(txtStopLoss.Text)) * 10 ^ MyDigits
                 ElseIf GetOrderType() = Op.Sell Then
-                    pipDistance = (CDbl(txtStopLossPrice.Text) - CDbl(txtBid.Text)) * 10 ^ Digits
+                    pipDistance = (CDbl(txtStopLoss.Text) - CDbl(txtBid.Text)) * 10 ^ MyDigits
                 End If
                 pipDistance = Math.Round(pipDistance, 2)
 
                 Double.TryParse(txtLotSize.Text, lotSize)
-                tickValue = DirectCast(Me.Owner, frmMain).Wrapper.MarketInfo(Symbol, InfoMode.TickValue)
+                tickValue = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, InfoMode.TickValue)
                 ' Dividing by 0.1 multiplies the tick value by ten, so a tick value of 1
                 ' becomes 10 per unit of distance.
                 tickValue /= 0.1
                 riskPerPip = tickValue * lotSize
                 riskAmount = pipDistance * riskPerPip
                 ' A zero balance gives Infinity, and CDec then throws into the Catch below.
-                riskPercent = riskAmount / DirectCast(Me.Owner, frmMain).Wrapper.AccountBalance * 100
+                riskPercent = riskAmount / RootManager.Instance.DataManager.MetaTrader.AccountBalance * 100
 
                 ' Raise this flag around the write below so spnRiskPercent_ValueChanged
                 ' returns early and does not recompute lot size from the risk value just
                 ' derived from it.
                 e6oiYrdncK = True
-                spnRiskPercent.Value = CDec(riskPercent)
+                numRisk.Value = CDec(riskPercent)
                 e6oiYrdncK = False
             Else
                 If eSCi1JTbFA Then
@@ -243,11 +244,13 @@ Partial Public Class frmNewTrade
                 End If
             End If
         Catch ex As Exception
-            LogError(Log, ex, "", "")
+            Log.Instance.LogError(ex, "frmNewTrade", "")
         End Try
     End Sub
 
+#If False Then ' Left out: 004's enHelpTopic has no NewTrade topic (Globals.OpenHelp opens it by name).
     Private Sub btnHelp_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowHelp(enHelpTopic.NewTrade)
     End Sub
+#End If
 End Class
