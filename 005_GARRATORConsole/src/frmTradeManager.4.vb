@@ -22,15 +22,15 @@ Partial Public Class frmTradeManager
         _initClose = False
 
         ' DropDownList stops free typing, so only a loaded profile can be picked.
-        cmbTradeFilterProfile.DropDownStyle = ComboBoxStyle.DropDownList
+        cboProfile.DropDownStyle = ComboBoxStyle.DropDownList
 
         ' Both members are cleared before DataSource is set, so each item is shown by its
         ' ToString rather than by a property.
-        cmbTradeFilterProfile.DisplayMember = ""
+        cboProfile.DisplayMember = ""
 
-        cmbTradeFilterProfile.ValueMember = ""
+        cboProfile.ValueMember = ""
 
-        cmbTradeFilterProfile.DataSource = Globals.LoadTradeManagerProfiles(True)
+        cboProfile.DataSource = Globals.LoadTradeManagerProfiles(True)
 
         _initClose = True
     End Sub
@@ -46,6 +46,7 @@ Partial Public Class frmTradeManager
 
         ' In AccountManagerYesNo mode a profile must be chosen. Any other mode checks the
         ' account details instead.
+#If False Then ' 004's enTradeManagerFormLoadMode has no account-manager mode, and this form no account details.
         If _initialLoad = enTradeManagerFormLoadMode.AccountManagerYesNo Then
 
             If cmbAccountProfile.Text = String.Empty Then
@@ -61,8 +62,9 @@ Partial Public Class frmTradeManager
             If Not StickAccountDetails() Then ValidationOk = False
 
         End If
+#End If
 
-        If chkTrailingStop.Checked Then
+        If chkUseTrailingStop.Checked Then
             Try
                 ' CInt is used only to test the text. Empty or non-numeric text throws and
                 ' counts as a failure. CInt also rounds decimals, so "2.5" passes as 2. No
@@ -114,7 +116,7 @@ Partial Public Class frmTradeManager
 
                 MsgBox("", MsgBoxStyle.OkOnly)
 
-                errValidation.SetError(txtTakeProfitStep, "")
+                err1.SetError(txtTakeProfitStep, "")
             End Try
         End If
 

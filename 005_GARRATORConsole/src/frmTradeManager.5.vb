@@ -29,15 +29,18 @@ Partial Public Class frmTradeManager
         ' returns, so every field below is written first.
         Me.DialogResult = Windows.Forms.DialogResult.Yes
 
-        If _Manager Is Nothing Then
-            _Manager = New GARRATOR.Base.TradeManager()
+        If Me.TradeManager Is Nothing Then
+            Me.TradeManager = New GARRATOR.Base.TradeManager()
         End If
 
-        With _Manager
+        With Me.TradeManager
 
+#If False Then ' 004's TradeManager has no magic number.
             .MagicNumber = Me.seMagicNumber.Value
+#End If
 
             ' стоп-лосс
+#If False Then ' 004's TradeManager has no stop loss of its own (its hard stop loss has no property).
             If Me.chkStopLoss.Checked Then
                 .StopLossEnabled = True
                 .StopLossPips = CInt(Me.tbStopLoss.Text)
@@ -45,165 +48,184 @@ Partial Public Class frmTradeManager
                 .StopLossEnabled = False
                 .StopLossPips = 0
             End If
+#End If
 
             ' уровень 1
-            If Me.chkLevel1.Checked Then
-                .Level1Enabled = True
+            If Me.RadChkTP1.Checked Then
+                .UseTP1 = True
                 ' An empty box leaves Level1Pips at its loaded value. Only text that fails to
                 ' convert resets it to 0.
-                If Me.tbLevel1Pips.Text <> "" Then
+                If Me.txtPipsUp1.Text <> "" Then
                     Try
-                        .Level1Pips = CInt(Replace(Me.tbLevel1Pips.Text, "", ""))
+                        .TP1PipsUpTrigger = CInt(Replace(Me.txtPipsUp1.Text, "", ""))
                     Catch ex As Exception
-                        .Level1Pips = 0
+                        .TP1PipsUpTrigger = 0
                     End Try
                 End If
                 Try
-                    ' Val reads only the leading number, with a period as the decimal separator,
-                    ' so "0.5x" gives 0.5 and empty text gives 0.
-                    .Level1Lots = Val(Me.tbLevel1Lots.Text)
+                    ' Read with the current culture, as levels 2-4 and the lots shown are.
+                    .TP1LotSize = CDbl(Me.txtLots1.Text)
                 Catch ex As Exception
-                    .Level1Lots = 0
+                    .TP1LotSize = 0
                 End Try
+#If False Then ' 004's TradeManager has no stop loss per level (its stop moves are separate).
                 Try
                     ' Unlike pips and lots, a stop loss that does not convert switches the whole
                     ' level off.
                     .Level1StopLoss = CInt(Me.tbLevel1StopLoss.Text)
                 Catch ex As Exception
                     .Level1StopLoss = 0
-                    .Level1Enabled = False
+                    .UseTP1 = False
                 End Try
+#End If
             Else
                 ' An unchecked level is fully zeroed, so no loaded values stay behind.
-                .Level1Enabled = False
+                .UseTP1 = False
+#If False Then
                 .Level1StopLoss = 0
-                .Level1Lots = 0
-                .Level1Pips = 0
+#End If
+                .TP1LotSize = 0
+                .TP1PipsUpTrigger = 0
             End If
 
             ' уровень 2
-            If Me.chkLevel2.Checked Then
-                .Level2Enabled = True
-                If Me.tbLevel2Pips.Text <> "" Then
+            If Me.RadChkTP2.Checked Then
+                .UseTP2 = True
+                If Me.txtPipsUp2.Text <> "" Then
                     Try
-                        .Level2Pips = CInt(Replace(Me.tbLevel2Pips.Text, "", ""))
+                        .TP2PipsUpTrigger = CInt(Replace(Me.txtPipsUp2.Text, "", ""))
                     Catch ex As Exception
-                        .Level2Pips = 0
+                        .TP2PipsUpTrigger = 0
                     End Try
                 End If
                 Try
-                    .Level2Lots = CDbl(Me.tbLevel2Lots.Text)
+                    .TP2LotSize = CDbl(Me.txtLots2.Text)
                 Catch ex As Exception
-                    .Level2Lots = 0
+                    .TP2LotSize = 0
                 End Try
+#If False Then ' 004's TradeManager has no stop loss per level (its stop moves are separate).
                 Try
                     .Level2StopLoss = CInt(Me.tbLevel2StopLoss.Text)
                 Catch ex As Exception
                     .Level2StopLoss = 0
-                    .Level2Enabled = False
+                    .UseTP2 = False
                 End Try
+#End If
             Else
-                .Level2Enabled = False
+                .UseTP2 = False
+#If False Then
                 .Level2StopLoss = 0
-                .Level2Lots = 0
-                .Level2Pips = 0
+#End If
+                .TP2LotSize = 0
+                .TP2PipsUpTrigger = 0
             End If
 
             ' уровень 3
-            If Me.chkLevel3.Checked Then
-                .Level3Enabled = True
-                If Me.tbLevel3Pips.Text <> "" Then
+            If Me.RadChkTP3.Checked Then
+                .UseTP3 = True
+                If Me.txtPipsUp3.Text <> "" Then
                     Try
-                        .Level3Pips = CInt(Replace(Me.tbLevel3Pips.Text, "", ""))
+                        .TP3PipsUpTrigger = CInt(Replace(Me.txtPipsUp3.Text, "", ""))
                     Catch ex As Exception
-                        .Level3Pips = 0
+                        .TP3PipsUpTrigger = 0
                     End Try
                 End If
                 Try
-                    .Level3Lots = CDbl(Me.tbLevel3Lots.Text)
+                    .TP3LotSize = CDbl(Me.txtLots3.Text)
                 Catch ex As Exception
-                    .Level3Lots = 0
+                    .TP3LotSize = 0
                 End Try
+#If False Then ' 004's TradeManager has no stop loss per level (its stop moves are separate).
                 Try
                     .Level3StopLoss = CInt(Me.tbLevel3StopLoss.Text)
                 Catch ex As Exception
                     .Level3StopLoss = 0
-                    .Level3Enabled = False
+                    .UseTP3 = False
                 End Try
+#End If
             Else
-                .Level3Enabled = False
+                .UseTP3 = False
+#If False Then
                 .Level3StopLoss = 0
-                .Level3Lots = 0
-                .Level3Pips = 0
+#End If
+                .TP3LotSize = 0
+                .TP3PipsUpTrigger = 0
             End If
 
             ' уровень 4
-            If Me.chkLevel4.Checked Then
-                .Level4Enabled = True
-                If Me.tbLevel4Pips.Text <> "" Then
+            If Me.RadChkTP4.Checked Then
+                .UseTP4 = True
+                If Me.txtPipsUp4.Text <> "" Then
                     Try
-                        .Level4Pips = CInt(Replace(Me.tbLevel4Pips.Text, "", ""))
+                        .TP4PipsUpTrigger = CInt(Replace(Me.txtPipsUp4.Text, "", ""))
                     Catch ex As Exception
-                        .Level4Pips = 0
+                        .TP4PipsUpTrigger = 0
                     End Try
                 End If
                 Try
-                    .Level4Lots = CDbl(Me.tbLevel4Lots.Text)
+                    .TP4LotSize = CDbl(Me.txtLots4.Text)
                 Catch ex As Exception
-                    .Level4Lots = 0
+                    .TP4LotSize = 0
                 End Try
+#If False Then ' 004's TradeManager has no stop loss per level (its stop moves are separate).
                 Try
                     .Level4StopLoss = CInt(Me.tbLevel4StopLoss.Text)
                 Catch ex As Exception
                     .Level4StopLoss = 0
-                    .Level4Enabled = False
+                    .UseTP4 = False
                 End Try
+#End If
             Else
-                .Level4Enabled = False
+                .UseTP4 = False
+#If False Then
                 .Level4StopLoss = 0
-                .Level4Lots = 0
-                .Level4Pips = 0
+#End If
+                .TP4LotSize = 0
+                .TP4PipsUpTrigger = 0
             End If
 
             ' трейлинг-стоп
-            If Me.chkTrailingStop.Checked Then
-                .TrailingStopEnabled = True
+            If Me.chkUseTrailingStop.Checked Then
+                .UseTrail = True
                 Dim _TrailingStep As Integer = 0
                 Dim _TrailingStart As Integer = 0
 
                 ' If either value fails to convert, the trailing stop is disabled. Both values are
                 ' still written below, with 0 for the failed one.
                 Try
-                    _TrailingStart = CInt(Me.tbTrailingStart.Text)
+                    _TrailingStart = CInt(Me.txtTrailTrigger.Text)
                 Catch ex As Exception
-                    .TrailingStopEnabled = False
+                    .UseTrail = False
                 End Try
 
                 Try
-                    _TrailingStep = CInt(Me.tbTrailingStep.Text)
+                    _TrailingStep = CInt(Me.txtTrailingStop.Text)
                 Catch ex As Exception
-                    .TrailingStopEnabled = False
+                    .UseTrail = False
                 End Try
 
-                .TrailingStep = _TrailingStep
-                .TrailingStart = _TrailingStart
+                .TrailingStop = _TrailingStep
+                .TrailTrigger = _TrailingStart
             Else
-                .TrailingStopEnabled = False
-                .TrailingStep = 0
-                .TrailingStart = 0
+                .UseTrail = False
+                .TrailingStop = 0
+                .TrailTrigger = 0
             End If
 
             ' безубыток
-            If Me.chkBreakEven.Checked Then
-                .BreakEvenEnabled = True
-                .BreakEvenPips = CInt(Me.tbBreakEvenPips.Text)
+            If Me.chkBE.Checked Then
+                .UseBE = True
+                .BEAtPips = CInt(Me.txtBEPips.Text)
+#If False Then ' 004's break even has no lock pips.
                 .BreakEvenLockPips = CInt(Me.tbBreakEvenLock.Text)
+#End If
             Else
                 ' Only the flag is cleared. The pips and lock values keep what they held.
-                .BreakEvenEnabled = False
+                .UseBE = False
             End If
 
             ' закрытие по времени
+#If False Then ' 004's TradeManager has no close-after time.
             If Me.chkCloseAfter.Checked Then
                 .CloseAfterEnabled = True
                 .CloseAfterHours = CInt(Me.tbCloseAfterHours.Text)
@@ -212,6 +234,20 @@ Partial Public Class frmTradeManager
                 ' Hours and minutes keep their previous values when this is switched off.
                 .CloseAfterEnabled = False
             End If
+#End If
+
+            ' profile name, each level's share of the lots, stop moves
+            .ProfileName = Me.txtProfileName.Text
+            .TP1LotPercentage = CInt(Val(Me.radtxtTPLotPercent1.Text))
+            .TP2LotPercentage = CInt(Val(Me.radtxtTPLotPercent2.Text))
+            .TP3LotPercentage = CInt(Val(Me.radtxtTPLotPercent3.Text))
+            .TP4LotPercentage = CInt(Val(Me.radtxtTPLotPercent4.Text))
+            .UseStopMove1 = Me.chkUseStopMove1.Checked
+            .StopMoveTrigger1 = CInt(Val(Me.txtStopMoveTrigger1.Text))
+            .StopMoveSetStopLoss1 = CInt(Val(Me.txtStopMoveSetSL1.Text))
+            .UseStopMove2 = Me.chkUseStopMove2.Checked
+            .StopMoveTrigger2 = CInt(Val(Me.txtStopMoveTrigger2.Text))
+            .StopMoveSetStopLoss2 = CInt(Val(Me.txtStopMoveSetSL2.Text))
 
         End With
 
@@ -229,14 +265,16 @@ Partial Public Class frmTradeManager
     Private Sub LoadTradeManager(ByVal e As String)
         ' _Manager must be replaced before the call below, which reads its step and unit settings
         ' for the new pair. DirectCast throws InvalidCastException if another type comes back.
-        _Manager = DirectCast(Functions.GetTradeManager(e), GARRATOR.Base.TradeManager)
+        Me.TradeManager = Globals.GetTradeManagerProfileByName(e)
 
         ' When lots are not preconfigured, the form switches to manual mode and recomputes from
         ' the _UserForceEdit values.
+#If False Then ' 004 has no manual load mode, no server lot calculation and no level steps or lot units.
         If Me.IsPreconfiguredLots = False Then
             Me.TradeManagerLoadMode = GARRATOR.Base.enTradeManagerFormLoadMode.Manual
             RadServerTradeManager_OnCalculateCompleted(_UserForceEditLots, _UserForceEditCurrency, _UserForceEditDefaultLots, _Manager.LevelStep, _Manager.ProfitOrderStep, _Manager.LossOrderStep, _Manager.LotUnits)
         End If
+#End If
 
     End Sub
 
@@ -246,8 +284,8 @@ Partial Public Class frmTradeManager
     Private Sub ChangeTradeCurrency(ByVal Sender As Object, ByVal P As EventArgs)
         ' Pairs are reloaded only while the user is editing lots. An empty currency is ignored.
         If _IsUserForceEditLots Then
-            If Me.clCurrency.Text <> String.Empty Then
-                Me.LoadTradeManager(Me.clCurrency.Text)
+            If Me.cboProfile.Text <> String.Empty Then
+                Me.LoadTradeManager(Me.cboProfile.Text)
             End If
         End If
     End Sub
@@ -264,30 +302,30 @@ Partial Public Class frmTradeManager
         Dim _Level4Lots As Decimal
         Dim _RemainingLots As Decimal
 
-        _RemainingLots = CDec(Me.TotalLots)
+        _RemainingLots = CDec(Me.LotSize)
 
         ' Empty or non-numeric lot text counts as 0, so partial input never stops the
         ' recalculation.
         Try
-            _Level1Lots = CDec(Me.tbLevel1Lots.Text)
+            _Level1Lots = CDec(Me.txtLots1.Text)
         Catch ex As Exception
             _Level1Lots = 0
         End Try
 
         Try
-            _Level2Lots = CDec(Me.tbLevel2Lots.Text)
+            _Level2Lots = CDec(Me.txtLots2.Text)
         Catch ex As Exception
             _Level2Lots = 0
         End Try
 
         Try
-            _Level3Lots = CDec(Me.tbLevel3Lots.Text)
+            _Level3Lots = CDec(Me.txtLots3.Text)
         Catch ex As Exception
             _Level3Lots = 0
         End Try
 
         Try
-            _Level4Lots = CDec(Me.tbLevel4Lots.Text)
+            _Level4Lots = CDec(Me.txtLots4.Text)
         Catch ex As Exception
             _Level4Lots = 0
         End Try
@@ -297,29 +335,29 @@ Partial Public Class frmTradeManager
         _RemainingLots = _RemainingLots - _Level3Lots
         _RemainingLots = _RemainingLots - _Level4Lots
 
-        Me.lblRemainingLots.Text = _RemainingLots.ToString
+        Me.txtLotsRemaining.Text = _RemainingLots.ToString
 
         ' Zero means all lots are assigned and still shows green. For example, a 1.0 total with
         ' 0.5, 0.3 and 0.3 assigned shows -0.1 in red.
         If _RemainingLots >= 0 Then
-            Me.lblRemainingLots.ForeColor = Color.Green
+            Me.txtLotsRemaining.ForeColor = Color.Green
         Else
-            Me.lblRemainingLots.ForeColor = Color.Red
+            Me.txtLotsRemaining.ForeColor = Color.Red
         End If
     End Sub
 
     Private Sub tbLevel1Lots_TextChanged(ByVal Sender As Object, ByVal P As EventArgs)
         ' Typing lots turns the level on, but clearing the box never turns it off. The remainder
         ' is recomputed on every keystroke.
-        If Len(Me.tbLevel1Lots.Text) > 0 Then
-            Me.chkLevel1.Checked = True
+        If Len(Me.txtLots1.Text) > 0 Then
+            Me.RadChkTP1.Checked = True
         End If
         Me.DoCalculateTrade()
     End Sub
 
     Private Sub tbLevel2Lots_TextChanged(ByVal Sender As Object, ByVal P As EventArgs)
-        If Len(Me.tbLevel2Lots.Text) > 0 Then
-            Me.chkLevel2.Checked = True
+        If Len(Me.txtLots2.Text) > 0 Then
+            Me.RadChkTP2.Checked = True
         End If
         Me.DoCalculateTrade()
     End Sub

@@ -10,25 +10,25 @@ Partial Public Class frmTradeManager
     Private Sub txtVolume3_TextChanged(sender As Object, e As EventArgs)
 
         ' Any non-empty text ticks the level, but clearing the box never unticks it.
-        If Me.txtVolume3.Text.Length > 0 Then
+        If Me.txtLots3.Text.Length > 0 Then
 
-            Me.chkLevel3.Checked = True
+            Me.RadChkTP3.Checked = True
 
         End If
 
-        Call Me.CalculateRemainVolume()
+        Call Me.DoCalculateTrade()
 
     End Sub
 
     Private Sub txtVolume4_TextChanged(sender As Object, e As EventArgs)
 
-        If Me.txtVolume4.Text.Length > 0 Then
+        If Me.txtLots4.Text.Length > 0 Then
 
-            Me.chkLevel4.Checked = True
+            Me.RadChkTP4.Checked = True
 
         End If
 
-        Call Me.CalculateRemainVolume()
+        Call Me.DoCalculateTrade()
 
     End Sub
 
@@ -37,7 +37,7 @@ Partial Public Class frmTradeManager
         ' The Abort result is assigned before CloseThisForm runs, so it is already set by then.
         Me.DialogResult = Windows.Forms.DialogResult.Abort
 
-        Call Me.CloseThisForm()
+        Call Me.Close()
 
     End Sub
 
@@ -46,12 +46,12 @@ Partial Public Class frmTradeManager
 #Region "ALL GENERAL FUNCTIONS"
 
     ''' <summary>
-    ''' Counts the digits after the "." in MinLot's string form. For example, 0.01 gives 2 and 1
-    ''' gives 0. Symbol is not used.
+    ''' Counts the digits after the "." in MinLot's invariant string form. For example, 0.01 gives 2
+    ''' and 1 gives 0. Symbol is not used.
     ''' </summary>
     Public Function GetMinLotDecimalPlace(ByVal Symbol As String, ByVal MinLot As Double) As Integer
 
-        Dim strMinLot As String = MinLot.ToString
+        Dim strMinLot As String = MinLot.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
         Dim nPos As Integer = strMinLot.IndexOf(".", startIndex:=0) + 1
 
@@ -189,34 +189,34 @@ Partial Public Class frmTradeManager
         ' A level without volume is only unchecked. Its volume box keeps whatever text it already
         ' held.
         If blnLevel1 Then
-            Me.txtVolume1.Text = decVolume1.ToString
-            Me.chkLevel1.Checked = True
+            Me.txtLots1.Text = decVolume1.ToString
+            Me.RadChkTP1.Checked = True
         Else
-            Me.chkLevel1.Checked = False
+            Me.RadChkTP1.Checked = False
         End If
 
         If blnLevel2 Then
-            Me.txtVolume2.Text = decVolume2.ToString
-            Me.chkLevel2.Checked = True
+            Me.txtLots2.Text = decVolume2.ToString
+            Me.RadChkTP2.Checked = True
         Else
-            Me.chkLevel2.Checked = False
+            Me.RadChkTP2.Checked = False
         End If
 
         If blnLevel3 Then
-            Me.txtVolume3.Text = decVolume3.ToString
-            Me.chkLevel3.Checked = True
+            Me.txtLots3.Text = decVolume3.ToString
+            Me.RadChkTP3.Checked = True
         Else
-            Me.chkLevel3.Checked = False
+            Me.RadChkTP3.Checked = False
         End If
 
         If blnLevel4 Then
-            Me.txtVolume4.Text = decVolume4.ToString
-            Me.chkLevel4.Checked = True
+            Me.txtLots4.Text = decVolume4.ToString
+            Me.RadChkTP4.Checked = True
         Else
-            Me.chkLevel4.Checked = False
+            Me.RadChkTP4.Checked = False
         End If
 
-        Me.txtRemainVolume.Text = decRemainVolume.ToString
+        Me.txtLotsRemaining.Text = decRemainVolume.ToString
 
         ' The remaining percent comes from the requested percentages, not from the clamped and
         ' rounded volumes. The two remaining boxes can therefore disagree.
@@ -226,7 +226,7 @@ Partial Public Class frmTradeManager
         nRemainPercent = nRemainPercent - nPercent3
         nRemainPercent = nRemainPercent - nPercent4
 
-        Me.txtRemainPercent.Text = nRemainPercent.ToString
+        Me.txtOrderPercentRemaining.Text = nRemainPercent.ToString
 
     End Sub
 
@@ -236,13 +236,13 @@ Partial Public Class frmTradeManager
         Dim dblPrice As Double
 
         Try
-            dblPrice = CDbl(Me.txtPrice1.Text)
+            dblPrice = CDbl(Me.txtPipsUp1.Text)
         Catch ex As Exception
             dblPrice = 0
         End Try
 
         Try
-            dblPercent = CDbl(Me.txtPercent1.Text)
+            dblPercent = CDbl(Me.radtxtTPLotPercent1.Text)
         Catch ex As Exception
             dblPercent = 0
         End Try
@@ -250,8 +250,8 @@ Partial Public Class frmTradeManager
         ' Text that does not parse counts as 0. A positive price or percent turns the level on.
         If dblPrice > 0 Or dblPercent > 0 Then
 
-            If Me.chkLevel1.ToggleState <> ToggleState.On Then
-                Me.chkLevel1.ToggleState = ToggleState.On
+            If Me.RadChkTP1.ToggleState <> ToggleState.On Then
+                Me.RadChkTP1.ToggleState = ToggleState.On
             End If
 
         End If
@@ -259,7 +259,7 @@ Partial Public Class frmTradeManager
         ' The level is turned off only when both values are exactly 0. A negative value passes
         ' neither test and leaves the state as it was.
         If dblPrice = 0 And dblPercent = 0 Then
-            Me.chkLevel1.ToggleState = ToggleState.Off
+            Me.RadChkTP1.ToggleState = ToggleState.Off
         End If
 
     End Sub
@@ -270,27 +270,27 @@ Partial Public Class frmTradeManager
         Dim dblPrice As Double
 
         Try
-            dblPrice = CDbl(Me.txtPrice2.Text)
+            dblPrice = CDbl(Me.txtPipsUp2.Text)
         Catch ex As Exception
             dblPrice = 0
         End Try
 
         Try
-            dblPercent = CDbl(Me.txtPercent2.Text)
+            dblPercent = CDbl(Me.radtxtTPLotPercent2.Text)
         Catch ex As Exception
             dblPercent = 0
         End Try
 
         If dblPrice > 0 Or dblPercent > 0 Then
 
-            If Me.chkLevel2.ToggleState <> ToggleState.On Then
-                Me.chkLevel2.ToggleState = ToggleState.On
+            If Me.RadChkTP2.ToggleState <> ToggleState.On Then
+                Me.RadChkTP2.ToggleState = ToggleState.On
             End If
 
         End If
 
         If dblPrice = 0 And dblPercent = 0 Then
-            Me.chkLevel2.ToggleState = ToggleState.Off
+            Me.RadChkTP2.ToggleState = ToggleState.Off
         End If
 
     End Sub
@@ -301,27 +301,27 @@ Partial Public Class frmTradeManager
         Dim dblPrice As Double
 
         Try
-            dblPrice = CDbl(Me.txtPrice3.Text)
+            dblPrice = CDbl(Me.txtPipsUp3.Text)
         Catch ex As Exception
             dblPrice = 0
         End Try
 
         Try
-            dblPercent = CDbl(Me.txtPercent3.Text)
+            dblPercent = CDbl(Me.radtxtTPLotPercent3.Text)
         Catch ex As Exception
             dblPercent = 0
         End Try
 
         If dblPrice > 0 Or dblPercent > 0 Then
 
-            If Me.chkLevel3.ToggleState <> ToggleState.On Then
-                Me.chkLevel3.ToggleState = ToggleState.On
+            If Me.RadChkTP3.ToggleState <> ToggleState.On Then
+                Me.RadChkTP3.ToggleState = ToggleState.On
             End If
 
         End If
 
         If dblPrice = 0 And dblPercent = 0 Then
-            Me.chkLevel3.ToggleState = ToggleState.Off
+            Me.RadChkTP3.ToggleState = ToggleState.Off
         End If
 
     End Sub
@@ -332,27 +332,27 @@ Partial Public Class frmTradeManager
         Dim dblPrice As Double
 
         Try
-            dblPrice = CDbl(Me.txtPrice4.Text)
+            dblPrice = CDbl(Me.txtPipsUp4.Text)
         Catch ex As Exception
             dblPrice = 0
         End Try
 
         Try
-            dblPercent = CDbl(Me.txtPercent4.Text)
+            dblPercent = CDbl(Me.radtxtTPLotPercent4.Text)
         Catch ex As Exception
             dblPercent = 0
         End Try
 
         If dblPrice > 0 Or dblPercent > 0 Then
 
-            If Me.chkLevel4.ToggleState <> ToggleState.On Then
-                Me.chkLevel4.ToggleState = ToggleState.On
+            If Me.RadChkTP4.ToggleState <> ToggleState.On Then
+                Me.RadChkTP4.ToggleState = ToggleState.On
             End If
 
         End If
 
         If dblPrice = 0 And dblPercent = 0 Then
-            Me.chkLevel4.ToggleState = ToggleState.Off
+            Me.RadChkTP4.ToggleState = ToggleState.Off
         End If
 
     End Sub
@@ -372,25 +372,25 @@ Partial Public Class frmTradeManager
         dblRemainPercent = 100
 
         Try
-            dblPercent1 = CDbl(Me.txtPercent1.Text.Replace("", ""))
+            dblPercent1 = CDbl(Me.radtxtTPLotPercent1.Text.Replace("", ""))
         Catch ex As Exception
             dblPercent1 = 0
         End Try
 
         Try
-            dblPercent2 = CDbl(Me.txtPercent2.Text.Replace("", ""))
+            dblPercent2 = CDbl(Me.radtxtTPLotPercent2.Text.Replace("", ""))
         Catch ex As Exception
             dblPercent2 = 0
         End Try
 
         Try
-            dblPercent3 = CDbl(Me.txtPercent3.Text.Replace("", ""))
+            dblPercent3 = CDbl(Me.radtxtTPLotPercent3.Text.Replace("", ""))
         Catch ex As Exception
             dblPercent3 = 0
         End Try
 
         Try
-            dblPercent4 = CDbl(Me.txtPercent4.Text.Replace("", ""))
+            dblPercent4 = CDbl(Me.radtxtTPLotPercent4.Text.Replace("", ""))
         Catch ex As Exception
             dblPercent4 = 0
         End Try
@@ -400,7 +400,7 @@ Partial Public Class frmTradeManager
         dblRemainPercent = dblRemainPercent - dblPercent3
         dblRemainPercent = dblRemainPercent - dblPercent4
 
-        Me.txtRemainPercent.Text = dblRemainPercent.ToString
+        Me.txtOrderPercentRemaining.Text = dblRemainPercent.ToString
 
     End Sub
 
@@ -412,12 +412,14 @@ Partial Public Class frmTradeManager
 
         Call Me.SetLayout()
 
+#If False Then ' 004's enTradeManagerFormLoadMode has no close-position mode.
         ' The close-position layout runs after SetLayout, so its settings are applied last.
         If pFormLoadMode = enTradeManagerFormLoadMode.ClosePosition Then
 
             Call Me.SetLayoutClosePositionMode()
 
         End If
+#End If
 
     End Sub
 

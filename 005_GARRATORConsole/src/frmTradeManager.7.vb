@@ -11,6 +11,7 @@ Partial Public Class frmTradeManager
 
 #Region "Private Methods"
 
+#If False Then ' Left out: the slide manager that hosts the form elsewhere is not in this generation (004 has no eSlideManager mode).
     ''' <summary>
     ''' The form is hidden in every load mode. The host is closed only when the form runs inside the
     ''' slide manager.
@@ -62,6 +63,7 @@ Partial Public Class frmTradeManager
             HideSlideManager()
         End If
     End Sub
+#End If
 
     ''' <summary>
     ''' Negative, zero, blank or unparsable text disables the break-even box. CInt throws on the
@@ -75,12 +77,13 @@ Partial Public Class frmTradeManager
             intBEPips = 0
         End Try
         If intBEPips > 0 Then
-            chkBreakEven.Enabled = True
+            chkBE.Enabled = True
         Else
-            chkBreakEven.Enabled = False
+            chkBE.Enabled = False
         End If
     End Sub
 
+#If False Then ' Left out: 004's enHelpTopic has no HowTo_TradeMgr topic; the tooltips are the slide manager's.
     Private Sub btnHelp_Click(sender As System.Object, e As System.EventArgs)
         ' Opens the topic whose value is one above HowTo_TradeMgr, so reordering enHelpTopic
         ' changes which page this opens.
@@ -109,6 +112,7 @@ Partial Public Class frmTradeManager
     Private Sub lblCloseToolTips_Click(sender As System.Object, e As System.EventArgs)
         CloseAllObjectTooltips()
     End Sub
+#End If
 
     ''' <summary>
     ''' Enables the stop-loss box only when the pips or the price text holds a positive number.
@@ -148,6 +152,7 @@ Partial Public Class frmTradeManager
         End If
     End Sub
 
+#If False Then ' Left out: the show/hide-all panels belong to the slide manager.
     Private Sub ShowAllToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
         ShowAllPanels()
     End Sub
@@ -155,6 +160,7 @@ Partial Public Class frmTradeManager
     Private Sub lblShowAll_Click(sender As System.Object, e As System.EventArgs)
         ShowAllPanels()
     End Sub
+#End If
 
     ''' <summary>
     ''' Same rule as the stop loss, applied to the take-profit pips and price fields.
@@ -188,6 +194,7 @@ Partial Public Class frmTradeManager
         End If
     End Sub
 
+#If False Then ' Left out: the show/hide-all panels belong to the slide manager.
     Private Sub HideAllToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
         HideAllPanels()
     End Sub
@@ -195,6 +202,7 @@ Partial Public Class frmTradeManager
     Private Sub lblHideAll_Click(sender As System.Object, e As System.EventArgs)
         HideAllPanels()
     End Sub
+#End If
 
     ''' <summary>
     ''' Unlike stop loss and take profit, both the trigger and the stop must be positive. A single
@@ -214,9 +222,9 @@ Partial Public Class frmTradeManager
             intStop = 0
         End Try
         If intTrigger > 0 And intStop > 0 Then
-            chkTrailingStop.Enabled = True
+            chkUseTrailingStop.Enabled = True
         Else
-            chkTrailingStop.Enabled = False
+            chkUseTrailingStop.Enabled = False
         End If
     End Sub
 
