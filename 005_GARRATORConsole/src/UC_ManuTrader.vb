@@ -109,6 +109,7 @@ Partial Public Class UC_ManuTrader
         Me.tlpHeader.RowCount = 1
         Me.tlpHeader.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.tlpHeader.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlpHeader.Height = 40
         Me.tlpHeader.Margin = New System.Windows.Forms.Padding(0)
         Me.tlpHeader.Name = "tlpHeader"
         Me.tlpHeader.Controls.Add(Me.pnlLeft, 0, 0)
@@ -191,12 +192,12 @@ Partial Public Class UC_ManuTrader
         Me.RadLabel1.Name = "RadLabel1"
         Me.RadLabel1.Text = "Lots"
         '
-        'TableLayout: header, buttons, lot size
+        'TableLayout: header (sized to itself until the large layout fixes it), buttons, lot size
         '
         Me.TableLayout.ColumnCount = 1
         Me.TableLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.TableLayout.RowCount = 3
-        Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
         Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30.0!))
         Me.TableLayout.Dock = System.Windows.Forms.DockStyle.Fill

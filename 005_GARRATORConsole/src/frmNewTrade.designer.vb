@@ -57,7 +57,8 @@ Partial Class frmNewTrade
     ''' Symbol; order type (market buy/sell or one of the four pending types); market quote;
     ''' pending price; size in lots or from a risk percentage, with pip value and margin; stop loss
     ''' and take profit prices with their pips presets; comment and magic number; the events list;
-    ''' Submit and Cancel. The six order types share one container, so only one can be on.
+    ''' Submit and Cancel. The six order types share one container, so only one can be on; so do
+    ''' Lots and Risk %.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -197,18 +198,18 @@ Partial Class frmNewTrade
         '
         Me.GroupBox4.Text = "Size"
         Me.rdoLots.Text = "Lots"
-        Me.rdoLots.SetBounds(0, 0, 70, 20)
-        Me.txtLotSize.SetBounds(75, 0, 80, 20)
-        Me.pnlManualSize.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoLots, Me.txtLotSize})
-        Me.pnlManualSize.SetBounds(8, 18, 170, 24)
+        Me.rdoLots.SetBounds(8, 18, 70, 20)
+        Me.txtLotSize.SetBounds(0, 0, 80, 20)
+        Me.pnlManualSize.Controls.Add(Me.txtLotSize)
+        Me.pnlManualSize.SetBounds(83, 18, 95, 24)
         Me.rdoRisk.Text = "Risk %"
-        Me.rdoRisk.SetBounds(0, 0, 70, 20)
+        Me.rdoRisk.SetBounds(190, 18, 70, 20)
         Me.numRisk.DecimalPlaces = 2
         Me.numRisk.Increment = New Decimal(New Integer() {25, 0, 0, 131072})
         Me.numRisk.Maximum = New Decimal(New Integer() {100, 0, 0, 0})
-        Me.numRisk.SetBounds(75, 0, 70, 20)
-        Me.pnlRiskSize.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoRisk, Me.numRisk})
-        Me.pnlRiskSize.SetBounds(190, 18, 170, 24)
+        Me.numRisk.SetBounds(0, 0, 70, 20)
+        Me.pnlRiskSize.Controls.Add(Me.numRisk)
+        Me.pnlRiskSize.SetBounds(265, 18, 95, 24)
         Me.RadLabel13.Text = "Pip value"
         Me.RadLabel13.Location = New System.Drawing.Point(8, 52)
         Me.txtPipValue.ReadOnly = True
@@ -217,7 +218,7 @@ Partial Class frmNewTrade
         Me.RadLabel3.Location = New System.Drawing.Point(190, 52)
         Me.txtMarginCoin.ReadOnly = True
         Me.txtMarginCoin.SetBounds(265, 48, 120, 20)
-        Me.GroupBox4.Controls.AddRange(New System.Windows.Forms.Control() {Me.pnlManualSize, Me.pnlRiskSize, Me.RadLabel13, Me.txtPipValue, Me.RadLabel3, Me.txtMarginCoin})
+        Me.GroupBox4.Controls.AddRange(New System.Windows.Forms.Control() {Me.rdoLots, Me.pnlManualSize, Me.rdoRisk, Me.pnlRiskSize, Me.RadLabel13, Me.txtPipValue, Me.RadLabel3, Me.txtMarginCoin})
         '
         'GroupBox5 (TableLayoutPanel2): stop loss and take profit prices, with pips presets
         '
