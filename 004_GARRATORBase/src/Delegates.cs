@@ -84,14 +84,18 @@ namespace GARRATOR.Base
         ///<summary>The value will be a direct px. In case of a direct px, the Pips parameter should be set to the same value as the Price parameter</summary>
 		DirectPrice = 3,
         ///<summary>Used only in case of ACTION Set Stop Loss, to remove the stop loss (0)</summary>
-        Remove = 4
+        Remove = 4,
+        ///<summary>The value will be Pip distance from the order's take profit</summary>
+        BaseOnTP = 5
 	}
 
 	public enum TakeProfitPipType
 	{
 		FromOrderOpenPrice = 1,
 		FromCurrentPrice = 2,
-		DirectPrice = 3		
+		DirectPrice = 3,
+		/// <summary>The value will be Pip distance from the order's stop loss</summary>
+		BaseOnSL = 4
 	}
 
     /// <summary>

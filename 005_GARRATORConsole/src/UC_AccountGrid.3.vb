@@ -118,7 +118,7 @@ Partial Public Class UC_AccountGrid
             If (args.Column.Name = colTradeManager.Name) Then
                 Dim act As frmTradeManager = New frmTradeManager()
                 act.RowIndex = rowIndex
-                act.Units = trd.LotSize
+                act.LotSize = trd.LotSize
                 act.Symbol = trd.Symbol
                 ' MinLot comes from the gateway for this symbol, so the dialog can check lot
                 ' sizes against the broker's minimum.
@@ -135,7 +135,7 @@ Partial Public Class UC_AccountGrid
                 ' Yes applies the settings and Abort removes the trade manager from the trade.
                 ' Any other result changes nothing.
                 If (res = Windows.Forms.DialogResult.Yes) Then
-                    CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, act.TradeSettings)
+                    CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, act.TradeManager)
                     Return
                 End If
                 If (res = Windows.Forms.DialogResult.Abort) Then
@@ -144,7 +144,7 @@ Partial Public Class UC_AccountGrid
                 End If
             ElseIf (args.Column.Name = "") Then
                 Dim TrdMng As frmTradeManager = New frmTradeManager()
-                TrdMng.Units = trd.LotSize
+                TrdMng.LotSize = trd.LotSize
                 Dim lng As Double = trd.LotSize
                 Dim LotsToTPOne As Double
                 Dim LotsToTPTwo As Double
@@ -160,15 +160,15 @@ Partial Public Class UC_AccountGrid
                 If (Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT) = lng) Then
                     TPOne = True
                     LotsToTPOne = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
-                    TrdMng.txtLot2.Visible = False
-                    TrdMng.txtLot3.Visible = False
-                    TrdMng.txtLot4.Visible = False
-                    TrdMng.grpTpTwo.Visible = False
-                    TrdMng.grpTpThree.Visible = False
-                    TrdMng.grpTpFour.Visible = False
-                    TrdMng.rbLToTPS4.Visible = False
-                    TrdMng.rbLToTPS7.Visible = False
-                    TrdMng.rbLToTPS9.Visible = False
+                    TrdMng.txtLots2.Visible = False
+                    TrdMng.txtLots3.Visible = False
+                    TrdMng.txtLots4.Visible = False
+                    TrdMng.RadChkTP2.Visible = False
+                    TrdMng.RadChkTP3.Visible = False
+                    TrdMng.RadChkTP4.Visible = False
+                    TrdMng.RadChkTP2.Visible = False
+                    TrdMng.RadChkTP3.Visible = False
+                    TrdMng.RadChkTP4.Visible = False
                 Else
                     Dim LotsLeft As Double = lng
                     ' Each target aims for a quarter of the position but never less than the
@@ -240,32 +240,32 @@ Partial Public Class UC_AccountGrid
                     ' figures as its starting values.
                     .IsPreconfiguredLots = True
                     If (TPOne) Then
-                        .txtLot1.Text = LotsToTPOne.ToString()
-                        .grpTpOne.Text = ""
-                        .rbLToTPS1.Enabled = True
+                        .txtLots1.Text = LotsToTPOne.ToString()
+                        .RadChkTP1.Text = ""
+                        .RadChkTP1.Enabled = True
                     Else
-                        .rbLToTPS1.Enabled = False
+                        .RadChkTP1.Enabled = False
                     End If
                     If (TPTwo) Then
-                        .txtLot2.Text = LotsToTPTwo.ToString()
-                        .grpTpTwo.Text = ""
-                        .rbLToTPS4.Enabled = True
+                        .txtLots2.Text = LotsToTPTwo.ToString()
+                        .RadChkTP2.Text = ""
+                        .RadChkTP2.Enabled = True
                     Else
-                        .rbLToTPS4.Enabled = False
+                        .RadChkTP2.Enabled = False
                     End If
                     If (TPThree) Then
-                        .txtLot3.Text = LotsToTPThree.ToString()
-                        .grpTpThree.Text = ""
-                        .rbLToTPS7.Enabled = True
+                        .txtLots3.Text = LotsToTPThree.ToString()
+                        .RadChkTP3.Text = ""
+                        .RadChkTP3.Enabled = True
                     Else
-                        .rbLToTPS7.Enabled = False
+                        .RadChkTP3.Enabled = False
                     End If
                     If (TPFour) Then
-                        .txtLot4.Text = LotsToTPFour.ToString()
-                        .grpTpFour.Text = ""
-                        .rbLToTPS9.Enabled = True
+                        .txtLots4.Text = LotsToTPFour.ToString()
+                        .RadChkTP4.Text = ""
+                        .RadChkTP4.Enabled = True
                     Else
-                        .rbLToTPS9.Enabled = False
+                        .RadChkTP4.Enabled = False
                     End If
                     ' The split option is enabled whether the position got one target or four.
                     .chkSplitToTargets.Enabled = True
@@ -276,7 +276,7 @@ Partial Public Class UC_AccountGrid
                 ' Unlike the other trade-manager branch, it has no Abort handling.
                 Dim res As DialogResult = TrdMng.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SetManager)
                 If (res = Windows.Forms.DialogResult.Yes) Then
-                    CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, TrdMng.TradeSettings)
+                    CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, TrdMng.TradeManager)
                     Return
                 End If
             ElseIf (args.Column.Name = "") Then
@@ -284,7 +284,7 @@ Partial Public Class UC_AccountGrid
                 ' floor, rounding at each step, and the remainder going to the first target at
                 ' or below a quarter. The two copies must be changed together to stay in step.
                 Dim TrdMng As frmTradeManager = New frmTradeManager()
-                TrdMng.Units = trd.LotSize
+                TrdMng.LotSize = trd.LotSize
                 Dim lng As Double = trd.LotSize
                 Dim LotsToTPOne As Double
                 Dim LotsToTPTwo As Double
@@ -297,15 +297,15 @@ Partial Public Class UC_AccountGrid
                 If (Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT) = lng) Then
                     TPOne = True
                     LotsToTPOne = Base.RootManager.Instance.DataManager.MetaTrader.MarketInfo(trd.Symbol, MetaTraderApi.InfoMode.MINLOT)
-                    TrdMng.txtLot2.Visible = False
-                    TrdMng.txtLot3.Visible = False
-                    TrdMng.txtLot4.Visible = False
-                    TrdMng.grpTpTwo.Visible = False
-                    TrdMng.grpTpThree.Visible = False
-                    TrdMng.grpTpFour.Visible = False
-                    TrdMng.rbLToTPS4.Visible = False
-                    TrdMng.rbLToTPS7.Visible = False
-                    TrdMng.rbLToTPS9.Visible = False
+                    TrdMng.txtLots2.Visible = False
+                    TrdMng.txtLots3.Visible = False
+                    TrdMng.txtLots4.Visible = False
+                    TrdMng.RadChkTP2.Visible = False
+                    TrdMng.RadChkTP3.Visible = False
+                    TrdMng.RadChkTP4.Visible = False
+                    TrdMng.RadChkTP2.Visible = False
+                    TrdMng.RadChkTP3.Visible = False
+                    TrdMng.RadChkTP4.Visible = False
                 Else
                     Dim LotsLeft As Double = lng
                     ' The quarter is taken from the unrounded size, and every later step is
@@ -363,32 +363,32 @@ Partial Public Class UC_AccountGrid
                 With TrdMng
                     .IsPreconfiguredLots = True
                     If (TPOne) Then
-                        .txtLot1.Text = LotsToTPOne.ToString()
-                        .grpTpOne.Text = ""
-                        .rbLToTPS1.Enabled = True
+                        .txtLots1.Text = LotsToTPOne.ToString()
+                        .RadChkTP1.Text = ""
+                        .RadChkTP1.Enabled = True
                     Else
-                        .rbLToTPS1.Enabled = False
+                        .RadChkTP1.Enabled = False
                     End If
                     If (TPTwo) Then
-                        .txtLot2.Text = LotsToTPTwo.ToString()
-                        .grpTpTwo.Text = ""
-                        .rbLToTPS4.Enabled = True
+                        .txtLots2.Text = LotsToTPTwo.ToString()
+                        .RadChkTP2.Text = ""
+                        .RadChkTP2.Enabled = True
                     Else
-                        .rbLToTPS4.Enabled = False
+                        .RadChkTP2.Enabled = False
                     End If
                     If (TPThree) Then
-                        .txtLot3.Text = LotsToTPThree.ToString()
-                        .grpTpThree.Text = ""
-                        .rbLToTPS7.Enabled = True
+                        .txtLots3.Text = LotsToTPThree.ToString()
+                        .RadChkTP3.Text = ""
+                        .RadChkTP3.Enabled = True
                     Else
-                        .rbLToTPS7.Enabled = False
+                        .RadChkTP3.Enabled = False
                     End If
                     If (TPFour) Then
-                        .txtLot4.Text = LotsToTPFour.ToString()
-                        .grpTpFour.Text = ""
-                        .rbLToTPS9.Enabled = True
+                        .txtLots4.Text = LotsToTPFour.ToString()
+                        .RadChkTP4.Text = ""
+                        .RadChkTP4.Enabled = True
                     Else
-                        .rbLToTPS9.Enabled = False
+                        .RadChkTP4.Enabled = False
                     End If
                     .chkSplitToTargets.Enabled = True
                     .txtComments.Text = ""
@@ -398,7 +398,7 @@ Partial Public Class UC_AccountGrid
                 ' trade manager change.
                 Dim res As DialogResult = TrdMng.ShowDialog(Me, Base.enTradeManagerFormLoadMode.SetManager)
                 If (res = Windows.Forms.DialogResult.Yes) Then
-                    CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, TrdMng.TradeSettings)
+                    CType(Me.ParentForm, frmMain).ApplyTradeManager(trd, TrdMng.TradeManager)
                 End If
             End If
         Catch ex As Base.MT4DisconnectedException

@@ -5,6 +5,7 @@ Partial Public Class frmTradeManager
 #Region " properties "
 
     Public Property TicketNumber As Integer
+    Public Property RowIndex As Integer
     Public Property TradeManager As TradeManager
     Public Property LotSize As Double
         Get

@@ -43,6 +43,8 @@ Partial Public Class frmTradeManager
     Friend WithEvents txtMaxTradeAmount As Telerik.WinControls.UI.RadTextBox
     Friend WithEvents txtExposureControlPercentage As Telerik.WinControls.UI.RadTextBox
     Friend WithEvents txtCapitalControlPercentage As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents chkSplitToTargets As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents txtComments As Telerik.WinControls.UI.RadTextBox
 
     ''' <summary>The trade-execution limits are percentages.</summary>
     Private Const MaxTradeValue As Decimal = 100D
@@ -92,6 +94,8 @@ Partial Public Class frmTradeManager
         Me.txtMaxTradeAmount = New Telerik.WinControls.UI.RadTextBox() With {.Width = 60}
         Me.txtExposureControlPercentage = New Telerik.WinControls.UI.RadTextBox() With {.Width = 60}
         Me.txtCapitalControlPercentage = New Telerik.WinControls.UI.RadTextBox() With {.Width = 60}
+        Me.chkSplitToTargets = New Telerik.WinControls.UI.RadCheckBox()
+        Me.txtComments = New Telerik.WinControls.UI.RadTextBox()
         Me.RadChkTP1 = New Telerik.WinControls.UI.RadCheckBox() With {.Text = "TP1", .AutoSize = True}
         Me.RadChkTP2 = New Telerik.WinControls.UI.RadCheckBox() With {.Text = "TP2", .AutoSize = True}
         Me.RadChkTP3 = New Telerik.WinControls.UI.RadCheckBox() With {.Text = "TP3", .AutoSize = True}

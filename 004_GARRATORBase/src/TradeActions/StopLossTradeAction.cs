@@ -99,6 +99,9 @@ public class StopLossTradeAction : TradeAction
                             // A price of zero asks the terminal to clear the stop loss.
                             price = 0d;
                             break;
+                        case StopLossPipType.BaseOnTP:
+                            price = Trade.OrderTakeProfit - _pips * pipValue;
+                            break;
                     }
                     break;
                 case TradeDirection.Sell:
@@ -121,6 +124,9 @@ public class StopLossTradeAction : TradeAction
                             break;
                         case StopLossPipType.Remove:
                             price = 0d;
+                            break;
+                        case StopLossPipType.BaseOnTP:
+                            price = Trade.OrderTakeProfit + _pips * pipValue;
                             break;
                     }
                     break;

@@ -68,19 +68,20 @@ namespace GARRATOR.Base.TradeActions
 
                 if (_takeProfitPipType != TakeProfitPipType.DirectPrice)
                 {
+                    double reference = _takeProfitPipType == TakeProfitPipType.BaseOnSL ? _trade.OrderStopLoss : _trade.OrderOpenPrice;
                     if (_trade.Direction == TradeDirection.Buy
                         || _trade.Direction == TradeDirection.BuyLimit
                         || _trade.Direction == TradeDirection.BuyStop)
                     {
                         // Example: open 1.2000, 50 pips, pipPoint 0.0001 gives 1.2050; sells
                         // subtract, giving 1.1950.
-                        tp = _trade.OrderOpenPrice + (_takeProfitPips * pipPoint);
+                        tp = reference + (_takeProfitPips * pipPoint);
                     }
                     else if (_trade.Direction == TradeDirection.Sell
                         || _trade.Direction == TradeDirection.SellLimit
                         || _trade.Direction == TradeDirection.SellStop)
                     {
-                        tp = _trade.OrderOpenPrice - (_takeProfitPips * pipPoint);
+                        tp = reference - (_takeProfitPips * pipPoint);
                     }
                     else
                     {
