@@ -4,6 +4,8 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# The program keeps its settings and database under $XDG_CONFIG_HOME: the tests get their own.
+export XDG_CONFIG_HOME=$(mktemp -d)
 dotnet build GARRATOR.sln -nologo -v q -clp:ErrorsOnly
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
