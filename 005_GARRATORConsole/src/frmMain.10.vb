@@ -95,7 +95,7 @@ Partial Public Class frmMain
                 .IsAuthenticated = IsLoggedON
 
                 UC_AccountGrid1.bndngOpenPositions.DataSource = .OpenTrades
-                UC_AccountGrid1.bndgSymbolSummary.DataSource = .SymbolSummary
+                UC_AccountGrid1.bndgSymbolSummary.DataSource = .NewSymbolList
                 UC_AccountGrid1.bndgOCO.DataSource = .OCO
                 UC_ManualTrading1.MetaTrader = .MetaTrader
                 UC_ManualTrading1.Start()

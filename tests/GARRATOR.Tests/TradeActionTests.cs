@@ -19,13 +19,19 @@ using Xunit;
 public class MT4TickFileFixture : MT4TerminalFixture
 {
     public new const int Port = 55591;
-    static readonly string TickFile = Path.Combine(Path.GetTempPath(), "MT4TerminalTests-" + Port + "-ticks.txt");
+    readonly string TickFile;
     readonly MetaTrader client;
 
-    public MT4TickFileFixture() : base(Port, "1 \"" + Fresh(TickFile) + "\"")
+    public MT4TickFileFixture() : this(Port) { }
+
+    /// <summary>The stand-in with a tick file on another port.</summary>
+    protected MT4TickFileFixture(int port) : base(port, "1 \"" + Fresh(TickFileOf(port)) + "\"")
     {
-        client = new MetaTrader(null, Port);
+        TickFile = TickFileOf(port);
+        client = new MetaTrader(null, port);
     }
+
+    static string TickFileOf(int port) { return Path.Combine(Path.GetTempPath(), "MT4TerminalTests-" + port + "-ticks.txt"); }
 
     static string Fresh(string file)
     {

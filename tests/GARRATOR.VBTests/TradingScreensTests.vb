@@ -1,0 +1,259 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports GARRATOR.Base
+Imports GARRATOR.Console
+Imports MetaTraderApi
+Imports Telerik.WinControls.UI
+
+''' <summary>The MT4 terminal stand-in with a tick file, on the port the trading-screen tests use (in the console's scan range).</summary>
+Public Class MT4TradingScreensFixture
+    Inherits MT4TickFileFixture
+
+    Public Shadows Const Port As Integer = 55557
+
+    Public Sub New()
+        MyBase.New(Port)
+    End Sub
+End Class
+
+''' <summary>
+''' The trading screens as the console joins them: frmMain opens, its account selector starts a
+''' session on the terminal stand-in, the REST login (stand-in) lets actions through; each screen's
+''' own handlers are driven and the effect is read at the terminal or in Settings.
+''' </summary>
+Public Class TradingScreensTests
+    Implements IClassFixture(Of MT4TradingScreensFixture), IClassFixture(Of RestApiServerFixture), IDisposable
+
+    Private Const Pip As Double = 0.0001
+    Private ReadOnly terminal As New MetaTrader(Nothing, MT4TradingScreensFixture.Port)
+    Private ReadOnly fixture As MT4TradingScreensFixture
+    Private ReadOnly form As frmMain
+
+    Public Sub New(aTerminal As MT4TradingScreensFixture, rest As RestApiServerFixture)
+        fixture = aTerminal
+        LicenseGrant.Enable()
+        AddHandler Application.ThreadException, AddressOf UIFault
+        If SyncManager.Instance Is Nothing Then
+            Dim sync As New Control()
+            Dim handle = sync.Handle
+            SyncManager.Init(sync)
+        End If
+        MtConnectionManager.Init()
+        Settings.Instance.Username = RestApiServerFixture.Email
+        Settings.Instance.Password = RestApiServerFixture.Password
+        form = New frmMain()
+        form.Show()
+        Application.DoEvents()
+        ' The Shown handler opens the account selector; its Select command starts the session.
+        Dim selector As FrmSelectInstance = Nothing
+        Dim ours As Func(Of DataGridViewRow, Boolean) = Function(r) CType(r.DataBoundItem, MT4Gateway).Port = MT4TradingScreensFixture.Port AndAlso CType(r.DataBoundItem, MT4Gateway).State <> MT4State.None
+        WaitFor(Function()
+                    selector = Application.OpenForms.OfType(Of FrmSelectInstance)().FirstOrDefault()
+                    Return selector IsNot Nothing AndAlso Rows(Grid(selector, "rgAvailableInstances")).Any(ours)
+                End Function)
+        Dim rg = Grid(selector, "rgAvailableInstances")
+        ClickCell(rg, Rows(rg).First(ours), 0)
+        WaitFor(Function() RootManager.Instance.DataManager IsNot Nothing AndAlso RootManager.Instance.DataManager.IsAuthenticated)
+    End Sub
+
+    ''' <summary>
+    ''' A grid bound to the session's lists may be painted while RootManager's refresh thread
+    ''' changes them (the cross-thread fault, mended elsewhere); without a handler Mono would end
+    ''' the application (and ask to confirm the exit) on such a paint fault.
+    ''' </summary>
+    Private Shared Sub UIFault(sender As Object, e As ThreadExceptionEventArgs)
+        System.Console.WriteLine("UI fault: " & e.Exception.Message)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveHandler Application.ThreadException, AddressOf UIFault
+        For Each ticket In OpenTickets()
+            terminal.OrderSelect(ticket, SelectMode.BY_TICKET)
+            If terminal.OrderType() <= Op.SELL Then terminal.OrderClose(ticket, terminal.OrderLots(), terminal.OrderClosePrice(), 20) Else terminal.OrderDelete(ticket)
+        Next
+        ' RootManager's loop runs once per process: the session only leaves it.
+        RootManager.Instance.DataManager = Nothing
+        CallByName(Field(form, "UC_ManualTrading1"), "ShutDown", CallType.Method)
+        For Each other In Application.OpenForms.Cast(Of Form)().ToList()
+            other.Dispose()
+        Next
+    End Sub
+
+#Region "Account grid"
+
+    <Fact>
+    Public Sub CloseCommand_ClosesTheTradeAtTheTerminal()
+        Dim ticket = Buy("EURUSD", 0.5)
+        ClickCommand(ticket, "colClose")
+        WaitFor(Function() Not OpenTickets().Contains(ticket))
+    End Sub
+
+    <Fact>
+    Public Sub PartialCloseCommand_ClosesTheLotsEnteredInItsDialog()
+        Dim ticket = Buy("EURUSD", 0.5)
+        Answer(Of frmPartialClose)(Sub(d) SetNumber(d, "numCloseUnits", 0.2))
+        ClickCommand(ticket, "colPartialClose")
+        WaitFor(Function() Not OpenTickets().Contains(ticket))
+        Assert.Equal(0.3, OpenTickets().Sum(Function(t) Lots(t)), 5)
+    End Sub
+
+    <Fact>
+    Public Sub BreakEvenCommand_MovesTheStopToTheOpenPrice()
+        Dim ticket = Buy("EURUSD", 0.5)
+        fixture.Quote("EURUSD", fixture.Bid("EURUSD") + 30 * Pip)
+        ClickCommand(ticket, "colBreakEven")
+        WaitFor(Function() StopLoss(ticket) > 0)
+        Assert.Equal(OpenPrice(ticket), StopLoss(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub SetTPSLCommand_SetsBothLevelsInPipsFromTheOpenPrice()
+        Dim ticket = Buy("EURUSD", 0.5)
+        Answer(Of frmSetTPSLPips)(Sub(d)
+                                      SetNumber(d, "numStopLoss", 30)
+                                      SetNumber(d, "numTakeProfit", 60)
+                                  End Sub)
+        ClickCommand(ticket, "colSetTPSL")
+        WaitFor(Function() TakeProfit(ticket) > 0)
+        Assert.Equal(OpenPrice(ticket) - 30 * Pip, StopLoss(ticket), 5)
+        Assert.Equal(OpenPrice(ticket) + 60 * Pip, TakeProfit(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub SetTPSLCommand_OnAPendingOrder_ModifiesItsPriceAndStops()
+        Dim price = Math.Round(fixture.Bid("EURUSD") + 50 * Pip, 5)
+        Dim ticket = terminal.OrderSend("EURUSD", Op.BUYSTOP, 0.1, price, 0, 0, 0)
+        WaitFor(Function() Row(ticket) IsNot Nothing)
+        Answer(Of frmModifyPending)(Sub(d)
+                                        d.Price = price + 10 * Pip
+                                        d.StopLoss = price - 20 * Pip
+                                        d.TakeProfit = price + 50 * Pip
+                                    End Sub)
+        ClickCommand(ticket, "colSetTPSL")
+        WaitFor(Function() TakeProfit(ticket) > 0)
+        Assert.Equal(price + 10 * Pip, OpenPrice(ticket), 5)
+        Assert.Equal(price - 20 * Pip, StopLoss(ticket), 5)
+        Assert.Equal(price + 50 * Pip, TakeProfit(ticket), 5)
+    End Sub
+
+#End Region
+
+#Region "Helpers"
+
+    ''' <summary>A market buy at the terminal, once the open-positions grid lists it.</summary>
+    Private Function Buy(symbol As String, lots As Double) As Integer
+        Dim ticket = terminal.OrderSend(symbol, Op.BUY, lots, terminal.MarketInfo(symbol, InfoMode.ASK), 20, 0, 0)
+        Assert.True(ticket > 0)
+        WaitFor(Function() Row(ticket) IsNot Nothing)
+        Return ticket
+    End Function
+
+    Private Function OpenGrid() As RadGridView
+        Return Grid(Field(form, "UC_AccountGrid1"), "RG_OpenPositions")
+    End Function
+
+    Private Function Row(ticket As Integer) As DataGridViewRow
+        Return Rows(OpenGrid()).FirstOrDefault(Function(r) CType(r.DataBoundItem, Trade).Ticket = ticket)
+    End Function
+
+    ''' <summary>Clicks the row command of the trade's row in the open-positions grid.</summary>
+    Private Sub ClickCommand(ticket As Integer, column As String)
+        ClickCell(OpenGrid(), Row(ticket), OpenGrid().Columns(column).Index)
+        Application.DoEvents()
+    End Sub
+
+    Private Function OpenTickets() As List(Of Integer)
+        Dim tickets As New List(Of Integer)
+        For i = 0 To terminal.OrdersTotal() - 1
+            If terminal.OrderSelect(i, SelectMode.BY_POS, PoolMode.TRADES) Then tickets.Add(terminal.OrderTicket())
+        Next
+        Return tickets
+    End Function
+
+    Private Function Selected(ticket As Integer) As MetaTrader
+        Assert.True(terminal.OrderSelect(ticket, SelectMode.BY_TICKET, PoolMode.TRADES))
+        Return terminal
+    End Function
+
+    Private Function Lots(ticket As Integer) As Double
+        Return Selected(ticket).OrderLots()
+    End Function
+
+    Private Function OpenPrice(ticket As Integer) As Double
+        Return Selected(ticket).OrderOpenPrice()
+    End Function
+
+    Private Function StopLoss(ticket As Integer) As Double
+        Return Selected(ticket).OrderStopLoss()
+    End Function
+
+    Private Function TakeProfit(ticket As Integer) As Double
+        Return Selected(ticket).OrderTakeProfit()
+    End Function
+
+    ''' <summary>
+    ''' Answers the next dialog of type T (a timer on the UI thread runs inside its modal loop):
+    ''' fills it, then clicks its button.
+    ''' </summary>
+    Private Shared Sub Answer(Of T As Form)(fill As Action(Of T), Optional button As String = "OK")
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                   If dialog Is Nothing Then Return
+                                   timer.Dispose()
+                                   fill(dialog)
+                                   All(dialog).OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Private Shared Sub SetNumber(owner As Object, name As String, value As Double)
+        CType(Field(owner, name), NumericUpDown).Value = CDec(value)
+    End Sub
+
+    Private Shared Function All(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+
+    Private Shared Sub Shot(file As String)
+        Application.DoEvents()
+        Process.Start("import", "-window root " & file).WaitForExit()
+    End Sub
+
+    ''' <summary>Pumps the UI until the condition holds (30 s at most).</summary>
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        For i = 0 To 600
+            Application.DoEvents()
+            If condition() Then Return
+            Thread.Sleep(50)
+        Next
+        Assert.True(condition())
+    End Sub
+
+    ''' <summary>A control of a form or user control by its name (the designer's fields are Friend; WithEvents ones are properties).</summary>
+    Private Shared Function Field(owner As Object, name As String) As Object
+        Const Any = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim t = owner.GetType()
+        While t.GetProperty(name, Any) Is Nothing AndAlso t.GetField(name, Any) Is Nothing
+            t = t.BaseType
+        End While
+        Return If(t.GetProperty(name, Any)?.GetValue(owner), t.GetField(name, Any)?.GetValue(owner))
+    End Function
+
+    Private Shared Function Grid(owner As Object, name As String) As RadGridView
+        Return CType(Field(owner, name), RadGridView)
+    End Function
+
+    Private Shared Function Rows(g As RadGridView) As IEnumerable(Of DataGridViewRow)
+        Return g.Rows.Cast(Of DataGridViewRow)().ToList()
+    End Function
+
+    ''' <summary>A click on a cell's content, as the grid raises it (command cells raise CommandCellClick).</summary>
+    Private Shared Sub ClickCell(g As RadGridView, row As DataGridViewRow, column As Integer)
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(column, row.Index)})
+    End Sub
+
+#End Region
+
+End Class
