@@ -232,7 +232,7 @@ Public Class UC_TradeManagers
       ' A fresh list on each refresh replaces the whole data source rather than patching rows.
       Dim mgrs As New System.ComponentModel.BindingList(Of TradeManager)
 
-      Dim FolderPath As String = IO.Path.Combine(My.Application.Info.DirectoryPath, GARRATOR.Base.StringTable.TRADE_MANAGER_DIRECTORY)
+      Dim FolderPath As String = IO.Path.Combine(Application.StartupPath, GARRATOR.Base.StringTable.TRADE_MANAGER_DIRECTORY)
       Dim di As New IO.DirectoryInfo(FolderPath)
       ' Every file in the folder becomes a row, whatever its extension. If the folder is missing,
       ' or any one file fails to load, the whole refresh stops and is logged, and the grid keeps

@@ -47,7 +47,7 @@ Public Class TradingScreensTests
         Application.DoEvents()
         ' The Shown handler opens the account selector; its Select command starts the session.
         Dim selector As FrmSelectInstance = Nothing
-        Dim ours As Func(Of DataGridViewRow, Boolean) = Function(r) CType(r.DataBoundItem, MT4Gateway).Port = MT4TradingScreensFixture.Port AndAlso CType(r.DataBoundItem, MT4Gateway).State <> MT4State.None
+        Dim ours As Func(Of DataGridViewRow, Boolean) = Function(r) TypeOf r.DataBoundItem Is MT4Gateway AndAlso CType(r.DataBoundItem, MT4Gateway).Port = MT4TradingScreensFixture.Port AndAlso CType(r.DataBoundItem, MT4Gateway).State <> MT4State.None
         WaitFor(Function()
                     selector = Application.OpenForms.OfType(Of FrmSelectInstance)().FirstOrDefault()
                     Return selector IsNot Nothing AndAlso Rows(Grid(selector, "rgAvailableInstances")).Any(ours)
@@ -55,6 +55,7 @@ Public Class TradingScreensTests
         Dim rg = Grid(selector, "rgAvailableInstances")
         ClickCell(rg, Rows(rg).First(ours), 0)
         WaitFor(Function() RootManager.Instance.DataManager IsNot Nothing AndAlso RootManager.Instance.DataManager.IsAuthenticated)
+        NetPositionSource().DataSource = Nothing
     End Sub
 
     ''' <summary>
@@ -67,18 +68,39 @@ Public Class TradingScreensTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        RemoveHandler Application.ThreadException, AddressOf UIFault
-        For Each ticket In OpenTickets()
-            terminal.OrderSelect(ticket, SelectMode.BY_TICKET)
-            If terminal.OrderType() <= Op.SELL Then terminal.OrderClose(ticket, terminal.OrderLots(), terminal.OrderClosePrice(), 20) Else terminal.OrderDelete(ticket)
-        Next
         ' RootManager's loop runs once per process: the session only leaves it.
         RootManager.Instance.DataManager = Nothing
         CallByName(Field(form, "UC_ManualTrading1"), "ShutDown", CallType.Method)
         For Each other In Application.OpenForms.Cast(Of Form)().ToList()
             other.Dispose()
         Next
+        RemoveHandler Application.ThreadException, AddressOf UIFault
+        For Each ticket In OpenTickets()
+            terminal.OrderSelect(ticket, SelectMode.BY_TICKET)
+            If terminal.OrderType() <= Op.SELL Then terminal.OrderClose(ticket, terminal.OrderLots(), terminal.OrderClosePrice(), 20) Else terminal.OrderDelete(ticket)
+        Next
     End Sub
+
+    ''' <summary>
+    ''' Workaround for the cross-thread grid fault (mended elsewhere): the session's trades and
+    ''' net-position list change on RootManager's refresh thread, which makes the bound grids
+    ''' rebuild their rows under a running handler; so a grid handler runs (and the net-position
+    ''' grid is bound) only while that loop stands still (the setter of RootManager.DataManager
+    ''' waits for the running pass).
+    ''' </summary>
+    Private Sub WhileTheSessionStandsStill(action As Action)
+        RootManager.Instance.Pause()
+        RootManager.Instance.DataManager = RootManager.Instance.DataManager
+        Try
+            action()
+        Finally
+            RootManager.Instance.Start()
+        End Try
+    End Sub
+
+    Private Function NetPositionSource() As BindingSource
+        Return CType(Field(Field(form, "UC_AccountGrid1"), "bndgSymbolSummary"), BindingSource)
+    End Function
 
 #Region "Account grid"
 
@@ -123,7 +145,7 @@ Public Class TradingScreensTests
     <Fact>
     Public Sub SetTPSLCommand_OnAPendingOrder_ModifiesItsPriceAndStops()
         Dim price = Math.Round(fixture.Bid("EURUSD") + 50 * Pip, 5)
-        Dim ticket = terminal.OrderSend("EURUSD", Op.BUYSTOP, 0.1, price, 0, 0, 0)
+        Dim ticket = AtTerminal(Function(mt) mt.OrderSend("EURUSD", Op.BUYSTOP, 0.1, price, 0, 0, 0))
         WaitFor(Function() Row(ticket) IsNot Nothing)
         Answer(Of frmModifyPending)(Sub(d)
                                         d.Price = price + 10 * Pip
@@ -137,13 +159,107 @@ Public Class TradingScreensTests
         Assert.Equal(price + 50 * Pip, TakeProfit(ticket), 5)
     End Sub
 
+    <Fact>
+    Public Sub TradeManagerCommand_AppliesTheManagerOfItsDialog_AndRemovesIt()
+        Dim ticket = Buy("EURUSD", 0.4)
+        ' The dialog puts the trade's lots in the second target (LotSize): a break-even manager only.
+        Answer(Of frmTradeManager)(Sub(d)
+                                       CType(Field(d, "chkBE"), CheckBox).Checked = True
+                                       CType(Field(d, "txtBEPips"), TextBox).Text = "10"
+                                       CType(Field(d, "RadChkTP2"), CheckBox).Checked = False
+                                   End Sub, "Submit")
+        ClickCommand(ticket, "colTradeManager")
+        ' The session's trade monitor works the manager: break even at 10 pips.
+        fixture.Quote("EURUSD", OpenPrice(ticket) + 15 * Pip)
+        WaitFor(Function() StopLoss(ticket) > 0)
+        Assert.Equal(OpenPrice(ticket) + 10 * Pip, StopLoss(ticket), 5)
+        Answer(Of frmTradeManager)(Nothing, "Remove manager")
+        ClickCommand(ticket, "colTradeManager")
+        Assert.Null(CType(Row(ticket).DataBoundItem, Trade).Manager)
+    End Sub
+
+    <Fact>
+    Public Sub CancelledDialog_QueuesNothing()
+        Dim ticket = Buy("EURUSD", 0.5)
+        Answer(Of frmPartialClose)(Sub(d) SetNumber(d, "numCloseUnits", 0.2), "Cancel")
+        ClickCommand(ticket, "colPartialClose")
+        Answer(Of frmSetTPSLPips)(Sub(d) SetNumber(d, "numStopLoss", 30), "Cancel")
+        ClickCommand(ticket, "colSetTPSL")
+        Thread.Sleep(1500)
+        Assert.Equal(0.5, Lots(ticket), 5)
+        Assert.Equal(0.0, StopLoss(ticket))
+    End Sub
+
+    <Fact>
+    Public Sub StopLossMenu_SetsThePipsChosenFromTheOpenPrice_AndRemovesTheStop()
+        Dim ticket = Buy("EURUSD", 0.5)
+        SelectRow(ticket)
+        Press(CType(Field(Field(form, "UC_AccountGrid1"), "RadMnuSLFromOpen"), RadMenuItem).Items(2)) ' 30 pips
+        WaitFor(Function() StopLoss(ticket) > 0)
+        Assert.Equal(OpenPrice(ticket) - 30 * Pip, StopLoss(ticket), 5)
+        Press(Field(Field(form, "UC_AccountGrid1"), "RadMnuSLRemove"))
+        WaitFor(Function() StopLoss(ticket) = 0)
+    End Sub
+
+    <Fact>
+    Public Sub DirectPriceMenu_SetsTheStopAndTargetPricesOfItsDialog()
+        Dim ticket = Buy("EURUSD", 0.5)
+        Dim open = OpenPrice(ticket)
+        SelectRow(ticket)
+        Answer(Of frmSetTPSL)(Sub(d)
+                                  d.SLPrice = open - 40 * Pip
+                                  d.TPPrice = open + 80 * Pip
+                              End Sub)
+        Press(Field(Field(form, "UC_AccountGrid1"), "RadMnuTP_DirectPrice"))
+        WaitFor(Function() TakeProfit(ticket) > 0)
+        Assert.Equal(open - 40 * Pip, StopLoss(ticket), 5)
+        Assert.Equal(open + 80 * Pip, TakeProfit(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub NetPositionCloseCommand_ClosesEveryTradeOfThatSymbol_AfterConfirmation()
+        Dim euro1 = Buy("EURUSD", 0.1), euro2 = Buy("EURUSD", 0.2), pound = Buy("GBPUSD", 0.1)
+        Dim net = Grid(Field(form, "UC_AccountGrid1"), "RG_SymbolSummary")
+        WaitFor(Function() RootManager.Instance.DataManager.NewSymbolList.Count = 2)
+        WhileTheSessionStandsStill(Sub()
+                                       NetPositionSource().DataSource = RootManager.Instance.DataManager.NewSymbolList
+                                       Answer(Of Form)(Nothing, "Yes", "MessageBoxForm")
+                                       ClickCell(net, Rows(net).Single(Function(r) CType(r.DataBoundItem, TicketsBySymbolList).Symbol = "EURUSD"), net.Columns("Command").Index)
+                                       NetPositionSource().DataSource = Nothing
+                                   End Sub)
+        WaitFor(Function() OpenTickets().SequenceEqual({pound}))
+    End Sub
+
+    <Fact>
+    Public Sub OcoTab_ListsTheOpposingPendingOrders_AndItsCloseCommandDropsThePair()
+        Dim bid = fixture.Bid("GBPUSD")
+        AtTerminal(Function(mt) mt.OrderSend("GBPUSD", Op.BUYSTOP, 0.1, Math.Round(bid + 60 * Pip, 5), 0, 0, 0))
+        AtTerminal(Function(mt) mt.OrderSend("GBPUSD", Op.SELLSTOP, 0.1, Math.Round(bid - 60 * Pip, 5), 0, 0, 0))
+        Dim oco = Grid(Field(form, "UC_AccountGrid1"), "RadGridView1")
+        WaitFor(Function() Rows(oco).Count = 1)
+        ClickCell(oco, Rows(oco)(0), oco.Columns("cmd").Index)
+        WaitFor(Function() Rows(oco).Count = 0 AndAlso RootManager.Instance.DataManager.OCO.Count = 0)
+    End Sub
+
+    <Fact>
+    Public Sub AccountHistoryTab_ShowsTheClosedTrade()
+        Dim ticket = Buy("EURUSD", 0.1)
+        AtTerminal(Function(mt) mt.OrderClose(ticket, 0.1, mt.MarketInfo("EURUSD", InfoMode.BID), 20))
+        Dim tabs = CType(Field(Field(form, "UC_AccountGrid1"), "tabstripMain"), TabControl)
+        Dim history = Grid(Field(form, "UC_AccountGrid1"), "gvAccountHistory")
+        WaitFor(Function()
+                    tabs.SelectedIndex = If(tabs.SelectedIndex = 3, 0, 3)
+                    Return Rows(history).Any(Function(r) CInt(r.Cells("TicketNumber").Value) = ticket)
+                End Function)
+    End Sub
+
 #End Region
 
 #Region "Helpers"
 
     ''' <summary>A market buy at the terminal, once the open-positions grid lists it.</summary>
     Private Function Buy(symbol As String, lots As Double) As Integer
-        Dim ticket = terminal.OrderSend(symbol, Op.BUY, lots, terminal.MarketInfo(symbol, InfoMode.ASK), 20, 0, 0)
+        Dim ticket = AtTerminal(Function(mt) mt.OrderSend(symbol, Op.BUY, lots, mt.MarketInfo(symbol, InfoMode.ASK), 20, 0, 0))
         Assert.True(ticket > 0)
         WaitFor(Function() Row(ticket) IsNot Nothing)
         Return ticket
@@ -159,53 +275,76 @@ Public Class TradingScreensTests
 
     ''' <summary>Clicks the row command of the trade's row in the open-positions grid.</summary>
     Private Sub ClickCommand(ticket As Integer, column As String)
-        ClickCell(OpenGrid(), Row(ticket), OpenGrid().Columns(column).Index)
+        WhileTheSessionStandsStill(Sub()
+                                       WaitFor(Function() Row(ticket) IsNot Nothing)
+                                       ClickCell(OpenGrid(), Row(ticket), OpenGrid().Columns(column).Index)
+                                   End Sub)
         Application.DoEvents()
     End Sub
 
-    Private Function OpenTickets() As List(Of Integer)
-        Dim tickets As New List(Of Integer)
-        For i = 0 To terminal.OrdersTotal() - 1
-            If terminal.OrderSelect(i, SelectMode.BY_POS, PoolMode.TRADES) Then tickets.Add(terminal.OrderTicket())
-        Next
-        Return tickets
+    ''' <summary>
+    ''' A call at the terminal while the session's loop stands still: the terminal keeps one
+    ''' selected order for all its clients, so the test's reads must not interleave the session's.
+    ''' </summary>
+    Private Function AtTerminal(Of T)(read As Func(Of MetaTrader, T)) As T
+        Dim result As T
+        WhileTheSessionStandsStill(Sub() result = read(terminal))
+        Return result
     End Function
 
-    Private Function Selected(ticket As Integer) As MetaTrader
-        Assert.True(terminal.OrderSelect(ticket, SelectMode.BY_TICKET, PoolMode.TRADES))
-        Return terminal
+    Private Function OpenTickets() As List(Of Integer)
+        Return AtTerminal(Function(mt) Enumerable.Range(0, mt.OrdersTotal()).Where(Function(i) mt.OrderSelect(i, SelectMode.BY_POS, PoolMode.TRADES)).Select(Function(i) mt.OrderTicket()).ToList())
+    End Function
+
+    ''' <summary>A field of the open order with this ticket.</summary>
+    Private Function Order(Of T)(ticket As Integer, read As Func(Of MetaTrader, T)) As T
+        Return AtTerminal(Function(mt)
+                              Assert.True(mt.OrderSelect(ticket, SelectMode.BY_TICKET, PoolMode.TRADES))
+                              Return read(mt)
+                          End Function)
     End Function
 
     Private Function Lots(ticket As Integer) As Double
-        Return Selected(ticket).OrderLots()
+        Return Order(ticket, Function(mt) mt.OrderLots())
     End Function
 
     Private Function OpenPrice(ticket As Integer) As Double
-        Return Selected(ticket).OrderOpenPrice()
+        Return Order(ticket, Function(mt) mt.OrderOpenPrice())
     End Function
 
     Private Function StopLoss(ticket As Integer) As Double
-        Return Selected(ticket).OrderStopLoss()
+        Return Order(ticket, Function(mt) mt.OrderStopLoss())
     End Function
 
     Private Function TakeProfit(ticket As Integer) As Double
-        Return Selected(ticket).OrderTakeProfit()
+        Return Order(ticket, Function(mt) mt.OrderTakeProfit())
     End Function
 
     ''' <summary>
     ''' Answers the next dialog of type T (a timer on the UI thread runs inside its modal loop):
     ''' fills it, then clicks its button.
     ''' </summary>
-    Private Shared Sub Answer(Of T As Form)(fill As Action(Of T), Optional button As String = "OK")
+    Private Shared Sub Answer(Of T As Form)(fill As Action(Of T), Optional button As String = "OK", Optional typeName As String = Nothing)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                   Dim dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (typeName Is Nothing OrElse f.GetType().Name = typeName))
                                    If dialog Is Nothing Then Return
                                    timer.Dispose()
-                                   fill(dialog)
-                                   All(dialog).OfType(Of Button)().First(Function(b) b.Text = button).PerformClick()
+                                   If fill IsNot Nothing Then fill(dialog)
+                                   All(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
                                End Sub
         timer.Start()
+    End Sub
+
+    ''' <summary>A click on a ribbon or menu element (RadItem.OnClick, as its ToolStrip item raises it).</summary>
+    Private Shared Sub Press(element As Object)
+        GetType(Telerik.WinControls.RadItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(element, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Makes the trade's row the selected one (a right click on it does).</summary>
+    Private Sub SelectRow(ticket As Integer)
+        OpenGrid().CurrentCell = Row(ticket).Cells(0)
     End Sub
 
     Private Shared Sub SetNumber(owner As Object, name As String, value As Double)
