@@ -128,9 +128,9 @@ Partial Public Class frmMain
             ' cube mode
             If Settings.Instance.CubeMode = 1 Then
                 ' A CubeMode other than 1 or 2 leaves both mode buttons as they were.
-                Me.rdoFlags.ToggleState = ToggleState.On
-            ElseIf Settings.Instance.CubeMode = 2 Then
                 Me.rdoText.ToggleState = ToggleState.On
+            ElseIf Settings.Instance.CubeMode = 2 Then
+                Me.rdoFlags.ToggleState = ToggleState.On
             End If
 
             If Settings.Instance.OCOIsOn Then

@@ -84,7 +84,7 @@ Partial Public Class frmMain
             Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkPip_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultTP.ToggleStateChanged, btnEditDefaultTP.Click
+    Private Sub chkPip_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultTP.ToggleStateChanged
         If TRIAL Then Exit Sub
         Try
             If chkUseDefaultTP.IsChecked = False Then
@@ -107,7 +107,7 @@ Partial Public Class frmMain
             Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub chkSL_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultStopLoss.ToggleStateChanged, btnEditDefaultStopLoss.Click
+    Private Sub chkSL_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkUseDefaultStopLoss.ToggleStateChanged
         If TRIAL Then Exit Sub
         Try
             If chkUseDefaultStopLoss.IsChecked = False Then
@@ -204,11 +204,11 @@ Partial Public Class frmMain
             Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub cmbShowPeriode_ToggleStateChanged(sender As Object, e As EventArgs) Handles rdoFlags.ToggleStateChanged
+    Private Sub cmbShowPeriode_ToggleStateChanged(sender As Object, e As EventArgs) Handles rdoText.ToggleStateChanged
         Try
             ' Both cube options raise this event on every change; only the one now checked writes,
-            ' so CubeMode 1 goes with show and 2 with hide.
-            If rdoFlags.ToggleState = Enumerations.ToggleState.On Then
+            ' so CubeMode 1 (prices as text) goes with show and 2 (flags) with hide.
+            If rdoText.ToggleState = Enumerations.ToggleState.On Then
                 Settings.Instance.CubeMode = 1
                 UC_ManualTrading1.SetupViewMode()
             End If
@@ -216,9 +216,9 @@ Partial Public Class frmMain
             Log.Instance.LogError(ex, "", "")
         End Try
     End Sub
-    Private Sub cmbHidePeriode_ToggleStateChanged(sender As Object, e As EventArgs) Handles rdoText.ToggleStateChanged
+    Private Sub cmbHidePeriode_ToggleStateChanged(sender As Object, e As EventArgs) Handles rdoFlags.ToggleStateChanged
         Try
-            If rdoText.ToggleState = Enumerations.ToggleState.On Then
+            If rdoFlags.ToggleState = Enumerations.ToggleState.On Then
                 Settings.Instance.CubeMode = 2
                 UC_ManualTrading1.SetupViewMode()
             End If

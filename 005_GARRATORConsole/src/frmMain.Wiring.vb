@@ -110,12 +110,40 @@ Partial Public Class frmMain
         selectInstanceForm.Show(Me)
     End Sub
 
+    ''' <summary>The session opens the order (an OpenTradeAction), then sets its stop loss and take profit.</summary>
     Private Sub UC_ManualTrading1_PlaceOrder(NewOrder As Order) Handles UC_ManualTrading1.PlaceOrder
-        TradeActionsManager.Instance.Enqueue(New OpenTradeAction(RootManager.Instance.DataManager.MetaTrader, NewOrder))
+        RootManager.Instance.DataManager.OpenOrder(NewOrder)
     End Sub
 
     Private Sub chkEnable1ClickTrading_ToggleStateChanged(sender As Object, args As StateChangedEventArgs) Handles chkEnable1ClickTrading.ToggleStateChanged
         If buttonsEnabled Then UseOneClickTrading = (args.ToggleState = Enumerations.ToggleState.On)
+    End Sub
+
+    ''' <summary>"Set" stores the default stop loss typed beside it, in pips.</summary>
+    Private Sub btnEditDefaultStopLoss_Click(sender As Object, e As EventArgs) Handles btnEditDefaultStopLoss.Click
+        Dim pips As Integer
+        If Not Integer.TryParse(txtDefaultStopLoss.Text, pips) Then
+            MessageBox.Show(Me, "The number format is not valid.")
+            Return
+        End If
+        Settings.Instance.DefaultSLPips = pips
+        Settings.Save()
+    End Sub
+
+    ''' <summary>"Set" stores the default take profit typed beside it, in pips.</summary>
+    Private Sub btnEditDefaultTP_Click(sender As Object, e As EventArgs) Handles btnEditDefaultTP.Click
+        Dim pips As Integer
+        If Not Integer.TryParse(txtDefaultTPPipsValue.Text, pips) Then
+            MessageBox.Show(Me, "The number format is not valid.")
+            Return
+        End If
+        Settings.Instance.DefaultTPPips = pips
+        Settings.Save()
+    End Sub
+
+    ''' <summary>A profile added on the Trade Manager panel joins the default-manager menu.</summary>
+    Private Sub UC_TradeManagers1_TradeManagerAdded() Handles UC_TradeManagers1.TradeManagerAdded
+        FillDefaultManagerCombo()
     End Sub
 
     Private Sub rdoOCOOn_ToggleStateChanged(sender As Object, args As StateChangedEventArgs) Handles rdoOCOOn.ToggleStateChanged

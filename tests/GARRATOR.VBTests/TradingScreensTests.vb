@@ -40,6 +40,8 @@ Public Class TradingScreensTests
             SyncManager.Init(sync)
         End If
         MtConnectionManager.Init()
+        ' The cubes show the symbols of the symbols file (frmSymbols edits it).
+        Globals.SaveSymbols(New List(Of String) From {"EURUSD", "GBPUSD", "USDJPY"})
         Settings.Instance.Username = RestApiServerFixture.Email
         Settings.Instance.Password = RestApiServerFixture.Password
         form = New frmMain()
@@ -75,6 +77,11 @@ Public Class TradingScreensTests
             other.Dispose()
         Next
         RemoveHandler Application.ThreadException, AddressOf UIFault
+        ' The settings the tests change go back to their defaults.
+        With Settings.Instance
+            .UseDefaultSL = False : .UseDefaultTP = False : .DefaultSLPips = 0 : .DefaultTPPips = 0
+            .DefaultManager = "" : .UseDefaultManagerManualTrades = False : .DefaultOneClickLotSize = 0.1 : .CubeMode = 1
+        End With
         For Each ticket In OpenTickets()
             terminal.OrderSelect(ticket, SelectMode.BY_TICKET)
             If terminal.OrderType() <= Op.SELL Then terminal.OrderClose(ticket, terminal.OrderLots(), terminal.OrderClosePrice(), 20) Else terminal.OrderDelete(ticket)
@@ -255,6 +262,206 @@ Public Class TradingScreensTests
 
 #End Region
 
+#Region "1-click cubes and the New Trade form"
+
+    <Fact>
+    Public Sub Cubes_OnePerSymbol_ShowTheTerminalsQuotes()
+        Assert.Equal({"EURUSD", "GBPUSD", "USDJPY"}, Cubes().Select(Function(c) c.Symbol).ToArray())
+        Dim bid = Math.Round(fixture.Bid("USDJPY") + 0.07, 3)
+        fixture.Quote("USDJPY", bid)
+        WaitFor(Function() CType(Field(Cube("USDJPY"), "radbtnSell"), Button).Text = bid.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub BuyButton_OpensAMarketOrderOfTheCubesLots()
+        Dim pound = Cube("GBPUSD")
+        CType(Field(pound, "txtLotSize"), TextBox).Text = "0.3"
+        WaitFor(Function() CType(Field(pound, "radbtnBuy"), Button).Text <> "")
+        ClickControl(Field(pound, "radbtnBuy"))
+        WaitFor(Function() OpenTickets().Count = 1)
+        Dim ticket = OpenTickets()(0)
+        Assert.Equal(Op.BUY, Order(ticket, Function(mt) mt.OrderType()))
+        Assert.Equal("GBPUSD", Order(ticket, Function(mt) mt.OrderSymbol()))
+        Assert.Equal(0.3, Lots(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub PlusButton_NewTradeForm_OpensAMarketOrderWithItsStopAndTarget()
+        Dim dialog = NewTradeFrom("EURUSD")
+        Dim bid = fixture.Bid("EURUSD")
+        SetText(dialog, "txtStopLoss", Math.Round(bid - 40 * Pip, 5))
+        SetText(dialog, "txtTakeProfit", Math.Round(bid + 80 * Pip, 5))
+        ClickControl(Field(dialog, "btnSubmit"))
+        WaitFor(Function() OpenTickets().Count = 1)
+        Dim ticket = OpenTickets()(0)
+        Assert.Equal(Op.BUY, Order(ticket, Function(mt) mt.OrderType()))
+        Assert.Equal(Math.Round(bid - 40 * Pip, 5), StopLoss(ticket), 5)
+        Assert.Equal(Math.Round(bid + 80 * Pip, 5), TakeProfit(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub NewTradeForm_PendingOrder_IsPlacedThePipsChosenFromTheMarket()
+        Dim dialog = NewTradeFrom("EURUSD")
+        Dim ask = terminal.MarketInfo("EURUSD", InfoMode.ASK)
+        CType(Field(dialog, "rdoBuyStop"), RadRadioButton).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        CType(Field(dialog, "cboPendingPips"), ComboBox).Text = "25"
+        ClickControl(Field(dialog, "btnSubmit"))
+        WaitFor(Function() OpenTickets().Count = 1)
+        Dim ticket = OpenTickets()(0)
+        Assert.Equal(Op.BUYSTOP, Order(ticket, Function(mt) mt.OrderType()))
+        Assert.Equal(ask + 25 * Pip, OpenPrice(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub NewTradeForm_SizedByRisk_OpensTheLotsThatRiskThatShareOfTheBalanceAtTheStop()
+        Dim dialog = NewTradeFrom("EURUSD")
+        CType(Field(dialog, "cboStopLossPips"), ComboBox).Text = "50"
+        CType(Field(dialog, "rdoRisk"), RadRadioButton).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        CType(Field(dialog, "numRisk"), NumericUpDown).Value = 2
+        ' 2% of the balance lost over 50 pips, a pip of one lot of EURUSD being worth 10 USD.
+        Dim expected = Math.Round(terminal.AccountBalance() * 0.02 / 50 / 10, 2)
+        Assert.Equal(expected, CDbl(CType(Field(dialog, "txtLotSize"), TextBox).Text), 5)
+        ClickControl(Field(dialog, "btnSubmit"))
+        WaitFor(Function() OpenTickets().Count = 1)
+        Assert.Equal(expected, Lots(OpenTickets()(0)), 5)
+    End Sub
+
+#End Region
+
+#Region "Trade-manager profiles"
+
+    <Fact>
+    Public Sub TradeManagersPanel_AddsEditsAndDeletesAProfile()
+        Dim panel = Field(form, "UC_TradeManagers1")
+        Answer(Of frmTradeManager)(Sub(d)
+                                       SetText(d, "txtProfileName", "ScreensAdd")
+                                       CType(Field(d, "chkBE"), CheckBox).Checked = True
+                                       SetText(d, "txtBEPips", 12)
+                                   End Sub, "Submit")
+        ClickControl(Field(panel, "btnAddManagerProfile"))
+        Assert.Equal(12, Globals.GetTradeManagerProfileByName("ScreensAdd").BEAtPips)
+        Dim profiles = Grid(panel, "RG_ManagerProfiles")
+        Dim listed = Function() Rows(profiles).SingleOrDefault(Function(r) CType(r.DataBoundItem, TradeManager).ProfileName = "ScreensAdd")
+        Answer(Of frmTradeManager)(Sub(d) SetText(d, "txtBEPips", 15), "Submit")
+        ClickCell(profiles, listed(), profiles.Columns("EditColumn").Index)
+        Assert.Equal(15, Globals.GetTradeManagerProfileByName("ScreensAdd").BEAtPips)
+        Answer(Of Form)(Nothing, "Yes", "MessageBoxForm")
+        ClickCell(profiles, listed(), profiles.Columns("DeleteColumn").Index)
+        Assert.Null(listed())
+        Assert.Equal(0, Globals.GetTradeManagerProfileByName("ScreensAdd").BEAtPips)
+    End Sub
+
+    <Fact>
+    Public Sub ProfileChosenForATrade_SplitsItsLotsOverTheTargets_NeverBelowTheMinimumLot()
+        Globals.SaveTradeManagerProfile(New TradeManager With {.ProfileName = "ScreensSplit", .UseTP1 = True, .TP1PipsUpTrigger = 20, .TP1LotPercentage = 50,
+                                        .UseTP2 = True, .TP2PipsUpTrigger = 40, .TP2LotPercentage = 30, .UseTP3 = True, .TP3PipsUpTrigger = 60, .TP3LotPercentage = 20})
+        Try
+            Dim ticket = Buy("EURUSD", 0.03)
+            Answer(Of frmTradeManager)(Sub(d)
+                                           Dim profiles = CType(Field(d, "cboProfile"), ComboBox)
+                                           profiles.SelectedItem = profiles.Items.Cast(Of TradeManager)().Single(Function(m) m.ProfileName = "ScreensSplit")
+                                           GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(profiles, {EventArgs.Empty})
+                                       End Sub, "Submit")
+            ClickCommand(ticket, "colTradeManager")
+            ' 0.03 lots: half rounds up to 0.02, 30% (0.009) is raised to the minimum lot 0.01, nothing is left for 20%.
+            Dim manager = CType(Row(ticket).DataBoundItem, Trade).Manager
+            Assert.Equal({0.02, 0.01, 0.0}, {manager.TP1LotSize, manager.TP2LotSize, manager.TP3LotSize})
+            Assert.Equal({True, True, False}, {manager.UseTP1, manager.UseTP2, manager.UseTP3})
+        Finally
+            Globals.DeleteTradeManager("ScreensSplit")
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Ribbon"
+
+    <Fact>
+    Public Sub OneClickLots_EditedInTheRibbon_AreStoredAndSetOnEveryCube()
+        Press(Field(form, "btnEdit1ClickLotSize"))
+        SetText(form, "txt1ClickLots", 0.25)
+        Press(Field(form, "btnEdit1ClickLotSize"))
+        Assert.Equal(0.25, Settings.Instance.DefaultOneClickLotSize)
+        Assert.All(Cubes(), Sub(c) Assert.Equal(0.25.ToString(), CType(Field(c, "txtLotSize"), TextBox).Text))
+    End Sub
+
+    <Fact>
+    Public Sub DefaultStopLossAndTakeProfit_SetInTheRibbon_AreGivenToANewTrade()
+        CType(Field(form, "chkUseDefaultStopLoss"), RadCheckBoxElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        SetText(form, "txtDefaultStopLoss", 25)
+        Press(Field(form, "btnEditDefaultStopLoss"))
+        CType(Field(form, "chkUseDefaultTP"), RadCheckBoxElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        SetText(form, "txtDefaultTPPipsValue", 50)
+        Press(Field(form, "btnEditDefaultTP"))
+        Assert.Equal({25, 50}, {Settings.Instance.DefaultSLPips, Settings.Instance.DefaultTPPips})
+        Dim ticket = Buy("EURUSD", 0.1)
+        WaitFor(Function() TakeProfit(ticket) > 0)
+        Assert.Equal(OpenPrice(ticket) - 25 * Pip, StopLoss(ticket), 5)
+        Assert.Equal(OpenPrice(ticket) + 50 * Pip, TakeProfit(ticket), 5)
+    End Sub
+
+    <Fact>
+    Public Sub CubeMode_FlagsOrText_IsStoredAndShownByTheCubes()
+        CType(Field(form, "rdoFlags"), RadRadioButtonElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        Assert.Equal(2, Settings.Instance.CubeMode)
+        Assert.Equal(Telerik.WinControls.DisplayStyle.Image, CType(Field(Cube("EURUSD"), "radbtnBuy"), RadButton).DisplayStyle)
+        CType(Field(form, "rdoText"), RadRadioButtonElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        Assert.Equal(1, Settings.Instance.CubeMode)
+        Assert.Equal(Telerik.WinControls.DisplayStyle.Text, CType(Field(Cube("EURUSD"), "radbtnBuy"), RadButton).DisplayStyle)
+    End Sub
+
+    <Fact>
+    Public Sub EditMandate_StoresTheTriggersOfItsForm()
+        Press(Field(form, "btnEditMandate1"))
+        Dim mandate = Application.OpenForms.OfType(Of frmMandateNew)().Single()
+        SetNumber(mandate, "numLossTrigger", 5)
+        CType(Field(mandate, "chkLossPartial"), CheckBox).Checked = True
+        SetNumber(mandate, "numLossPercent", 50)
+        SetNumber(mandate, "numProfitTrigger", 8)
+        ClickControl(Field(mandate, "btnSave"))
+        Assert.Equal({5.0, 50.0, 8.0}, {Settings.Instance.FloatingLossPercentTrigger, Settings.Instance.FloatingLossClosePartialPercent, Settings.Instance.FloatingProfitPercentTrigger})
+        Assert.True(Settings.Instance.FloatingLossUseClosePartial)
+        Assert.False(mandate.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub DefaultManager_ChosenInTheRibbon_ManagesNewManualTrades()
+        Dim panel = Field(form, "UC_TradeManagers1")
+        Answer(Of frmTradeManager)(Sub(d)
+                                       SetText(d, "txtProfileName", "ScreensDefault")
+                                       CType(Field(d, "chkBE"), CheckBox).Checked = True
+                                       SetText(d, "txtBEPips", 10)
+                                   End Sub, "Submit")
+        ClickControl(Field(panel, "btnAddManagerProfile"))
+        Try
+            Dim menu = CType(Field(form, "ddbManagerName"), RadDropDownButtonElement)
+            Press(menu.Items.Single(Function(i) i.Text = "ScreensDefault"))
+            CType(Field(form, "chkUseDefaultManagerManualTrades"), RadCheckBoxElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+            Assert.Equal("ScreensDefault", Settings.Instance.DefaultManager)
+            ' The session gives a new manual trade a manager made from the default profile (whose
+            ' file name comes from hidden strings, so its levels stay empty here).
+            Dim ticket = Buy("EURUSD", 0.2)
+            WaitFor(Function() CType(Row(ticket).DataBoundItem, Trade).Manager IsNot Nothing)
+        Finally
+            Globals.DeleteTradeManager("ScreensDefault")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CloseAll_AsksFirst_AndClosesEveryTradeOnYes()
+        Buy("EURUSD", 0.1)
+        Buy("GBPUSD", 0.1)
+        Answer(Of Form)(Nothing, "No", "MessageBoxForm")
+        Press(Field(form, "btnCloseAllTrades"))
+        Thread.Sleep(1000)
+        Assert.Equal(2, OpenTickets().Count)
+        Answer(Of Form)(Nothing, "Yes", "MessageBoxForm")
+        Press(Field(form, "btnCloseAllTrades"))
+        WaitFor(Function() OpenTickets().Count = 0)
+    End Sub
+
+#End Region
+
 #Region "Helpers"
 
     ''' <summary>A market buy at the terminal, once the open-positions grid lists it.</summary>
@@ -345,6 +552,36 @@ Public Class TradingScreensTests
     ''' <summary>Makes the trade's row the selected one (a right click on it does).</summary>
     Private Sub SelectRow(ticket As Integer)
         OpenGrid().CurrentCell = Row(ticket).Cells(0)
+    End Sub
+
+    Private Function Cubes() As List(Of UC_ManuTrader)
+        Return CType(Field(form, "UC_ManualTrading1"), Control).Controls.OfType(Of UC_ManuTrader)().ToList()
+    End Function
+
+    Private Function Cube(symbol As String) As UC_ManuTrader
+        Return Cubes().Single(Function(c) c.Symbol = symbol)
+    End Function
+
+    ''' <summary>The New Trade form the cube's "+" (buy) opens, once it shows the quote.</summary>
+    Private Function NewTradeFrom(symbol As String) As frmNewTrade
+        ClickControl(Field(Cube(symbol), "RadBtnRight"))
+        Dim dialog As frmNewTrade = Nothing
+        WaitFor(Function()
+                    dialog = Application.OpenForms.OfType(Of frmNewTrade)().FirstOrDefault(Function(f) f.Visible)
+                    Return dialog IsNot Nothing AndAlso CType(Field(dialog, "txtAsk"), TextBox).Text <> ""
+                End Function)
+        Return dialog
+    End Function
+
+    ''' <summary>A click on a control (Control.OnClick, as a mouse click raises it).</summary>
+    Private Shared Sub ClickControl(control As Object)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types a value into a text box or a ribbon text element.</summary>
+    Private Shared Sub SetText(owner As Object, name As String, value As Object)
+        CallByName(Field(owner, name), "Text", CallType.Let, Convert.ToString(value, Globalization.CultureInfo.CurrentCulture))
     End Sub
 
     Private Shared Sub SetNumber(owner As Object, name As String, value As Double)
