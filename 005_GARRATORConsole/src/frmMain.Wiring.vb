@@ -99,7 +99,7 @@ Partial Public Class frmMain
             Case enMainFormPanel.Logging : target = pnlLog
             Case enMainFormPanel.News : target = pnlNews
             Case enMainFormPanel.MYMYFX : target = pnlMYMYFX
-            Case enMainFormPanel.Help : target = pnlHelp
+            Case enMainFormPanel.Help, enMainFormPanel.License : target = pnlHelp : UC_LicenseDetails1.Initialise()
         End Select
         If target IsNot Nothing Then target.BringToFront()
     End Sub
@@ -146,11 +146,24 @@ Partial Public Class frmMain
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The saved symbols, checked against the terminal's symbols while a session runs (without one,
+    ''' against themselves); a saved change rebuilds the cubes.
+    ''' </summary>
     Private Sub btnEditSymbols_Click(sender As Object, e As EventArgs) Handles btnEditSymbols.Click
+        Dim dm = RootManager.Instance.DataManager
         Using frm As New frmSymbols()
-            frm.ShowDialog(Me)
+            frm.SupportedSymbols = If(dm IsNot Nothing, dm.GetSupportedSymbols(), Globals.GetSymbols())
+            frm.PreLoadSymbols(Globals.GetSymbols())
+            If frm.ShowDialog(Me) <> DialogResult.Yes OrElse Not frm.SymbolsChanged Then Return
         End Using
         UC_ManualTrading1.Symbols = Globals.GetSymbols()
+        If dm IsNot Nothing Then UC_ManualTrading1.Stop() : UC_ManualTrading1.Start()
+    End Sub
+
+    ''' <summary>The sites are the lines of Websites.xml ("name,URL"): the tabs are built again from it.</summary>
+    Private Sub btnEditWebsites_Click(sender As Object, e As EventArgs) Handles btnEditWebsites.Click
+        UC_Websites1.Initialise()
     End Sub
 
     ''' <summary>Brings the window back from the tray (Form1_Resize hides it when minimised).</summary>
@@ -207,6 +220,7 @@ Partial Public Class frmMain
         RadLabelElement5.Text = account.AccountNumber.ToString()
         RadLabelElement6.Text = account.AccountCompany
         RadLabelElement7.Text = CurrentAccountType
+        UC_AccountsTree1.Initialise(account.AccountName, account.AccountNumber, account.AccountCompany, account.IsDemo)
         ' The P2P server says whether the account may be used and which broker sites to show.
         If mIsConnected Then
             Dim notifier As New GARRATOR.P2P.clsAccountConnectedNotifier(MyRemoteSender, account.AccountNumber.ToString(), account.IsDemo, account.AccountCompany)

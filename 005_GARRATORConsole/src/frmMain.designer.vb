@@ -4,6 +4,9 @@ Partial Class frmMain
     Friend WithEvents RadRibbonFormBehavior1 As Telerik.WinControls.UI.RadRibbonFormBehavior
     Friend WithEvents UC_AccountSummary1 As UC_AccountSummary
     Friend WithEvents UC_LogGrid1 As UC_LogGrid
+    Friend WithEvents UCLogGridDB1 As UCLogGridDB
+    Friend WithEvents UC_AccountsTree1 As UC_AccountsTree
+    Friend WithEvents UC_LicenseDetails1 As UC_LicenseDetails
     Friend WithEvents pnlNews As System.Windows.Forms.Panel
     Friend WithEvents UC_Websites1 As UC_Websites
     Friend WithEvents webHelp As System.Windows.Forms.WebBrowser
@@ -290,7 +293,8 @@ Partial Class frmMain
         Me.pnlBarMain = New Telerik.WinControls.UI.RadPageView() With {.Dock = DockStyle.Fill}
         Me.pageAccountSummary = New Telerik.WinControls.UI.RadPageViewPage() With {.Text = "Account"}
         Me.UC_AccountSummary1 = New UC_AccountSummary() With {.Dock = DockStyle.Fill}
-        Me.pageAccountSummary.Controls.Add(Me.UC_AccountSummary1)
+        Me.UC_AccountsTree1 = New UC_AccountsTree() With {.Dock = DockStyle.Top, .Height = 110}
+        Me.pageAccountSummary.Controls.AddRange(New Control() {Me.UC_AccountSummary1, Me.UC_AccountsTree1})
         Me.pageFirends = New Telerik.WinControls.UI.RadPageViewPage() With {.Text = "Friends"}
         Me.tableFriends = New System.Windows.Forms.TableLayoutPanel() With {.Dock = DockStyle.Fill, .ColumnCount = 1, .RowCount = 3}
         Me.tableFriends.RowStyles.Add(New RowStyle(SizeType.AutoSize))
@@ -342,7 +346,8 @@ Partial Class frmMain
         Me.pnlTradeManager.Controls.Add(Me.UC_TradeManagers1)
         Me.pnlLog = New Telerik.WinControls.UI.RadPanel() With {.Dock = DockStyle.Fill}
         Me.UC_LogGrid1 = New UC_LogGrid() With {.Dock = DockStyle.Fill}
-        Me.pnlLog.Controls.Add(Me.UC_LogGrid1)
+        Me.UCLogGridDB1 = New UCLogGridDB() With {.Dock = DockStyle.Bottom}
+        Me.pnlLog.Controls.AddRange(New Control() {Me.UC_LogGrid1, Me.UCLogGridDB1})
         Me.pnlNews = New System.Windows.Forms.Panel() With {.Dock = DockStyle.Fill}
         Me.UC_Websites1 = New UC_Websites() With {.Dock = DockStyle.Fill}
         Me.pnlNews.Controls.Add(Me.UC_Websites1)
@@ -351,7 +356,8 @@ Partial Class frmMain
         Me.pnlMYMYFX.Controls.Add(Me.webGARRATOR)
         Me.pnlHelp = New Telerik.WinControls.UI.RadPanel() With {.Dock = DockStyle.Fill}
         Me.webHelp = New System.Windows.Forms.WebBrowser() With {.Dock = DockStyle.Fill}
-        Me.pnlHelp.Controls.Add(Me.webHelp)
+        Me.UC_LicenseDetails1 = New UC_LicenseDetails() With {.Dock = DockStyle.Top}
+        Me.pnlHelp.Controls.AddRange(New Control() {Me.webHelp, Me.UC_LicenseDetails1})
         Me.UC_AccountGrid1 = New GARRATOR.Console.UC_AccountGrid() With {.Dock = DockStyle.Fill}
 
         ' Split: side bar | (panels over account grid)
