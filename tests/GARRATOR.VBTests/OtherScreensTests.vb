@@ -85,6 +85,26 @@ Public Class OtherScreensTests
     End Sub
 
     <Fact>
+    Public Sub EditSymbols_WithoutASession_MovesAndOrdersTheSavedSymbols()
+        File.WriteAllLines(Paths.SymbolsFile, {"EURUSD", "GBPUSD"})
+        OpenMainWindow()
+        WhenShown(Of frmSymbols)(Sub(form)
+                                      Dim chosen = Member(Of ListBox)(form, "lstSymbols")
+                                      Assert.Empty(Member(Of ListBox)(form, "lstAvailableSymbols").Items) ' nothing to check against
+                                      chosen.SelectedItem = "GBPUSD"
+                                      Member(Of RadButton)(form, "btnSymbolUp").PerformClick()
+                                      chosen.ClearSelected() ' a click selects only the clicked symbol
+                                      chosen.SelectedItem = "EURUSD"
+                                      Member(Of RadButton)(form, "btnSendBackToAvailable").PerformClick()
+                                      Member(Of RadTextBox)(form, "txtAddSymbol").Text = "usdjpy"
+                                      Member(Of RadButton)(form, "btnAdd").PerformClick()
+                                      Member(Of RadButton)(form, "btnSave").PerformClick()
+                                  End Sub)
+        Click(mMain, "btnEditSymbols")
+        Assert.Equal({"GBPUSD", "usdjpy"}, File.ReadAllLines(Paths.SymbolsFile))
+    End Sub
+
+    <Fact>
     Public Sub MT4Setup_OpensItsFirstStep_AndTheScanOfBlankedFoldersFindsNothing()
         OpenMainWindow()
         Dim message As String = Nothing
