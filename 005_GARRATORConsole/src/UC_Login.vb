@@ -6,7 +6,7 @@ Imports GARRATOR.P2P.Server
 ''' The P2P login panel: e-mail and password, signed in through LoginService on the channel and
 ''' message that SetupLogin hands in. A login that succeeds stores the e-mail and password in the
 ''' settings, where the reconnect and LoginNeeded paths read them, and closes a login dialog with
-''' DialogResult Yes.
+''' DialogResult Yes; on the main window it completes the main window's login (LoginComplete).
 ''' </summary>
 Public Class UC_Login
     Inherits System.Windows.Forms.UserControl
@@ -112,6 +112,8 @@ Public Class UC_Login
             If TypeOf _form Is frmP2PLogin Then
                 _form.DialogResult = DialogResult.Yes
                 _form.Close()
+            ElseIf TypeOf _form Is frmMain Then
+                DirectCast(_form, frmMain).LoginComplete = True
             End If
         End If
     End Sub

@@ -73,7 +73,14 @@ Partial Public Class frmMain
                                     .TPPrice = Order.TPPrice
                                 End With
 
-                                TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.OpenTradeAction(RootManager.Instance.DataManager.MetaTrader, NewOrder))
+                                ' The session opens it and, once it is open, reports the followed signal
+                                ' (SignalTradeFollowed). Without a lot size (no stop loss to size the risk
+                                ' on) nothing opens.
+                                If NewOrder.Lots > 0 Then
+                                    RootManager.Instance.DataManager.OpenOrder(NewOrder)
+                                Else
+                                    Log.Instance.LogMessage(LogItemType.P2P, String.Format("P2P signal {0} ({1}) not opened: no lot size follows from its stop loss", P2PSignalID, Order.Symbol))
+                                End If
 
                             Case 2
                                 frmP2PNewTrade = New frmP2PNewTrade
@@ -124,6 +131,8 @@ Partial Public Class frmMain
             Dim acc As Double = RootManager.Instance.DataManager.MetaTrader.AccountBalance()
             Dim margin As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, MetaTraderApi.InfoMode.TICKVALUE)
             Dim psize As Double = (acc * riskPercent) / stopInPips * 0.1 / margin
+            ' A stop loss (or tick value) of 0 sizes nothing: 0 lots rather than an infinite size.
+            If Double.IsInfinity(psize) OrElse Double.IsNaN(psize) Then Return 0
 
             Dim point As Double = RootManager.Instance.DataManager.MetaTrader.MarketInfo(Symbol, MetaTraderApi.InfoMode.LOTSTEP)
             If point = 0.1 Then

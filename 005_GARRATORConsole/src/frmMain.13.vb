@@ -63,9 +63,9 @@ Partial Public Class frmMain
                     End Select
                 End With
 
-                ' The order is queued only after every field is set, so any exception above queues
-                ' nothing.
-                TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.OpenTradeAction(RootManager.Instance.DataManager.MetaTrader, _order))
+                ' The order is placed only after every field is set, so any exception above places
+                ' nothing. The session reports the followed signal once the trade is open.
+                RootManager.Instance.DataManager.OpenOrder(_order)
             End If
         Catch ex As Exception
             Log.Instance.LogError(ex, "", "")
@@ -283,6 +283,7 @@ Partial Public Class frmMain
         Try
             If TypeOf (e) Is frmP2PConfirmSend Then
                 If CType(e, frmP2PConfirmSend).DialogResult = DialogResult.Yes Then
+                    sendOpenSignal(CType(CType(e, frmP2PConfirmSend).Tag, Trade))
                 End If
             End If
         Catch ex As Exception

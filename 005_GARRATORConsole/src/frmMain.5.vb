@@ -62,7 +62,10 @@ Partial Public Class frmMain
 				RootManager.Instance.DataManager.IsAuthenticated = value
 			End If
 			mLoginComplete = value
+			' The P2P session follows the login: connected, then the friends lists are loaded.
+			mIsConnected = value
 			If mLoginComplete Then
+				LoadP2PSession()
 				lblUserName.Text = Settings.Instance.Username
 				mnuLogin.Visibility = ElementVisibility.Hidden
 				lblStatus.Text = ""

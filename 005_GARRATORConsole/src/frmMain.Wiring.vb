@@ -1,6 +1,7 @@
 Imports System.Threading
 Imports GARRATOR.Base
 Imports GARRATOR.Base.TradeActions
+Imports GARRATOR.Base.Data
 Imports GARRATOR.P2P.Server
 Imports Telerik.WinControls
 Imports Telerik.WinControls.UI
@@ -174,6 +175,16 @@ Partial Public Class frmMain
 
     Private Sub WriteErrorLogEntry(ex As Exception, location As String, additionalMessage As String)
         UC_LogGrid1.AddAlert(LogItemType.Error, location & " " & ex.Message)
+        ' While connected, the error goes to the P2P server (the reporter keeps it in a report file
+        ' when that fails); otherwise into a report file, which the session timer sends later.
+        If mIsConnected Then
+            Try
+                Call New GARRATOR.P2P.clsErrorReporter(New LoginService_AsyncProxy(MyMessageSender, MyClient), location, ex, CurrentBroker, additionalMessage, Environment.OSVersion.ToString(), CStr(Environment.WorkingSet), Settings.Instance.Username, My.Application.Info.Version.ToString()).Report()
+                Return
+            Catch refused As System.ComponentModel.LicenseException
+                ' The reporter needs the remoting library's licence; without it the file keeps the error.
+            End Try
+        End If
         Globals.WriteErrorToFile(ex, location, additionalMessage)
     End Sub
 
@@ -279,6 +290,12 @@ Partial Public Class frmMain
 
     Private Sub TradeOpened(trade As Trade)
         UC_LogGrid1.AddAlert(LogItemType.Info, "Opened " & trade.Ticket & " " & trade.Symbol)
+        ' While connected, the user may send the trade to the friends as a trade signal.
+        If mIsConnected Then
+            Dim confirm As New frmP2PConfirmSend With {.Tag = trade}
+            AddHandler confirm.FormClosing, AddressOf SendSignal_Closing
+            confirm.Show(Me)
+        End If
     End Sub
 
     Private Sub TradeStopLossSet(trade As Trade, newStopLoss As Double)
@@ -313,7 +330,35 @@ Partial Public Class frmMain
 
     Private Sub PublishSessionCheckups()
         Dim dm = RootManager.Instance.DataManager
+        If Settings.Instance.PublishClosedTrades Then PublishClosedTrades(dm.Account)
         Call New GARRATOR.Base.Rest.OpenTradesPublisher(dm.Account.AccountNumber, dm.Account.BrokerName, dm.OpenTrades, dm.Account.AccountType, dm.Account.AccountCurrency).Publish()
+    End Sub
+
+    ''' <summary>
+    ''' The account's closed trades in the local database that the REST server has not yet taken go
+    ''' to the P2P and REST servers; those the REST server takes are marked published.
+    ''' </summary>
+    Private Sub PublishClosedTrades(a As MetaTraderAccount)
+        Dim closed As List(Of TicketHistoryEntity)
+        Using db As New GarratorDataContext(Settings.Instance.ConnectionString)
+            closed = db.TicketHistoryEntities.Where(Function(t) t.AccountID = Settings.Instance.ConnectedAccountID).ToList().Where(Function(t) Not t.IsPublished.GetValueOrDefault()).ToList()
+        End Using
+        If closed.Count = 0 Then Return
+        Try
+            Call New GARRATOR.P2P.clsClosedTradePublisher(P2PServer, MyMessageSender, MyClient, a.AccountNumber, a.BrokerName, closed, a.AccountType, a.AccountCurrency).Publish()
+        Catch refused As System.ComponentModel.LicenseException
+            ' The P2P publisher needs the remoting library's licence; the REST server still gets them.
+        End Try
+        Dim rest As New GARRATOR.Base.Rest.ClosedTradesPublisher(a.AccountNumber, a.BrokerName, closed, a.AccountType, a.AccountCurrency)
+        AddHandler rest.ClosedTradesPublished, Sub(tickets)
+                                                   Using db As New GarratorDataContext(Settings.Instance.ConnectionString)
+                                                       For Each row In db.TicketHistoryEntities.Where(Function(t) t.AccountID = Settings.Instance.ConnectedAccountID).ToList()
+                                                           If tickets.Contains(CStr(row.TicketNumber)) Then row.IsPublished = True
+                                                       Next
+                                                       db.SubmitChanges()
+                                                   End Using
+                                               End Sub
+        rest.Publish()
     End Sub
 
 #End Region
@@ -361,6 +406,10 @@ Partial Public Class frmMain
     Private Sub LoadP2PSession()
         LoadPersistanceSessionThread()
         UpdateP2PMenus()
+        ' The heartbeat tells the server once a minute that the session is in use (logout stops it).
+        timerHeartbeat = New System.Timers.Timer(60000)
+        AddHandler timerHeartbeat.Elapsed, Sub(sender, e) MyRemoteSender.BeginTouch(Settings.Instance.Username, Nothing, Nothing)
+        timerHeartbeat.Start()
     End Sub
 
     Private Sub UpdateP2PMenus()

@@ -20,13 +20,18 @@ Public Class P2PServerFixture
     Private ReadOnly mUsers As String = Path.GetTempFileName()
 
     Public Sub New()
+        Me.New({"alice@example.com alice-pw friends=bob@example.com", "bob@example.com bob-pw",
+                "carol@example.com carol-pw friends=dave@example.com", "dave@example.com dave-pw",
+                "erin@example.com erin-pw authorised", "frank@example.com frank-pw", "grace@example.com grace-pw"})
+    End Sub
+
+    ''' <summary>The server with these lines as its users file.</summary>
+    Protected Sub New(aUsers As String())
         Dim root = Path.GetDirectoryName(GetType(P2PServerFixture).Assembly.Location)
         While Not Directory.Exists(Path.Combine(root, "stubs", "P2PServer"))
             root = Path.GetDirectoryName(root)
         End While
-        File.WriteAllLines(mUsers, {"alice@example.com alice-pw friends=bob@example.com", "bob@example.com bob-pw",
-                                    "carol@example.com carol-pw friends=dave@example.com", "dave@example.com dave-pw",
-                                    "erin@example.com erin-pw authorised", "frank@example.com frank-pw", "grace@example.com grace-pw"})
+        File.WriteAllLines(mUsers, aUsers)
         Dim exe = Path.Combine(root, "stubs", "P2PServer", "bin", "Debug", "P2PServer.exe")
         mServer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & mUsers & """ 0") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim line = mServer.StandardOutput.ReadLine()

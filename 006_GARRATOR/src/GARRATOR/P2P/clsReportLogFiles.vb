@@ -38,9 +38,9 @@ Partial Public Class clsReportLogFiles
                 Dim CreationTime As String = Split(FI.Name, erc_LicenseError.eGh4IvgxS(70))(1).Replace(erc_LicenseError.eGh4IvgxS(76), erc_LicenseError.eGh4IvgxS(82)).Replace(erc_LicenseError.eGh4IvgxS(88), "")
                 Dim CreationDateTime As DateTime = CDate(CreationDate & erc_LicenseError.eGh4IvgxS(100) & CreationTime)
                 Dim FileContent As String = IO.File.ReadAllText(FI.FullName)
-                o_Server.BeginReportLogFile(CreationDateTime, FileContent, My.Application.Info.Version.ToString, Nothing, Nothing)
-                ' The file is deleted once the asynchronous send starts, without waiting for the
-                ' server to confirm.
+                o_Server.EndReportLogFile(o_Server.BeginReportLogFile(CreationDateTime, FileContent, My.Application.Info.Version.ToString, Nothing, Nothing))
+                ' The file is deleted once the server has taken it; a failed send throws above and
+                ' keeps it for the next run.
                 FI.Delete()
                 Thread.Sleep(60000)
             Next
