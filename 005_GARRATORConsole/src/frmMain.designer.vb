@@ -82,6 +82,9 @@ Partial Class frmMain
         Me.theme_Win7 = New Telerik.WinControls.Themes.Windows7Theme()
         Me.P2PServerEvents = New RemObjects.SDK.EventReceiver()
         Me.nfiGARRATOR = New System.Windows.Forms.NotifyIcon(Me.components)
+        ' Mono's NotifyIcon(container) does not join the container: added here, the icon leaves the
+        ' tray with the form instead of in a finalizer after the display is gone.
+        Me.components.Add(Me.nfiGARRATOR)
         Me.ilFriends = New System.Windows.Forms.ImageList(Me.components)
 
         ' Ribbon: Home

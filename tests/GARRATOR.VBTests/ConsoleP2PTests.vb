@@ -63,7 +63,7 @@ Public Class ConsoleP2PTests
         Dim formHandle = mForm.Handle
     End Sub
 
-    ''' <summary>Ends the session, the form's P2P connection, reconnect loop and log handlers; the terminal keeps no order.</summary>
+    ''' <summary>Ends the session, the form's P2P login, connection, reconnect loop and log handlers; the terminal keeps no order.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If RootManager.Instance.DataManager IsNot Nothing Then
             RootManager.Instance.DataManager.IsRunning = False
@@ -72,6 +72,8 @@ Public Class ConsoleP2PTests
         For Each ticket In TerminalOrders().Keys
             Close(ticket)
         Next
+        ' Logged out, the form's timers stop calling the server (a later call would log its user in again).
+        If CBool(Member(mForm, "mIsConnected")) Then Click(Member(mForm, "btnRibbonLogout"))
         mForm.GetType().GetField("_bForcedClosing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mForm, True)
         RemoveHandler Log.Instance.MessageLogged, Handler(Of MessageEventLoggedHandler)("WriteLogEntry")
         RemoveHandler Log.Instance.ErrorLogged, Handler(Of ErrorLoggedEventHandler)("WriteErrorLogEntry")
@@ -81,9 +83,6 @@ Public Class ConsoleP2PTests
             other.Dispose()
         Next
         mForm.Dispose()
-        ' Finalizers that touch the display (the tray icon's balloon) run while it is still there.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
     End Sub
 
     Private Function Handler(Of T As Class)(name As String) As T
