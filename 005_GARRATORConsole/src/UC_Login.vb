@@ -6,7 +6,7 @@ Imports GARRATOR.P2P.Server
 ''' The P2P login panel: e-mail and password, signed in through LoginService on the channel and
 ''' message that SetupLogin hands in. A login that succeeds stores the e-mail and password in the
 ''' settings, where the reconnect and LoginNeeded paths read them, and closes a login dialog with
-''' DialogResult Yes.
+''' DialogResult Yes; on the main window it completes the main window's login (LoginComplete).
 ''' </summary>
 Public Class UC_Login
     Inherits System.Windows.Forms.UserControl
@@ -45,16 +45,19 @@ Public Class UC_Login
         Me.txtEmail.Location = New System.Drawing.Point(80, 33)
         Me.txtEmail.Name = "txtEmail"
         Me.txtEmail.Size = New System.Drawing.Size(200, 20)
+        Me.txtEmail.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
         Me.lblPassword.Location = New System.Drawing.Point(8, 62)
         Me.lblPassword.Name = "lblPassword"
         Me.lblPassword.Text = "Password"
         Me.txtPassword.Location = New System.Drawing.Point(80, 59)
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.Size = New System.Drawing.Size(200, 20)
+        Me.txtPassword.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right
         Me.txtPassword.UseSystemPasswordChar = True
         Me.btnLogin.Location = New System.Drawing.Point(180, 88)
         Me.btnLogin.Name = "btnLogin"
         Me.btnLogin.Size = New System.Drawing.Size(100, 24)
+        Me.btnLogin.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Me.btnLogin.Text = "Log in"
         Me.lblStatus.Location = New System.Drawing.Point(8, 120)
         Me.lblStatus.Name = "lblStatus"
@@ -112,6 +115,8 @@ Public Class UC_Login
             If TypeOf _form Is frmP2PLogin Then
                 _form.DialogResult = DialogResult.Yes
                 _form.Close()
+            ElseIf TypeOf _form Is frmMain Then
+                DirectCast(_form, frmMain).LoginComplete = True
             End If
         End If
     End Sub
