@@ -25,7 +25,7 @@ Partial Public Class UC_AccountGrid
         Me.RG_OpenPositions.Columns.AddRange(BoundColumn(New GridViewTextBoxColumn(), "Ticket", "Ticket"),
             BoundColumn(New GridViewTextBoxColumn(), "OpenedDateTime", "Open time"),
             BoundColumn(New GridViewTextBoxColumn(), "Symbol", "Symbol"),
-            BoundColumn(New GridViewTextBoxColumn(), "DirectionString", "Type"),
+            BoundColumn(New GridViewTextBoxColumn(), "Direction", "Type"),
             BoundColumn(New GridViewTextBoxColumn(), "LotSize", "Lots"),
             BoundColumn(New GridViewTextBoxColumn(), "OrderOpenPrice", "Open price"),
             BoundColumn(New GridViewTextBoxColumn(), "CurrentPrice", "Price"),

@@ -42,22 +42,28 @@ Public Class TradingScreensTests
         MtConnectionManager.Init()
         ' The cubes show the symbols of the symbols file (frmSymbols edits it).
         Globals.SaveSymbols(New List(Of String) From {"EURUSD", "GBPUSD", "USDJPY"})
+        ForgetClosedWindows()
         Settings.Instance.Username = RestApiServerFixture.Email
         Settings.Instance.Password = RestApiServerFixture.Password
         form = New frmMain()
-        form.Show()
-        Application.DoEvents()
-        ' The Shown handler opens the account selector; its Select command starts the session.
-        Dim selector As FrmSelectInstance = Nothing
-        Dim ours As Func(Of DataGridViewRow, Boolean) = Function(r) TypeOf r.DataBoundItem Is MT4Gateway AndAlso CType(r.DataBoundItem, MT4Gateway).Port = MT4TradingScreensFixture.Port AndAlso CType(r.DataBoundItem, MT4Gateway).State <> MT4State.None
-        WaitFor(Function()
-                    selector = Application.OpenForms.OfType(Of FrmSelectInstance)().FirstOrDefault()
-                    Return selector IsNot Nothing AndAlso Rows(Grid(selector, "rgAvailableInstances")).Any(ours)
-                End Function)
-        Dim rg = Grid(selector, "rgAvailableInstances")
-        ClickCell(rg, Rows(rg).First(ours), 0)
-        WaitFor(Function() RootManager.Instance.DataManager IsNot Nothing AndAlso RootManager.Instance.DataManager.IsAuthenticated)
-        NetPositionSource().DataSource = Nothing
+        Try
+            form.Show()
+            Application.DoEvents()
+            ' The Shown handler opens the account selector; its Select command starts the session.
+            Dim selector As FrmSelectInstance = Nothing
+            Dim ours As Func(Of DataGridViewRow, Boolean) = Function(r) TypeOf r.DataBoundItem Is MT4Gateway AndAlso CType(r.DataBoundItem, MT4Gateway).Port = MT4TradingScreensFixture.Port AndAlso CType(r.DataBoundItem, MT4Gateway).State <> MT4State.None
+            WaitFor(Function()
+                        selector = Application.OpenForms.OfType(Of FrmSelectInstance)().FirstOrDefault(Function(f) f.Owner Is form)
+                        Return selector IsNot Nothing AndAlso Rows(Grid(selector, "rgAvailableInstances")).Any(ours)
+                    End Function, "the terminal in the account choice")
+            Dim rg = Grid(selector, "rgAvailableInstances")
+            ClickCell(rg, Rows(rg).First(ours), 0)
+            WaitFor(Function() RootManager.Instance.DataManager IsNot Nothing AndAlso RootManager.Instance.DataManager.IsAuthenticated, "REST login")
+            NetPositionSource().DataSource = Nothing
+        Catch
+            Dispose()
+            Throw
+        End Try
     End Sub
 
     ''' <summary>
@@ -76,6 +82,7 @@ Public Class TradingScreensTests
         For Each other In Application.OpenForms.Cast(Of Form)().ToList()
             other.Dispose()
         Next
+        ForgetClosedWindows()
         RemoveHandler Application.ThreadException, AddressOf UIFault
         ' The settings the tests change go back to their defaults.
         With Settings.Instance
@@ -85,6 +92,21 @@ Public Class TradingScreensTests
         For Each ticket In OpenTickets()
             terminal.OrderSelect(ticket, SelectMode.BY_TICKET)
             If terminal.OrderType() <= Op.SELL Then terminal.OrderClose(ticket, terminal.OrderLots(), terminal.OrderClosePrice(), 20) Else terminal.OrderDelete(ticket)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The program has one main window for its life; the tests make one each, and a disposed one
+    ''' would still hear the log and the trade-action queue (its handlers stay on these shared
+    ''' objects): they leave.
+    ''' </summary>
+    Private Shared Sub ForgetClosedWindows()
+        For Each source As Object In {Log.Instance, GARRATOR.Base.TradeActions.TradeActionsManager.Instance}
+            For Each f In source.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
+                Dim handlers = TryCast(f.GetValue(source), [Delegate])
+                If handlers Is Nothing Then Continue For
+                f.SetValue(source, [Delegate].Combine(handlers.GetInvocationList().Where(Function(h) Not (TypeOf h.Target Is Control AndAlso CType(h.Target, Control).IsDisposed)).ToArray()))
+            Next
         Next
     End Sub
 
@@ -598,13 +620,13 @@ Public Class TradingScreensTests
     End Sub
 
     ''' <summary>Pumps the UI until the condition holds (30 s at most).</summary>
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+    Private Shared Sub WaitFor(condition As Func(Of Boolean), Optional what As String = Nothing)
         For i = 0 To 600
             Application.DoEvents()
             If condition() Then Return
             Thread.Sleep(50)
         Next
-        Assert.True(condition())
+        Assert.True(condition(), what)
     End Sub
 
     ''' <summary>A control of a form or user control by its name (the designer's fields are Friend; WithEvents ones are properties).</summary>
