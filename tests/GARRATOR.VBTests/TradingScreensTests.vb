@@ -317,6 +317,7 @@ Public Class TradingScreensTests
         WaitFor(Function() OpenTickets().Count = 1)
         Dim ticket = OpenTickets()(0)
         Assert.Equal(Op.BUY, Order(ticket, Function(mt) mt.OrderType()))
+        WaitFor(Function() TakeProfit(ticket) > 0) ' set once the order is open
         Assert.Equal(Math.Round(bid - 40 * Pip, 5), StopLoss(ticket), 5)
         Assert.Equal(Math.Round(bid + 80 * Pip, 5), TakeProfit(ticket), 5)
     End Sub
