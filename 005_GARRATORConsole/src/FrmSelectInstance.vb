@@ -48,6 +48,14 @@ Public Class FrmSelectInstance
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The gateway list outlives this window: once the window is gone its grid stops listening,
+    ''' or the list's next change would fail in the disposed grid.
+    ''' </summary>
+    Private Sub FrmSelectInstance_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        bndngMT4Clients.DataSource = Nothing
+    End Sub
+
     Private Sub rgAvailableInstances_CommandCellClick(sender As Object, e As EventArgs) Handles rgAvailableInstances.CommandCellClick
         Dim args As GridViewCellEventArgs = TryCast(e, GridViewCellEventArgs)
         Dim selected As MT4Gateway = CType(args.Row.DataBoundItem, MT4Gateway)

@@ -134,6 +134,15 @@ Public Class TradingScreensTests
 #Region "Account grid"
 
     <Fact>
+    Public Sub ClosedAccountChoice_StopsListeningToTheGatewayList()
+        ' The session's account choice has closed; a terminal joining and leaving the shared list
+        ' (as MtConnectionManager commits it) must not fail in its disposed grid.
+        Dim terminal As New MT4Gateway(-1)
+        MtConnectionManager.Instance.Gateways.Add(terminal)
+        MtConnectionManager.Instance.Gateways.Remove(terminal)
+    End Sub
+
+    <Fact>
     Public Sub CloseCommand_ClosesTheTradeAtTheTerminal()
         Dim ticket = Buy("EURUSD", 0.5)
         ClickCommand(ticket, "colClose")
