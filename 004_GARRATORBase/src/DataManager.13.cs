@@ -22,7 +22,8 @@ namespace GARRATOR.Base
         /// <summary>
         /// Brings the open-trade list in line with the terminal: a ticket seen for the first time
         /// joins the list, every listed trade takes the terminal's current figures, and a trade
-        /// the terminal no longer lists leaves the list as closed.
+        /// the terminal no longer lists leaves the list as closed; either change raises the new
+        /// open-positions count.
         /// </summary>
         private void RefreshOpenTrades()
         {
@@ -49,6 +50,8 @@ namespace GARRATOR.Base
                     this.AssignManager(trade, GetOrderComment(this._MetaTrader), symbol);
                     if (this._TradeAdded != null)
                         SyncManager.Instance.BeginInvoke(this._TradeAdded, new object[0]);
+                    if (this.OpenPositionsCountChanged != null)
+                        SyncManager.Instance.BeginInvoke(this.OpenPositionsCountChanged, new object[] { this._ActiveTickets.Count });
                 }
                 // TradeOpened is raised once per trade, and only for a trade opened in the last
                 // minute (not for the trades already open when the session starts).
@@ -78,6 +81,8 @@ namespace GARRATOR.Base
                 this._ActiveTickets.RemoveItemByTicket(closed.Ticket, "the terminal no longer lists it");
                 if (this._TradeClosed != null)
                     SyncManager.Instance.BeginInvoke(this._TradeClosed, new object[] { closed });
+                if (this.OpenPositionsCountChanged != null)
+                    SyncManager.Instance.BeginInvoke(this.OpenPositionsCountChanged, new object[] { this._ActiveTickets.Count });
                 this.OnTradeClosed(closed, (Op)(int)closed.Direction, closePrice);
             }
         }

@@ -124,9 +124,11 @@ namespace GARRATOR.Base
             {
                 // Handler exceptions are caught and logged so a faulty bound control cannot break
                 // a price or state update.
+                // Grids bound to the open trades hear this: raised on the UI thread (SyncManager),
+                // also when RootManager's refresh thread changes the trade.
                 if (_propertyChanged != null)
                 {
-                    _propertyChanged(this, new PropertyChangedEventArgs(info));
+                    SyncManager.Instance.BeginInvoke(_propertyChanged, this, new PropertyChangedEventArgs(info));
                 }
             }
             catch (Exception exception)

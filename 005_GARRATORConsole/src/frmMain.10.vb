@@ -43,6 +43,7 @@ Partial Public Class frmMain
             ' gateway, so one session never keeps two managers.
             If RootManager.Instance.DataManager IsNot Nothing Then
                 RootManager.Instance.DataManager.IsRunning = False
+                RootManager.Instance.DataManager.Disconnect()
             End If
 
             Dim dm = New DataManager(_selectedGateway)
@@ -95,7 +96,7 @@ Partial Public Class frmMain
                 .IsAuthenticated = IsLoggedON
 
                 UC_AccountGrid1.bndngOpenPositions.DataSource = .OpenTrades
-                UC_AccountGrid1.bndgSymbolSummary.DataSource = .SymbolSummary
+                UC_AccountGrid1.bndgSymbolSummary.DataSource = .NewSymbolList
                 UC_AccountGrid1.bndgOCO.DataSource = .OCO
                 UC_ManualTrading1.MetaTrader = .MetaTrader
                 UC_ManualTrading1.Start()

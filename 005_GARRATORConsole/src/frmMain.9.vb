@@ -201,6 +201,7 @@ Partial Public Class frmMain
                     If RootManager.Instance.DataManager IsNot Nothing Then
                         RootManager.Instance.DataManager.IsRunning = False
                         RootManager.Instance.Stop()
+                        RootManager.Instance.DataManager.Disconnect()
                     End If
                     ' A logout failure is swallowed so the shutdown steps below still run.
                     Try

@@ -48,6 +48,19 @@ Namespace Telerik.WinControls.UI
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
+
+        ''' <summary>
+        ''' An index past the image list shows no image, as the Telerik button does (Mono's Button
+        ''' would throw while painting).
+        ''' </summary>
+        Public Shadows Property ImageIndex As Integer
+            Get
+                Return MyBase.ImageIndex
+            End Get
+            Set(value As Integer)
+                MyBase.ImageIndex = If(ImageList IsNot Nothing AndAlso value < ImageList.Images.Count, value, -1)
+            End Set
+        End Property
     End Class
 
     Public Class RadTextBox
