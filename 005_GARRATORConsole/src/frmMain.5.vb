@@ -308,7 +308,8 @@ Partial Public Class frmMain
 					TimerInit()
 					UC_AccountSummary1.SetMetaTrader(Me.ConnectedMT4)
 				Else
-					MsgBox(String.Format("Login failed: {0} ({1})", lb.GetMessage(), lb.Error), MsgBoxStyle.OkOnly)
+					' The box is shown on the UI thread: Mono's X11 driver fails when this thread runs one.
+					BeginInvoke(New Action(Sub() MsgBox(String.Format("Login failed: {0} ({1})", lb.GetMessage(), lb.Error), MsgBoxStyle.OkOnly)))
 				End If
 			Catch mex As GARRATOR.Base.MT4DisconnectedException
 			Catch ex As Exception

@@ -437,6 +437,15 @@ Namespace Telerik.WinControls.UI
         Public ReadOnly Property RootElement As New RootRadElement()
 
         ''' <summary>
+        ''' A disposed grid leaves its list, as the Telerik grid does: Mono's would go on taking the
+        ''' list's changes and paint a window that no longer exists.
+        ''' </summary>
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then DataSource = Nothing
+            MyBase.Dispose(disposing)
+        End Sub
+
+        ''' <summary>
         ''' A bound list's changes raise RowsChanged (Mono adds bound rows without RowsAdded).
         ''' </summary>
         Protected Overrides Sub OnDataSourceChanged(e As EventArgs)

@@ -41,6 +41,7 @@ Public Class ConsoleP2PTests
     Private ReadOnly mServer As ConsoleP2PServerFixture
     Private ReadOnly mForm As frmMain
     Private ReadOnly mTerminal As New MetaTrader(Nothing, MT4Port55559Fixture.TerminalPort)
+    Private ReadOnly mAnswerer As IDisposable = ConsoleTests.AnswerMessageBoxes()
 
     Public Sub New(aServer As ConsoleP2PServerFixture, aTerminal As MT4Port55559Fixture)
         LicenseGrant.Enable()
@@ -83,6 +84,7 @@ Public Class ConsoleP2PTests
             other.Dispose()
         Next
         mForm.Dispose()
+        mAnswerer.Dispose()
     End Sub
 
     Private Function Handler(Of T As Class)(name As String) As T
