@@ -130,7 +130,6 @@ Public Class ConsoleSessionTests
         End If
         MtConnectionManager.Init()
         Dim terminal As New MetaTrader(Nothing, MT4ConsoleTerminalFixture.Port)
-        Assert.True(terminal.OrderSend("EURUSD", Op.BUY, 0.5, terminal.MarketInfo("EURUSD", InfoMode.ASK), 20, 0, 0) > 0)
         ' An exception in the message loop (a grid painted while another thread changes it) fails the test.
         Dim loopFailure As Exception = Nothing
         Dim onLoopFailure As ThreadExceptionEventHandler = Sub(sender, e) loopFailure = e.Exception
@@ -163,6 +162,8 @@ Public Class ConsoleSessionTests
                         End Function)
                 Dim selectColumn = grid.Columns.OfType(Of GridViewCommandColumn)().Single()
                 grid.GetType().GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(selectColumn.Index, row.Index)})
+                ' A trade opened at the terminal during the session joins the grid and the count.
+                Assert.True(terminal.OrderSend("EURUSD", Op.BUY, 0.5, terminal.MarketInfo("EURUSD", InfoMode.ASK), 20, 0, 0) > 0)
 
                 Dim text = Function(name As String) CStr(ConsoleTests.Element(form, name).Text)
                 waitFor(Function() text("lblOpenPositionsCount") = terminal.OrdersTotal().ToString() AndAlso text("RadLabelElement5") <> "" AndAlso priceChanges >= 3)
