@@ -43,6 +43,7 @@ Partial Public Class frmMain
             ' gateway, so one session never keeps two managers.
             If RootManager.Instance.DataManager IsNot Nothing Then
                 RootManager.Instance.DataManager.IsRunning = False
+                RootManager.Instance.DataManager.Disconnect()
             End If
 
             Dim dm = New DataManager(_selectedGateway)
