@@ -308,8 +308,9 @@ Partial Public Class frmMain
 					TimerInit()
 					UC_AccountSummary1.SetMetaTrader(Me.ConnectedMT4)
 				Else
-					' The box is shown on the UI thread: Mono's X11 driver fails when this thread runs one.
-					BeginInvoke(New Action(Sub() MsgBox(String.Format("Login failed: {0} ({1})", lb.GetMessage(), lb.Error), MsgBoxStyle.OkOnly)))
+					' The box is shown on the UI thread (Mono's X11 driver fails when this thread runs one),
+					' unless the window has closed meanwhile.
+					BeginInvoke(New Action(Sub() If Not IsDisposed Then MsgBox(String.Format("Login failed: {0} ({1})", lb.GetMessage(), lb.Error), MsgBoxStyle.OkOnly)))
 				End If
 			Catch mex As GARRATOR.Base.MT4DisconnectedException
 			Catch ex As Exception

@@ -66,6 +66,10 @@ Public Class ConsoleP2PTests
 
     ''' <summary>Ends the session, the form's P2P login, connection, reconnect loop and log handlers; the terminal keeps no order.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Server events still queued (a peer's logout) no longer reach the form; those under way finish.
+        DirectCast(Member(mForm, "P2PServerEvents"), EventReceiver).UnregisterEventHandler(mForm)
+        Dim drained = DateTime.Now.AddMilliseconds(300)
+        WaitFor(Function() DateTime.Now > drained)
         If RootManager.Instance.DataManager IsNot Nothing Then
             RootManager.Instance.DataManager.IsRunning = False
             RootManager.Instance.DataManager = Nothing
@@ -391,7 +395,11 @@ Public Class ConsoleP2PTests
     Public Sub Error_IsReportedToTheServer()
         LogIn("tom")
         Log.Instance.LogError(New Exception("boom"), "P2P test", "more")
-        Assert.StartsWith("(P2P test, ", Pumped(Function() mServer.WaitForCall("tom@example.com: LoginService.ReportError")))
+        ' Errors of the console's own session (another test's terminal gone) may be reported first.
+        Dim report As String
+        Do
+            report = Pumped(Function() mServer.WaitForCall("tom@example.com: LoginService.ReportError"))
+        Loop Until report.StartsWith("(P2P test, ")
     End Sub
 
     <Fact>
