@@ -67,9 +67,10 @@ namespace MT4Terminal
             s.Ask = Math.Round(s.Bid + s.Spread * s.Point, s.Digits);
             int minute = time - time % 60;
             Bar last = s.M1.Count > 0 ? s.M1[s.M1.Count - 1] : null;
+            // Minutes without a tick get flat bars at the last close (the bid for the first bar).
+            double fill = last == null ? s.Bid : last.Close;
             for (int t = last == null ? minute : last.Time + 60; t <= minute; t += 60)
-                s.M1.Add(last = new Bar { Time = t, Open = last == null ? s.Bid : last.Close, High = last == null ? s.Bid : last.Close,
-                    Low = last == null ? s.Bid : last.Close, Close = last == null ? s.Bid : last.Close });
+                s.M1.Add(last = new Bar { Time = t, Open = fill, High = fill, Low = fill, Close = fill });
             last.High = Math.Max(last.High, s.Bid);
             last.Low = Math.Min(last.Low, s.Bid);
             last.Close = s.Bid;

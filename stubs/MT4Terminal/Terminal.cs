@@ -204,7 +204,7 @@ namespace MT4Terminal
                 // History series (count int.MaxValue means all)
                 case RequestType.GetSeries: return SeriesValues(I(0), S(1), I(2), I(3));
                 case RequestType.GetTimeSeries: return SeriesTimes(S(1), I(2), I(3));
-                case RequestType.iBars: return Series(S(0), I(1)) == null ? 0 : Series(S(0), I(1)).Count;
+                case RequestType.iBars: return Series(S(0), I(1))?.Count ?? 0;
                 case RequestType.iBarShift: return BarShift(S(0), I(1), I(2), B(3));
                 case RequestType.iOpen: return BarValue(S(0), I(1), I(2), 0);
                 case RequestType.iLow: return BarValue(S(0), I(1), I(2), 1);

@@ -76,7 +76,6 @@ Public Class SignalServer
   ''' <summary>Answers one request: a reply with the result, or a fault.</summary>
   Public Function Handle(aConnection As ClientConnection, aRequest As BinMessage) As Message
     Dim reply As New BinMessage()
-    Dim outbox As KeyValuePair(Of ClientConnection, Message)()
     SyncLock mLock
       Try
         reply.InitializeResponseMessage(aRequest)
@@ -89,20 +88,23 @@ Public Class SignalServer
         Console.WriteLine("  fault: {0}", ex.Message)
         reply.InitializeExceptionMessage(aRequest, ex.GetType().Name, ex.Message)
       End Try
-      outbox = mOutbox.ToArray()
-      mOutbox.Clear()
     End SyncLock
-    For Each item In outbox
-      item.Key.Send(item.Value)
-    Next
+    SendOutbox()
     Return reply
   End Function
 
   ''' <summary>The connection closed: its session ends.</summary>
   Public Sub Disconnected(aConnection As ClientConnection)
-    Dim outbox As KeyValuePair(Of ClientConnection, Message)()
     SyncLock mLock
       EndSession(aConnection)
+    End SyncLock
+    SendOutbox()
+  End Sub
+
+  ''' <summary>Sends the events queued under the lock, outside it.</summary>
+  Private Sub SendOutbox()
+    Dim outbox As KeyValuePair(Of ClientConnection, Message)()
+    SyncLock mLock
       outbox = mOutbox.ToArray()
       mOutbox.Clear()
     End SyncLock
@@ -129,36 +131,38 @@ Public Class SignalServer
     Return text
   End Function
 
+  ''' <summary>The number of arguments of each method served.</summary>
+  Private Shared ReadOnly ArgumentCounts As New Dictionary(Of String, Integer) From {
+    {"LoginService.Authenticate", 5}, {"LoginService.Logout", 0}, {"LoginService.ReportError", 8},
+    {"P2P_ServerStatus.GetServerHealth", 0},
+    {"IMYFX_P2PService.SendTradeSignal", 6}, {"IMYFX_P2PService.SignalFollow", 6},
+    {"IMYFX_P2PService.AcceptFriend", 3}, {"IMYFX_P2PService.RequestPeer", 2},
+    {"IMYFX_P2PService.GetOnlinePeers", 1}, {"IMYFX_P2PService.GetOfflinePeers", 1},
+    {"IMYFX_P2PService.GetPendingPeers", 1}, {"IMYFX_P2PService.TradeModificationSignal", 5},
+    {"IMYFX_P2PService.CloseTradeSignal", 5}, {"IMYFX_P2PService.RemoveFriend", 2},
+    {"IMYFX_P2PService.SendMessage", 3}, {"IMYFX_P2PService.SendBroadcast", 2},
+    {"IMYFX_P2PService.SendEmail", 4}, {"IMYFX_P2PService.IsUpdateAvailable", 2},
+    {"IMYFX_P2PService.Touch", 1}, {"IMYFX_P2PService.AccountConnected", 3},
+    {"IMYFX_P2PService.ReportLogFile", 3}, {"IMYFX_P2PService.GetBrokerLogo", 2},
+    {"IMYFX_P2PService.AdvertisementTracker", 2},
+    {"P2P_PublicationService.PublishAccountSnapshot", 13}, {"P2P_PublicationService.PublishTrade", 4},
+    {"P2P_PublicationService.PublishClosedTrade", 4}}
+
   ''' <summary>The call's result (Nothing for no value), after the call is recorded on stdout.</summary>
   Private Function Answer(aConnection As ClientConnection, aRequest As BinMessage) As KeyValuePair(Of String, Object)?
     Dim service = aRequest.InterfaceName
     Dim method = aRequest.MessageName
     Dim user = aConnection.User
-    Dim counts As New Dictionary(Of String, Integer) From {
-      {"LoginService.Authenticate", 5}, {"LoginService.Logout", 0}, {"LoginService.ReportError", 8},
-      {"P2P_ServerStatus.GetServerHealth", 0},
-      {"IMYFX_P2PService.SendTradeSignal", 6}, {"IMYFX_P2PService.SignalFollow", 6},
-      {"IMYFX_P2PService.AcceptFriend", 3}, {"IMYFX_P2PService.RequestPeer", 2},
-      {"IMYFX_P2PService.GetOnlinePeers", 1}, {"IMYFX_P2PService.GetOfflinePeers", 1},
-      {"IMYFX_P2PService.GetPendingPeers", 1}, {"IMYFX_P2PService.TradeModificationSignal", 5},
-      {"IMYFX_P2PService.CloseTradeSignal", 5}, {"IMYFX_P2PService.RemoveFriend", 2},
-      {"IMYFX_P2PService.SendMessage", 3}, {"IMYFX_P2PService.SendBroadcast", 2},
-      {"IMYFX_P2PService.SendEmail", 4}, {"IMYFX_P2PService.IsUpdateAvailable", 2},
-      {"IMYFX_P2PService.Touch", 1}, {"IMYFX_P2PService.AccountConnected", 3},
-      {"IMYFX_P2PService.ReportLogFile", 3}, {"IMYFX_P2PService.GetBrokerLogo", 2},
-      {"IMYFX_P2PService.AdvertisementTracker", 2},
-      {"P2P_PublicationService.PublishAccountSnapshot", 13}, {"P2P_PublicationService.PublishTrade", 4},
-      {"P2P_PublicationService.PublishClosedTrade", 4}}
     Dim key = service & "." & method
     Console.WriteLine("{0}: {1}", If(user, "(no session)"), key)
     If method = "GenerateLicense" OrElse method = "P2P_RegisterHardware" Then
       Throw New Fault("Exception", "Licence generation and hardware registration are not available on this server.")
     End If
-    If Not counts.ContainsKey(key) Then Throw New Fault("Exception", "Unknown method " & key & ".")
+    If Not ArgumentCounts.ContainsKey(key) Then Throw New Fault("Exception", "Unknown method " & key & ".")
     If user Is Nothing AndAlso (service = "IMYFX_P2PService" OrElse service = "P2P_PublicationService") Then
       Throw New Fault("SessionNotFoundException", "No session: log in first.")
     End If
-    Dim a = Arguments(aRequest, counts(key))
+    Dim a = Arguments(aRequest, ArgumentCounts(key))
     Console.WriteLine("  ({0})", String.Join(", ", a.Select(AddressOf Show)))
 
     Select Case key

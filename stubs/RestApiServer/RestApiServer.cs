@@ -30,8 +30,6 @@ namespace RestApiServer
 
         static readonly Dictionary<string, string> Users = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
         static readonly Dictionary<string, Dictionary<string, object>> TradeManagers = new Dictionary<string, Dictionary<string, object>>();
-        static readonly Dictionary<string, Dictionary<int, XElement>> ClosedTrades = new Dictionary<string, Dictionary<int, XElement>>();
-        static readonly Dictionary<string, List<XElement>> OpenTrades = new Dictionary<string, List<XElement>>();
         static readonly Dictionary<string, List<Dictionary<string, string>>> Snapshots = new Dictionary<string, List<Dictionary<string, string>>>();
         static readonly List<Dictionary<string, string>> TradeEvents = new List<Dictionary<string, string>>();
         static readonly List<Dictionary<string, string>> Errors = new List<Dictionary<string, string>>();
@@ -150,17 +148,11 @@ namespace RestApiServer
                 case "garrator.publish.closedTrades":
                 case "garrator.publish.openTrades":
                     var tickets = new List<object>();
-                    var open = new List<XElement>();
-                    Dictionary<int, XElement> closed;
-                    if (!ClosedTrades.TryGetValue(account, out closed)) ClosedTrades[account] = closed = new Dictionary<int, XElement>();
                     // The client's array may end in null slots (type="null" items with no fields).
                     foreach (var ticket in ParseJson(Get(p, "tickets")).Elements("item").Where(t => t.Element("ticketNumber") != null))
                     {
-                        int number = int.Parse(ticket.Element("ticketNumber").Value);
-                        if (method.EndsWith("closedTrades")) closed[number] = ticket; else open.Add(ticket);
-                        tickets.Add(number);
+                        tickets.Add(int.Parse(ticket.Element("ticketNumber").Value));
                     }
-                    if (method.EndsWith("openTrades")) OpenTrades[account] = open;
                     return Ok(Publish("tickets", tickets.Count > 0 ? tickets : null, "count", tickets.Count));
                 case "garrator.publish.tradeEvent":
                     ParseJson(Get(p, "trade"));

@@ -14,7 +14,7 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As DisplayStyle)
                 mDisplayStyle = value
-                MyBase.Text = If(value = DisplayStyle.Image OrElse value = DisplayStyle.None, "", mText)
+                Text = mText
                 Invalidate()
             End Set
         End Property

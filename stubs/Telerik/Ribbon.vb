@@ -18,16 +18,14 @@ Namespace Telerik.WinControls.UI
 
     Public Delegate Sub CommandTabEventHandler(sender As Object, e As CommandTabEventArgs)
 
-    ''' <summary>A tab of the ribbon; Items are its groups.</summary>
-    Public Class RibbonTab
+    ''' <summary>A ribbon item that holds other items: a tab, a group or a run of items.</summary>
+    Public MustInherit Class RibbonItemContainer
         Inherits RadItem
 
-        Friend Ribbon As RadRibbonBar
-        Friend Selected As Boolean
         Private ReadOnly _items As RadItemCollection
 
-        Public Sub New()
-            MyBase.New(New ToolStripButton())
+        Protected Sub New(item As ToolStripItem)
+            MyBase.New(item)
             _items = New RadItemCollection(Me, Nothing)
         End Sub
 
@@ -42,6 +40,18 @@ Namespace Telerik.WinControls.UI
                 Return _items
             End Get
         End Property
+    End Class
+
+    ''' <summary>A tab of the ribbon; Items are its groups.</summary>
+    Public Class RibbonTab
+        Inherits RibbonItemContainer
+
+        Friend Ribbon As RadRibbonBar
+        Friend Selected As Boolean
+
+        Public Sub New()
+            MyBase.New(New ToolStripButton())
+        End Sub
 
         ''' <summary>Setting True selects the tab in its ribbon and shows its groups.</summary>
         Public Property IsSelected As Boolean
@@ -73,26 +83,11 @@ Namespace Telerik.WinControls.UI
 
     ''' <summary>A group of a tab; the separator that closes it in the strip is its item.</summary>
     Public Class RadRibbonBarGroup
-        Inherits RadItem
-
-        Private ReadOnly _items As RadItemCollection
+        Inherits RibbonItemContainer
 
         Public Sub New()
             MyBase.New(New ToolStripSeparator())
-            _items = New RadItemCollection(Me, Nothing)
         End Sub
-
-        Public ReadOnly Property Items As RadItemCollection
-            Get
-                Return _items
-            End Get
-        End Property
-
-        Friend Overrides ReadOnly Property ChildItems As RadItemCollection
-            Get
-                Return _items
-            End Get
-        End Property
 
         ''' <summary>The strip lays all items out in a row, so this is kept only.</summary>
         Public Property Orientation As Orientation
@@ -100,26 +95,11 @@ Namespace Telerik.WinControls.UI
 
     ''' <summary>A run of items within a group.</summary>
     Public Class RadRibbonBarButtonGroup
-        Inherits RadItem
-
-        Private ReadOnly _items As RadItemCollection
+        Inherits RibbonItemContainer
 
         Public Sub New()
             MyBase.New(Nothing)
-            _items = New RadItemCollection(Me, Nothing)
         End Sub
-
-        Public ReadOnly Property Items As RadItemCollection
-            Get
-                Return _items
-            End Get
-        End Property
-
-        Friend Overrides ReadOnly Property ChildItems As RadItemCollection
-            Get
-                Return _items
-            End Get
-        End Property
 
         ''' <summary>The strip lays all items out in a row, so this is kept only.</summary>
         Public Property Orientation As Orientation
