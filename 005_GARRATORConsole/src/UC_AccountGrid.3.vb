@@ -166,9 +166,6 @@ Partial Public Class UC_AccountGrid
                     TrdMng.RadChkTP2.Visible = False
                     TrdMng.RadChkTP3.Visible = False
                     TrdMng.RadChkTP4.Visible = False
-                    TrdMng.RadChkTP2.Visible = False
-                    TrdMng.RadChkTP3.Visible = False
-                    TrdMng.RadChkTP4.Visible = False
                 Else
                     Dim LotsLeft As Double = lng
                     ' Each target aims for a quarter of the position but never less than the
@@ -300,9 +297,6 @@ Partial Public Class UC_AccountGrid
                     TrdMng.txtLots2.Visible = False
                     TrdMng.txtLots3.Visible = False
                     TrdMng.txtLots4.Visible = False
-                    TrdMng.RadChkTP2.Visible = False
-                    TrdMng.RadChkTP3.Visible = False
-                    TrdMng.RadChkTP4.Visible = False
                     TrdMng.RadChkTP2.Visible = False
                     TrdMng.RadChkTP3.Visible = False
                     TrdMng.RadChkTP4.Visible = False

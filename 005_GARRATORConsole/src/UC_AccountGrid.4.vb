@@ -87,15 +87,13 @@ Partial Public Class UC_AccountGrid
             If Me.InvokeRequired Then
                 Me.Invoke(New Disable_Delegate(AddressOf Disable))
             Else
-                ' A disposed header is logged rather than touched, and the grid and footer are
-                ' still disabled.
+                ' A disposed page is logged rather than touched, and the grid is still disabled.
                 If pageNetPosition.IsDisposed Then
                     RaiseEvent LogItemEntity(LogItemType.Warning, "")
                 Else
                     pageNetPosition.Enabled = False
                 End If
                 RG_SymbolSummary.Enabled = False
-                pageNetPosition.Enabled = False
             End If
 
         Catch ex As Exception
@@ -116,7 +114,6 @@ Partial Public Class UC_AccountGrid
                     pageNetPosition.Enabled = True
                 End If
                 RG_SymbolSummary.Enabled = True
-                pageNetPosition.Enabled = True
             End If
 
         Catch ex As Exception

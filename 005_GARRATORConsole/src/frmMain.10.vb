@@ -98,6 +98,8 @@ Partial Public Class frmMain
                 UC_AccountGrid1.bndngOpenPositions.DataSource = .OpenTrades
                 UC_AccountGrid1.bndgSymbolSummary.DataSource = .NewSymbolList
                 UC_AccountGrid1.bndgOCO.DataSource = .OCO
+                ' The cubes' price feed moves to the new terminal.
+                UC_ManualTrading1.Stop()
                 UC_ManualTrading1.MetaTrader = .MetaTrader
                 UC_ManualTrading1.Start()
             End With

@@ -243,6 +243,8 @@ Partial Public Class frmMain
 	Private Sub TimerInit()
 		Try
 			' 60000 ms is one minute. Elapsed fires on a thread-pool thread, not the UI thread.
+			' A new session's timer replaces the previous one's.
+			If SessionPersistTimer IsNot Nothing Then SessionPersistTimer.Dispose()
 			SessionPersistTimer = New Timers.Timer(60000)
 			AddHandler SessionPersistTimer.Elapsed, AddressOf SessionPersistTimer_Tick
 			SessionPersistTimer.Start()

@@ -37,7 +37,7 @@ Partial Public Class frmMain
     Private ReadOnly Property TRIAL As Boolean
         Get
             Try
-                Return GARRATOR_License.ValidateLicense(False).Status.ToString() = "TrialLicense"
+                Return GARRATOR_License.ValidateLicense(False).Status = ConsoleLicenseStatus.enLicenseStatus.TrialLicense
             Catch ex As Exception
                 ' A licence that can't be read is no trial; the start already refused to run
                 ' without one.
@@ -448,7 +448,9 @@ Partial Public Class frmMain
     Private Sub LoadP2PSession()
         LoadPersistanceSessionThread()
         UpdateP2PMenus()
-        ' The heartbeat tells the server once a minute that the session is in use (logout stops it).
+        ' The heartbeat tells the server once a minute that the session is in use (logout stops it);
+        ' a new login replaces the previous one's.
+        If timerHeartbeat IsNot Nothing Then timerHeartbeat.Dispose()
         timerHeartbeat = New System.Timers.Timer(60000)
         AddHandler timerHeartbeat.Elapsed, Sub(sender, e) MyRemoteSender.BeginTouch(Settings.Instance.Username, Nothing, Nothing)
         timerHeartbeat.Start()
