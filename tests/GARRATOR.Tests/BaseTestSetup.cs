@@ -40,4 +40,12 @@ public static class BaseTestSetup
         public object EndInvoke(IAsyncResult result) { return null; }
         public object Invoke(Delegate method, object[] args) { return method.DynamicInvoke(args); }
     }
+
+    /// <summary>Waits until the condition holds (30 s at most).</summary>
+    public static void WaitFor(Func<bool> condition)
+    {
+        for (int i = 0; i < 300 && !condition(); i++) System.Threading.Thread.Sleep(100);
+        Xunit.Assert.True(condition());
+    }
 }
+

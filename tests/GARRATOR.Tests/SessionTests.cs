@@ -25,12 +25,6 @@ public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
 
     public void Dispose() { RootManager.Instance.DataManager = null; }
 
-    static void WaitFor(Func<bool> condition)
-    {
-        for (int i = 0; i < 300 && !condition(); i++) Thread.Sleep(100);
-        Assert.True(condition());
-    }
-
     static MT4Gateway Found(int port)
     {
         // The scanning threads change the list while it is read.
@@ -46,7 +40,7 @@ public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
 
         MtConnectionManager.Init();
         MT4Gateway gateway = null;
-        WaitFor(() => (gateway = Found(MT4ScannedPortFixture.Port)) != null);
+        BaseTestSetup.WaitFor(() => (gateway = Found(MT4ScannedPortFixture.Port)) != null);
         Assert.Equal(terminal.AccountNumber(), gateway.AccountNumber);
 
         var figures = new ConcurrentDictionary<string, object>();
@@ -64,7 +58,7 @@ public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
         RootManager.Instance.DataManager = session;
         RootManager.Instance.Start();
 
-        WaitFor(() => figures.Count == 10);
+        BaseTestSetup.WaitFor(() => figures.Count == 10);
         Assert.Equal(enConnectionStatus.Connected, figures["status"]);
         Assert.Equal(terminal.AccountBalance(), (double)figures["balance"]);
         Assert.True((double)figures["margin"] > 0);
@@ -74,6 +68,6 @@ public class SessionTests : IClassFixture<MT4ScannedPortFixture>, IDisposable
         Assert.Equal(gateway.AccountNumber, figures["account"]); // registered in the local database
         Assert.True(Settings.Instance.ConnectedAccountID > 0);
         Assert.Equal(MT4State.Connected, session.State);
-        WaitFor(() => gateway.State == MT4State.Connected); // the link is claimed by this process
+        BaseTestSetup.WaitFor(() => gateway.State == MT4State.Connected); // the link is claimed by this process
     }
 }

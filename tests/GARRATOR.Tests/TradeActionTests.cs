@@ -94,15 +94,9 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         Assert.True(Task.Run(() => action.WaitForCompletion()).Wait(30000), action.GetType().Name + " did not complete");
     }
 
-    static void WaitFor(Func<bool> condition)
-    {
-        for (int i = 0; i < 300 && !condition(); i++) Thread.Sleep(100);
-        Assert.True(condition());
-    }
-
     Trade Listed(int ticket)
     {
-        WaitFor(() => Trades().Any(t => t.Ticket == ticket));
+        BaseTestSetup.WaitFor(() => Trades().Any(t => t.Ticket == ticket));
         return Trades().Single(t => t.Ticket == ticket);
     }
 
@@ -122,7 +116,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         Assert.True(open.IsSuccessful);
         Assert.True(open.Ticket > 0);
 
-        WaitFor(() => session.OpenTrades.Any(t => t.Ticket == open.Ticket));
+        BaseTestSetup.WaitFor(() => session.OpenTrades.Any(t => t.Ticket == open.Ticket));
         Trade trade = session.OpenTrades.Single(t => t.Ticket == open.Ticket);
         Assert.Equal(TradeDirection.Buy, trade.Direction);
         Assert.Equal("EURUSD", trade.Symbol);
@@ -132,7 +126,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         var close = new CloseTradeAction(session.MetaTrader, trade);
         Run(close);
         Assert.True(close.IsSuccessful);
-        WaitFor(() => session.OpenTrades.All(t => t.Ticket != open.Ticket));
+        BaseTestSetup.WaitFor(() => session.OpenTrades.All(t => t.Ticket != open.Ticket));
         Assert.True(trade.IsClosed);
     }
 
@@ -143,7 +137,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         var order = new Order { Symbol = "EURUSD", TradeType = Op.BUYSTOP, Lots = 0.1, OpenPrice = entry, SLPrice = Math.Round(entry - 30 * Pip, 5), TPPrice = Math.Round(entry + 60 * Pip, 5) };
         session.OpenOrder(order);
 
-        WaitFor(() => order.Ticket > 0 && Trades().Any(t => t.Ticket == order.Ticket && t.OrderTakeProfit > 0));
+        BaseTestSetup.WaitFor(() => order.Ticket > 0 && Trades().Any(t => t.Ticket == order.Ticket && t.OrderTakeProfit > 0));
         Trade pending = Listed(order.Ticket);
         Assert.Equal(TradeDirection.BuyStop, pending.Direction);
         Assert.Equal(order.SLPrice, pending.OrderStopLoss, 5);
@@ -158,14 +152,14 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         double bid = terminal.Bid("GBPUSD");
         var first = new Order { Symbol = "GBPUSD", TradeType = Op.BUYSTOP, Lots = 0.1, OpenPrice = Math.Round(bid + 60 * Pip, 5) };
         session.OpenOrder(first);
-        WaitFor(() => first.Ticket > 0);
+        BaseTestSetup.WaitFor(() => first.Ticket > 0);
         var second = new Order { Symbol = "GBPUSD", TradeType = Op.SELLSTOP, Lots = 0.1, OpenPrice = Math.Round(bid - 60 * Pip, 5), OCOTrade = Listed(first.Ticket) };
         session.OpenOrder(second);
-        WaitFor(() => session.OCO.Count == 1);
+        BaseTestSetup.WaitFor(() => session.OCO.Count == 1);
         Assert.Equal(second.Ticket, session.OCO[0].Order1Trade.Ticket);
 
         Run(new CloseTradeAction(session.MetaTrader, Listed(second.Ticket)));
-        WaitFor(() => !Trades().Any(t => t.Ticket == first.Ticket || t.Ticket == second.Ticket));
+        BaseTestSetup.WaitFor(() => !Trades().Any(t => t.Ticket == first.Ticket || t.Ticket == second.Ticket));
         Assert.Empty(session.OCO);
     }
 
@@ -176,13 +170,13 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         double open = trade.OrderOpenPrice;
 
         Run(new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.FromOrderOpenPrice, 20, 0));
-        WaitFor(() => Math.Abs(trade.OrderStopLoss - (open - 20 * Pip)) < 1e-6);
+        BaseTestSetup.WaitFor(() => Math.Abs(trade.OrderStopLoss - (open - 20 * Pip)) < 1e-6);
         Run(new TakeProfitTradeAction(session.MetaTrader, trade, TakeProfitPipType.FromOrderOpenPrice, 40, 0));
-        WaitFor(() => Math.Abs(trade.OrderTakeProfit - (open + 40 * Pip)) < 1e-6);
+        BaseTestSetup.WaitFor(() => Math.Abs(trade.OrderTakeProfit - (open + 40 * Pip)) < 1e-6);
         Run(new StopLossTakeProfitTradeAction(session.MetaTrader, trade, StopLossPipType.DirectPrice, 0, Math.Round(open - 35 * Pip, 5), TakeProfitPipType.DirectPrice, 0, Math.Round(open + 70 * Pip, 5)));
-        WaitFor(() => Math.Abs(trade.OrderStopLoss - (open - 35 * Pip)) < 1e-6 && Math.Abs(trade.OrderTakeProfit - (open + 70 * Pip)) < 1e-6);
+        BaseTestSetup.WaitFor(() => Math.Abs(trade.OrderStopLoss - (open - 35 * Pip)) < 1e-6 && Math.Abs(trade.OrderTakeProfit - (open + 70 * Pip)) < 1e-6);
         Run(new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.Remove, 0, 0));
-        WaitFor(() => trade.OrderStopLoss == 0);
+        BaseTestSetup.WaitFor(() => trade.OrderStopLoss == 0);
         Assert.Equal(open + 70 * Pip, trade.OrderTakeProfit, 5);
     }
 
@@ -192,7 +186,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         Trade trade = Open("EURUSD", Op.SELL, 0.1);
         terminal.Quote("EURUSD", trade.OrderOpenPrice - 30 * Pip);
         Run(new BreakEvenTradeAction(session.MetaTrader, trade));
-        WaitFor(() => trade.OrderStopLoss > 0);
+        BaseTestSetup.WaitFor(() => trade.OrderStopLoss > 0);
         Assert.Equal(trade.OrderOpenPrice, trade.OrderStopLoss, 5);
     }
 
@@ -206,7 +200,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         var partial = new PartialCloseTradeAction(session.MetaTrader, trade, session.Account, 0.1, true, false, false, false);
         Run(partial);
         Assert.True(partial.IsSuccessful);
-        WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + trade.Ticket));
+        BaseTestSetup.WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + trade.Ticket));
         Trade rest = Trades().Single(t => t.OrderComment == "from #" + trade.Ticket);
         Assert.Equal(0.2, rest.LotSize, 5);
         Assert.Same(manager, rest.Manager);
@@ -221,7 +215,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         Trade pending = Open("EURUSD", Op.SELLLIMIT, 0.1, price: Math.Round(bid + 40 * Pip, 5));
         double price = Math.Round(bid + 50 * Pip, 5);
         Run(new ModifyTradeAction(session.MetaTrader, pending, "EURUSD", price, Math.Round(price + 20 * Pip, 5), Math.Round(price - 40 * Pip, 5)));
-        WaitFor(() => Math.Abs(pending.OrderOpenPrice - price) < 1e-6 && Math.Abs(pending.OrderStopLoss - (price + 20 * Pip)) < 1e-6 && Math.Abs(pending.OrderTakeProfit - (price - 40 * Pip)) < 1e-6);
+        BaseTestSetup.WaitFor(() => Math.Abs(pending.OrderOpenPrice - price) < 1e-6 && Math.Abs(pending.OrderStopLoss - (price + 20 * Pip)) < 1e-6 && Math.Abs(pending.OrderTakeProfit - (price - 40 * Pip)) < 1e-6);
     }
 
     [Fact]
@@ -231,16 +225,16 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         Open("GBPUSD", Op.SELL, 0.1);
         Trade other = Open("EURUSD", Op.BUY, 0.1);
         TicketsBySymbolList gbp = null;
-        WaitFor(() => (gbp = session.NewSymbolList.FirstOrDefault(l => l.Symbol == "GBPUSD" && l.Count == 2)) != null);
+        BaseTestSetup.WaitFor(() => (gbp = session.NewSymbolList.FirstOrDefault(l => l.Symbol == "GBPUSD" && l.Count == 2)) != null);
 
         var bySymbol = new CloseBySymbolTradeAction(session.MetaTrader, Trades(), gbp);
         Run(bySymbol);
         Assert.True(bySymbol.IsSuccessful);
-        WaitFor(() => Trades().All(t => t.Symbol != "GBPUSD"));
+        BaseTestSetup.WaitFor(() => Trades().All(t => t.Symbol != "GBPUSD"));
         Assert.Contains(Trades(), t => t.Ticket == other.Ticket);
 
         Run(new CloseAllTradeAction(session.MetaTrader, Trades()));
-        WaitFor(() => Trades().Count == 0);
+        BaseTestSetup.WaitFor(() => Trades().Count == 0);
     }
 
     [Fact]
@@ -255,7 +249,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         settings.MandateEnabled = true;
         try
         {
-            WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + trade.Ticket));
+            BaseTestSetup.WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + trade.Ticket));
             Assert.Equal(0.2, Trades().Single(t => t.OrderComment == "from #" + trade.Ticket).LotSize, 5);
         }
         finally
@@ -280,7 +274,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         try
         {
             terminal.Quote("EURUSD", trade.OrderOpenPrice + 80 * Pip); // 0.2 lots * 80 pips = 160 on 10000
-            WaitFor(() => Trades().All(t => t.Ticket != trade.Ticket));
+            BaseTestSetup.WaitFor(() => Trades().All(t => t.Ticket != trade.Ticket));
             Assert.True(reached >= 0.01);
             Assert.DoesNotContain(Trades(), t => t.OrderComment == "from #" + trade.Ticket);
         }
@@ -300,18 +294,18 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         double open = trade.OrderOpenPrice;
 
         terminal.Quote("EURUSD", open + 15 * Pip);
-        WaitFor(() => trade.OrderStopLoss > 0);
+        BaseTestSetup.WaitFor(() => trade.OrderStopLoss > 0);
         Assert.Equal(open + 10 * Pip, trade.OrderStopLoss, 5);
 
         terminal.Quote("EURUSD", open + 25 * Pip);
         Trade rest = null;
-        WaitFor(() => (rest = Trades().FirstOrDefault(t => t.OrderComment == "from #" + trade.Ticket)) != null);
+        BaseTestSetup.WaitFor(() => (rest = Trades().FirstOrDefault(t => t.OrderComment == "from #" + trade.Ticket)) != null);
         Assert.Same(manager, rest.Manager);
         Thread.Sleep(4500); // two more monitor passes at the TP1 price
         Assert.Equal(0.2, Listed(rest.Ticket).LotSize, 5);
 
         terminal.Quote("EURUSD", open + 45 * Pip);
-        WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + rest.Ticket && Math.Abs(t.LotSize - 0.1) < 1e-6));
+        BaseTestSetup.WaitFor(() => Trades().Any(t => t.OrderComment == "from #" + rest.Ticket && Math.Abs(t.LotSize - 0.1) < 1e-6));
     }
 
     [Fact]

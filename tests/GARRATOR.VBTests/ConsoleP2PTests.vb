@@ -67,7 +67,7 @@ Public Class ConsoleP2PTests
     ''' <summary>Ends the session, the form's P2P login, connection, reconnect loop and log handlers; the terminal keeps no order.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         ' Server events still queued (a peer's logout) no longer reach the form; those under way finish.
-        DirectCast(Member(mForm, "P2PServerEvents"), EventReceiver).UnregisterEventHandler(mForm)
+        DirectCast(Field(mForm, "P2PServerEvents"), EventReceiver).UnregisterEventHandler(mForm)
         Dim drained = DateTime.Now.AddMilliseconds(300)
         WaitFor(Function() DateTime.Now > drained)
         If RootManager.Instance.DataManager IsNot Nothing Then
@@ -78,7 +78,7 @@ Public Class ConsoleP2PTests
             Close(ticket)
         Next
         ' Logged out, the form's timers stop calling the server (a later call would log its user in again).
-        If CBool(Member(mForm, "mIsConnected")) Then Click(Member(mForm, "btnRibbonLogout"))
+        If CBool(Field(mForm, "mIsConnected")) Then Click(Field(mForm, "btnRibbonLogout"))
         mForm.GetType().GetField("_bForcedClosing", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mForm, True)
         RemoveHandler Log.Instance.MessageLogged, Handler(Of MessageEventLoggedHandler)("WriteLogEntry")
         RemoveHandler Log.Instance.ErrorLogged, Handler(Of ErrorLoggedEventHandler)("WriteErrorLogEntry")
@@ -97,16 +97,9 @@ Public Class ConsoleP2PTests
 
     Private ReadOnly Property Channel As IpSuperTcpClientChannel
         Get
-            Return DirectCast(Member(mForm, "MyClient"), IpSuperTcpClientChannel)
+            Return DirectCast(Field(mForm, "MyClient"), IpSuperTcpClientChannel)
         End Get
     End Property
-
-    ''' <summary>A non-public field or property of o (controls are WithEvents properties).</summary>
-    Private Shared Function Member(o As Object, name As String) As Object
-        Const flags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-        Dim p = o.GetType().GetProperty(name, flags)
-        Return If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, flags).GetValue(o))
-    End Function
 
     ''' <summary>Calls a non-public method of frmMain.</summary>
     Private Function CallForm(name As String, ParamArray args As Object()) As Object
@@ -142,18 +135,18 @@ Public Class ConsoleP2PTests
 
     ''' <summary>The friends in the tree with their status image (0 offline, 1 online, 2 asking).</summary>
     Private Function FriendNodes() As Dictionary(Of String, Integer)
-        Dim tree = DirectCast(Member(mForm, "treeP2P"), RadTreeView)
+        Dim tree = DirectCast(Field(mForm, "treeP2P"), RadTreeView)
         If tree.Nodes.Count = 0 Then Return New Dictionary(Of String, Integer)
         Return tree.Nodes(0).Nodes.Cast(Of RadTreeNode)().ToDictionary(Function(n) n.Name, Function(n) n.ImageIndex)
     End Function
 
     ''' <summary>Logs the console in as aName@example.com on the Friends page's login panel.</summary>
     Private Sub LogIn(aName As String)
-        Dim panel = Member(mForm, "UC_Login1")
-        DirectCast(Member(panel, "txtEmail"), RadTextBox).Text = aName & "@example.com"
-        DirectCast(Member(panel, "txtPassword"), RadTextBox).Text = aName & "-pw"
-        Click(Member(panel, "btnLogin"))
-        WaitFor(Function() CBool(Member(mForm, "mIsConnected")) AndAlso DirectCast(Member(mForm, "treeP2P"), RadTreeView).Nodes.Count > 0)
+        Dim panel = Field(mForm, "UC_Login1")
+        DirectCast(Field(panel, "txtEmail"), RadTextBox).Text = aName & "@example.com"
+        DirectCast(Field(panel, "txtPassword"), RadTextBox).Text = aName & "-pw"
+        Click(Field(panel, "btnLogin"))
+        WaitFor(Function() CBool(Field(mForm, "mIsConnected")) AndAlso DirectCast(Field(mForm, "treeP2P"), RadTreeView).Nodes.Count > 0)
     End Sub
 
     Private Function Peer(aName As String) As P2PPeer
@@ -167,7 +160,7 @@ Public Class ConsoleP2PTests
         Dim gateway As New MT4Gateway(MT4Port55559Fixture.TerminalPort)
         gateway.Connect()
         CallForm("btnChangeAccount_Click", mForm, EventArgs.Empty)
-        Dim selector = DirectCast(Member(mForm, "selectInstanceForm"), FrmSelectInstance)
+        Dim selector = DirectCast(Field(mForm, "selectInstanceForm"), FrmSelectInstance)
         selector.SelectedGateway = gateway
         selector.DialogResult = DialogResult.OK
         selector.Close()
@@ -223,13 +216,13 @@ Public Class ConsoleP2PTests
         Settings.Instance.Username = "tina@example.com"
         Settings.Instance.Password = "tina-pw"
         Using pat = Peer("pat")
-            Click(Member(mForm, "mnuLogin"))
-            Click(Member(Member(OpenedForm(Of frmP2PLogin)(), "UC_Login1"), "btnLogin"))
+            Click(Field(mForm, "mnuLogin"))
+            Click(Field(Field(OpenedForm(Of frmP2PLogin)(), "UC_Login1"), "btnLogin"))
             WaitFor(Function() FriendNodes().ContainsKey("pat@example.com"))
             Assert.Equal("BuddyStatusChanged tina@example.com 1", Pumped(Function() pat.WaitFor("BuddyStatusChanged")))
             Dim errors As New List(Of String)
             AddHandler Log.Instance.ErrorLogged, Sub(ex, location, more) errors.Add(location & " " & ex.Message)
-            Click(Member(mForm, "btnRibbonLogout"))
+            Click(Field(mForm, "btnRibbonLogout"))
             Assert.Equal("BuddyStatusChanged tina@example.com 0", Pumped(Function() pat.WaitFor("BuddyStatusChanged")))
             Application.DoEvents()
             Assert.Empty(errors)
@@ -254,7 +247,7 @@ Public Class ConsoleP2PTests
         LogIn("tom")
         ' Another login as tom ends the console's session on the server.
         Using other = Peer("tom")
-            Click(Member(mForm, "btnSendBroadcast"))
+            Click(Field(mForm, "btnSendBroadcast"))
             Pumped(Function() mServer.WaitForCall("(no session): IMYFX_P2PService.SendBroadcast"))
             Dim login = Pumped(Function() mServer.WaitForCall("(no session): LoginService.Authenticate"))
             Assert.StartsWith("(tom@example.com, tom-pw, ", login)
@@ -267,7 +260,7 @@ Public Class ConsoleP2PTests
         LogIn("tina")
         Using una = Peer("una")
             Dim id = una.Service.EndRequestPeer(una.Service.BeginRequestPeer("una@example.com", "tina@example.com", Nothing, Nothing))
-            Click(Member(OpenedForm(Of frmP2PFriendRequest)(), "btnYes"))
+            Click(Field(OpenedForm(Of frmP2PFriendRequest)(), "btnYes"))
             Assert.Equal("(" & id & ", tina@example.com, 1)", Pumped(Function() mServer.WaitForCall("tina@example.com: IMYFX_P2PService.AcceptFriend")))
             Assert.Equal("BuddyStatusChanged tina@example.com 1", Pumped(Function() una.WaitFor("BuddyStatusChanged")))
             WaitFor(Function() FriendNodes().ContainsKey("una@example.com"))
@@ -278,19 +271,19 @@ Public Class ConsoleP2PTests
     Public Sub AddFriend_RequestsThePeer_AndRemoveTakesTheFriendOffTheTree()
         LogIn("tom")
         Using una = Peer("una")
-            Click(Member(mForm, "btnAddBuddy"))
+            Click(Field(mForm, "btnAddBuddy"))
             Dim add = OpenedForm(Of frmAddBuddy)()
-            DirectCast(Member(add, "txtEmail"), RadTextBox).Text = "una@example.com"
-            Click(Member(add, "btnOK"))
+            DirectCast(Field(add, "txtEmail"), RadTextBox).Text = "una@example.com"
+            Click(Field(add, "btnOK"))
             Dim request = Pumped(Function() una.WaitFor("FriendRequest")).Split(" "c)
             Assert.Equal("tom@example.com", request(1))
             una.Service.EndAcceptFriend(una.Service.BeginAcceptFriend(CInt(request(3)), "una@example.com", 1, Nothing, Nothing))
             WaitFor(Function() FriendNodes().ContainsKey("una@example.com"))
 
             ' The friend right-clicked in the tree, then "Remove from friends".
-            Dim node = DirectCast(Member(mForm, "treeP2P"), RadTreeView).Nodes(0).Nodes.Cast(Of RadTreeNode)().Single(Function(n) n.Name = "una@example.com")
+            Dim node = DirectCast(Field(mForm, "treeP2P"), RadTreeView).Nodes(0).Nodes.Cast(Of RadTreeNode)().Single(Function(n) n.Name = "una@example.com")
             mForm.GetType().GetField("_treeSelectedUserPeer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mForm, node.Tag)
-            Click(Member(mForm, "mnuP2PRemoveBuddy"))
+            Click(Field(mForm, "mnuP2PRemoveBuddy"))
             WaitFor(Function() Not FriendNodes().ContainsKey("una@example.com"))
         End Using
     End Sub
@@ -300,10 +293,10 @@ Public Class ConsoleP2PTests
         LogIn("tom")
         Using pat = Peer("pat")
             pat.Service.EndSendMessage(pat.Service.BeginSendMessage("pat@example.com", "hello", "tom@example.com", Nothing, Nothing))
-            Dim messages = DirectCast(Member(mForm, "lstBroadcastMessages"), ListBox).Items
+            Dim messages = DirectCast(Field(mForm, "lstBroadcastMessages"), ListBox).Items
             WaitFor(Function() messages.Contains("hello - pat@example.com."))
-            DirectCast(Member(mForm, "txtBroadcastMessage"), RadTextBox).Text = "to all"
-            Click(Member(mForm, "btnSendBroadcast"))
+            DirectCast(Field(mForm, "txtBroadcastMessage"), RadTextBox).Text = "to all"
+            Click(Field(mForm, "btnSendBroadcast"))
             Assert.Equal("NewMessage 2 tom@example.com to all", Pumped(Function() pat.WaitFor("NewMessage")))
         End Using
     End Sub
@@ -327,7 +320,7 @@ Public Class ConsoleP2PTests
         LogIn("tina")
         Using pat = Peer("pat")
             SendSignal(pat, 1002, 50)
-            Click(Member(OpenedForm(Of frmP2PNewTrade)(), "btnYes"))
+            Click(Field(OpenedForm(Of frmP2PNewTrade)(), "btnYes"))
             WaitFor(Function() TerminalOrders().ContainsValue("EURUSD BUY signal 1002"))
         End Using
     End Sub
@@ -354,7 +347,7 @@ Public Class ConsoleP2PTests
         LogIn("tom")
         Using pat = Peer("pat")
             Dim ticket = Buy()
-            Click(Member(OpenedForm(Of frmP2PConfirmSend)(), "btnYes"))
+            Click(Field(OpenedForm(Of frmP2PConfirmSend)(), "btnYes"))
             Dim signal = Pumped(Function() pat.WaitFor("NewTradeSignal")).Split(" "c)
             Assert.Equal({CStr(ticket), "EURUSD", "Buy"}, signal.Skip(2).Take(3).ToArray())
             Call New GARRATOR.P2P.clsSignalFollow(pat.Service, CInt(signal(1)), 777, "Broker", 555, 1.1).FollowSignal()

@@ -64,7 +64,7 @@ Public Class ConsoleTests
             Assert.Equal(1, Settings.Instance.CubeSize)
             Toggle(form, "rdoSmallCubes")
             Assert.Equal(2, Settings.Instance.CubeSize)
-            Dim manual = DirectCast(Element(form, "chkUseDefaultManagerManualTrades"), RadCheckBoxElement)
+            Dim manual = DirectCast(Field(form, "chkUseDefaultManagerManualTrades"), RadCheckBoxElement)
             manual.ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
             Assert.True(Settings.Instance.UseDefaultManagerManualTrades)
             manual.ToggleState = Telerik.WinControls.Enumerations.ToggleState.Off
@@ -75,18 +75,9 @@ Public Class ConsoleTests
         End Using
     End Sub
 
-    ''' <summary>A control or element of a window by its field name (WithEvents fields are properties).</summary>
-    Friend Shared Function Element(owner As Object, name As String) As Object
-        Return owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
-    End Function
-
     Private Shared Sub Toggle(form As Form, name As String)
-        DirectCast(Element(form, name), RadRadioButtonElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+        DirectCast(Field(form, name), RadRadioButtonElement).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
     End Sub
-
-    Friend Shared Function All(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
-    End Function
 
     ''' <summary>
     ''' The console's message boxes are answered (closed) while a test runs the loop, until the
@@ -147,14 +138,14 @@ Public Class ConsoleSessionTests
             Try
                 Dim windowThread = Thread.CurrentThread
                 Dim offThread As Thread = Nothing, priceChanges = 0
-                Dim openPositions = DirectCast(ConsoleTests.Element(ConsoleTests.Element(form, "UC_AccountGrid1"), "bndngOpenPositions"), BindingSource)
+                Dim openPositions = DirectCast(Field(Field(form, "UC_AccountGrid1"), "bndngOpenPositions"), BindingSource)
                 AddHandler openPositions.ListChanged, Sub(sender, e)
                                                           If Thread.CurrentThread IsNot windowThread Then offThread = Thread.CurrentThread
                                                           If e.ListChangedType = ListChangedType.ItemChanged Then priceChanges += 1
                                                       End Sub
                 form.Show() ' Shown opens the account choice
                 Dim chooser = Application.OpenForms.OfType(Of FrmSelectInstance)().Single()
-                Dim grid = ConsoleTests.All(chooser).OfType(Of RadGridView)().Single()
+                Dim grid = All(chooser).OfType(Of RadGridView)().Single()
                 Dim row As DataGridViewRow = Nothing
                 waitFor(Function()
                             row = grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) CType(r.DataBoundItem, MT4Gateway).Port = MT4ConsoleTerminalFixture.Port AndAlso CType(r.DataBoundItem, MT4Gateway).State = MT4State.Available)
@@ -165,7 +156,7 @@ Public Class ConsoleSessionTests
                 ' A trade opened at the terminal during the session joins the grid and the count.
                 Assert.True(terminal.OrderSend("EURUSD", Op.BUY, 0.5, terminal.MarketInfo("EURUSD", InfoMode.ASK), 20, 0, 0) > 0)
 
-                Dim text = Function(name As String) CStr(ConsoleTests.Element(form, name).Text)
+                Dim text = Function(name As String) CStr(Field(form, name).Text)
                 waitFor(Function() text("lblOpenPositionsCount") = terminal.OrdersTotal().ToString() AndAlso text("RadLabelElement5") <> "" AndAlso priceChanges >= 3)
                 Assert.Equal(terminal.AccountNumber().ToString(), text("RadLabelElement5"))
                 Assert.Equal("USD" & FormatNumber(terminal.AccountBalance(), 2), text("lblBalance"))
@@ -177,7 +168,7 @@ Public Class ConsoleSessionTests
                 Assert.Null(offThread)
             Finally
                 RemoveHandler Application.ThreadException, onLoopFailure
-                ConsoleTests.Element(form, "UC_ManualTrading1").ShutDown()
+                Field(form, "UC_ManualTrading1").ShutDown()
                 RootManager.Instance.DataManager = Nothing
             End Try
         End Using

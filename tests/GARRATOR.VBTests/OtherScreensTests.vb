@@ -207,7 +207,7 @@ Public Class OtherScreensTests
 
     ''' <summary>A private control or element of a screen (VB keeps WithEvents fields behind properties).</summary>
     Private Shared Function Member(Of T)(owner As Object, name As String) As T
-        Return DirectCast(owner.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(owner), T)
+        Return DirectCast(Field(owner, name), T)
     End Function
 
     ''' <summary>Clicks a ribbon element of the main window as the user does.</summary>
@@ -215,18 +215,6 @@ Public Class OtherScreensTests
         Dim element = Member(Of Telerik.WinControls.RadItem)(form, name)
         GetType(Telerik.WinControls.RadItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(element, {EventArgs.Empty})
         Application.DoEvents()
-    End Sub
-
-    ''' <summary>Runs action on the first form of type T (and type name typeName, if given) that opens, also inside a modal dialog's loop.</summary>
-    Private Shared Sub WhenShown(Of T As Form)(action As Action(Of T), Optional typeName As String = Nothing)
-        Dim timer As New Timer() With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   Dim form = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (typeName Is Nothing OrElse f.GetType().Name = typeName))
-                                   If form Is Nothing Then Return
-                                   timer.Dispose()
-                                   action(form)
-                               End Sub
-        timer.Start()
     End Sub
 
     Private Shared Sub WaitFor(condition As Func(Of Boolean))

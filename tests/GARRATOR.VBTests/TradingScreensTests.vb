@@ -564,15 +564,10 @@ Public Class TradingScreensTests
     ''' fills it, then clicks its button.
     ''' </summary>
     Private Shared Sub Answer(Of T As Form)(fill As Action(Of T), Optional button As String = "OK", Optional typeName As String = Nothing)
-        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   Dim dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (typeName Is Nothing OrElse f.GetType().Name = typeName))
-                                   If dialog Is Nothing Then Return
-                                   timer.Dispose()
-                                   If fill IsNot Nothing Then fill(dialog)
-                                   All(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
-                               End Sub
-        timer.Start()
+        WhenShown(Of T)(Sub(dialog)
+                            If fill IsNot Nothing Then fill(dialog)
+                            All(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
+                        End Sub, typeName)
     End Sub
 
     ''' <summary>A click on a ribbon or menu element (RadItem.OnClick, as its ToolStrip item raises it).</summary>
@@ -620,15 +615,6 @@ Public Class TradingScreensTests
         CType(Field(owner, name), NumericUpDown).Value = CDec(value)
     End Sub
 
-    Private Shared Function All(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
-    End Function
-
-    Private Shared Sub Shot(file As String)
-        Application.DoEvents()
-        Process.Start("import", "-window root " & file).WaitForExit()
-    End Sub
-
     ''' <summary>Pumps the UI until the condition holds (30 s at most).</summary>
     Private Shared Sub WaitFor(condition As Func(Of Boolean), Optional what As String = Nothing)
         For i = 0 To 600
@@ -638,16 +624,6 @@ Public Class TradingScreensTests
         Next
         Assert.True(condition(), what)
     End Sub
-
-    ''' <summary>A control of a form or user control by its name (the designer's fields are Friend; WithEvents ones are properties).</summary>
-    Private Shared Function Field(owner As Object, name As String) As Object
-        Const Any = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-        Dim t = owner.GetType()
-        While t.GetProperty(name, Any) Is Nothing AndAlso t.GetField(name, Any) Is Nothing
-            t = t.BaseType
-        End While
-        Return If(t.GetProperty(name, Any)?.GetValue(owner), t.GetField(name, Any)?.GetValue(owner))
-    End Function
 
     Private Shared Function Grid(owner As Object, name As String) As RadGridView
         Return CType(Field(owner, name), RadGridView)
