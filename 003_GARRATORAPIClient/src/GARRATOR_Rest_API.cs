@@ -74,11 +74,13 @@ namespace GARRATOR.APIClient
 
             System.Xml.XmlDocument doc = new XmlDocument();
 
-            var response = request.GetResponse();
-            var reader = JsonReaderWriterFactory.CreateJsonReader(response.GetResponseStream(), XmlDictionaryReaderQuotas.Max);
-            reader.Read();
-            doc.LoadXml(reader.ReadOuterXml());
-            response.Close(); // releases the connection: the pool holds two per host
+            // Disposing the response releases the connection, also on a read error: the pool holds two per host.
+            using (var response = request.GetResponse())
+            {
+                var reader = JsonReaderWriterFactory.CreateJsonReader(response.GetResponseStream(), XmlDictionaryReaderQuotas.Max);
+                reader.Read();
+                doc.LoadXml(reader.ReadOuterXml());
+            }
 
             return doc;
         }
@@ -215,11 +217,13 @@ namespace GARRATOR.APIClient
                 System.Xml.XmlDocument doc = new XmlDocument();
 
 
-                var response = request.GetResponse();
-                var reader = JsonReaderWriterFactory.CreateJsonReader(response.GetResponseStream(), XmlDictionaryReaderQuotas.Max);
-                reader.Read();
-                doc.LoadXml(reader.ReadOuterXml());
-                response.Close(); // releases the connection: the pool holds two per host
+                // Disposing the response releases the connection, also on a read error: the pool holds two per host.
+                using (var response = request.GetResponse())
+                {
+                    var reader = JsonReaderWriterFactory.CreateJsonReader(response.GetResponseStream(), XmlDictionaryReaderQuotas.Max);
+                    reader.Read();
+                    doc.LoadXml(reader.ReadOuterXml());
+                }
 
                 string response_stat = "";
                 string response_code = "";

@@ -175,24 +175,20 @@ namespace GARRATOR.Base
             TradeDirection direction = GetTradeDirection(trade);
             if (!settings.Debug_UseDefualtTPSL || (direction != TradeDirection.Buy && direction != TradeDirection.Sell))
                 return;
+            double stopLoss = GetTradeStopLoss(trade);
+            double takeProfit = GetTradeTakeProfit(trade);
+            bool needSL = settings.UseDefaultSL && settings.DefaultSLPips > 0 && stopLoss == 0 && !trade.SLIsSet;
+            bool needTP = settings.UseDefaultTP && settings.DefaultTPPips > 0 && takeProfit == 0 && !trade.TPIsSet;
+            if (!needSL && !needTP)
+                return;
+            // The symbol's point is asked of the terminal only when a level is to be set.
             double pip = Globals.GetPointBySymbol(this._MetaTrader, (string)symbol);
             double sign = direction == TradeDirection.Buy ? 1 : -1;
             double openPrice = GetTradeOpenPrice(trade);
-            double stopLoss = GetTradeStopLoss(trade);
-            double takeProfit = GetTradeTakeProfit(trade);
-            bool apply = false;
-            if (settings.UseDefaultSL && settings.DefaultSLPips > 0 && stopLoss == 0 && !trade.SLIsSet)
-            {
+            if (needSL)
                 stopLoss = openPrice - sign * settings.DefaultSLPips * pip;
-                apply = true;
-            }
-            if (settings.UseDefaultTP && settings.DefaultTPPips > 0 && takeProfit == 0 && !trade.TPIsSet)
-            {
+            if (needTP)
                 takeProfit = openPrice + sign * settings.DefaultTPPips * pip;
-                apply = true;
-            }
-            if (!apply)
-                return;
             SetUseDefaultTPSLFlag(trade, true);
             if (!ModifyOrder(this._MetaTrader, GetTradeTicket(trade), openPrice, stopLoss, takeProfit, GetNullExpirationDate(), Color.Empty))
                 LogMessage(Log.Instance, LogItemType.Error, ConcatPair("Default stop loss and take profit not set: ", GetLastErrorDescription(this._MetaTrader)));
