@@ -31,8 +31,15 @@ Public Class UCLogGridDB
 
     Private Sub UCLogGrid_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' Skips the database connection inside the designer.
+            ' Skips the timer and database connection inside the designer.
             If Not DesignMode Then
+                _Timer = New System.Timers.Timer
+                _Timer.Interval = 10000
+                ' Elapsed runs on the UI thread, where the grid is bound; the timer stops with the control.
+                _Timer.SynchronizingObject = Me
+                AddHandler Disposed, Sub() _Timer.Stop()
+                AddHandler _Timer.Elapsed, AddressOf _Timer_Elapsed
+                _Timer.Start()
                 _DB = New GarratorDataContext(Globals.ConnString())
                 RadGridView1.DataSource = _DB.LogItemEntities
             End If
@@ -42,6 +49,9 @@ Public Class UCLogGridDB
     End Sub
 
     Private Sub btnDeleteAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteAll.Click
+        ' Stopped so no heartbeat insert runs while the delete and the context swap are in
+        ' progress; restarted after rebinding.
+        _Timer.Stop()
         _DB.LogItemEntities.DeleteAllOnSubmit(_DB.LogItemEntities)
         _DB.SubmitChanges()
         _DB = Nothing
@@ -51,6 +61,7 @@ Public Class UCLogGridDB
         ' Counted on the new context, so this reports the rows left in the table after the delete.
         MsgBox("Deleted all " & CStr(_DB.LogItemEntities.Count))
         RadGridView1.DataSource = _DB.LogItemEntities
+        _Timer.Start()
     End Sub
 
 End Class

@@ -159,7 +159,7 @@ Public Class OtherScreensTests
     End Sub
 
     <Fact>
-    Public Sub DatabaseLogGrid_ListsTheLogItemRows_AndDeleteAllEmptiesTheTable()
+    Public Sub DatabaseLogGrid_ListsTheLogItemRows_DeleteAllEmptiesTheTable_AndTheTimersRowsCome()
         Using db As New GarratorDataContext(Settings.Instance.ConnectionString)
             db.LogItemEntities.InsertAllOnSubmit({New LogItemEntity With {.Message = "one", .LogTypeID = 1, .CreationDateTime = Now}, New LogItemEntity With {.Message = "two", .LogTypeID = 1, .CreationDateTime = Now}})
             db.SubmitChanges()
@@ -174,6 +174,8 @@ Public Class OtherScreensTests
         Using db As New GarratorDataContext(Settings.Instance.ConnectionString)
             Assert.Equal(0, db.LogItemEntities.Count())
         End Using
+        ' The control's timer writes a row every 10 s, and the grid shows it.
+        WaitFor(Function() grid.Rows.Cast(Of DataGridViewRow)().Any(Function(r) Not r.IsNewRow AndAlso "Timer".Equals(r.Cells("Message").Value)))
     End Sub
 
     <Fact>
