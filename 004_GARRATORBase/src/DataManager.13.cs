@@ -97,6 +97,8 @@ namespace GARRATOR.Base
             SetTradeAccountNumber(trade, GetAccountNumber(this._Account));
             SetTradeBrokerName(trade, GetAccountBrokerName(this._Account));
             SetTradeOrderComment(trade, GetOrderComment(this._MetaTrader));
+            // A pending order that filled is from then on the market trade the terminal lists.
+            SetTradeDirection(trade, (TradeDirection)(int)GetOrderType(this._MetaTrader));
             SetTradeLotSize(trade, GetOrderLots(this._MetaTrader));
             SetTradeOpenedDateTime(trade, GetOrderOpenTime(this._MetaTrader));
             SetTradeOpenPrice(trade, GetOrderOpenPrice(this._MetaTrader));

@@ -173,7 +173,9 @@ namespace GARRATOR.Base {
                     CurrentRetries += 1;
                     // The order must be selected first, because OrderOpenPrice and OrderTakeProfit
                     // read from the selected order. If the select fails, Success stays false and
-                    // the loop waits and retries.
+                    // the loop waits and retries. The select and its reads hold the lock of the
+                    // refresh pass, which reads the terminal's one selected order too.
+                    lock (this._MetaTrader)
                     if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET)) {
                         if (this._OrderSelected != null)
                             ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
@@ -195,6 +197,7 @@ namespace GARRATOR.Base {
                 CurrentRetries = 0;
                 while (CurrentRetries < 30) {
                     CurrentRetries += 1;
+                    lock (this._MetaTrader)
                     if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET)) {
                         if (this._OrderSelected != null)
                             ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
@@ -216,6 +219,7 @@ namespace GARRATOR.Base {
                     CurrentRetries += 1;
                     // No status message is sent to the user interface in this branch, unlike the
                     // two single-level branches.
+                    lock (this._MetaTrader)
                     if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET))
                         Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, SendOrder.TPPrice, Globals.NULL_EXPIRATION_DATE());
                     if (Success)

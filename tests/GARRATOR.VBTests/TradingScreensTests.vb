@@ -332,7 +332,7 @@ Public Class TradingScreensTests
     End Sub
 
     <Fact>
-    Public Sub NewTradeForm_PendingOrder_IsPlacedThePipsChosenFromTheMarket()
+    Public Sub NewTradeForm_PendingOrder_IsPlacedThePipsChosenFromTheMarket_AndOnceFilledClosesAsABuy()
         Dim dialog = NewTradeFrom("EURUSD")
         Dim ask = terminal.MarketInfo("EURUSD", InfoMode.ASK)
         CType(Field(dialog, "rdoBuyStop"), RadRadioButton).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
@@ -342,6 +342,11 @@ Public Class TradingScreensTests
         Dim ticket = OpenTickets()(0)
         Assert.Equal(Op.BUYSTOP, Order(ticket, Function(mt) mt.OrderType()))
         Assert.Equal(ask + 25 * Pip, OpenPrice(ticket), 5)
+        ' The market moves through it: the terminal fills it, and the console closes the buy it became.
+        fixture.Quote("EURUSD", fixture.Bid("EURUSD") + 40 * Pip)
+        WaitFor(Function() CType(Row(ticket).DataBoundItem, Trade).Direction = TradeDirection.Buy)
+        ClickCommand(ticket, "colClose")
+        WaitFor(Function() Not OpenTickets().Contains(ticket))
     End Sub
 
     <Fact>
@@ -356,6 +361,34 @@ Public Class TradingScreensTests
         ClickControl(Field(dialog, "btnSubmit"))
         WaitFor(Function() OpenTickets().Count = 1)
         Assert.Equal(expected, Lots(OpenTickets()(0)), 5)
+    End Sub
+
+    <Fact>
+    Public Sub OrdersOpenedWithStops_LeaveTheOtherTradesStopsAndTargetsAlone()
+        ' The session sets a new order's stop and target on the UI thread while its refresh pass reads the other trades.
+        Dim others = {Buy("EURUSD", 0.1), Buy("GBPUSD", 0.1), Buy("EURGBP", 0.1), Buy("EURUSD", 0.1)}
+        Dim session = RootManager.Instance.DataManager
+        Dim heard As New List(Of String)
+        Dim onStop As TradeStopLossSetEventHandler = Sub(t, v) If others.Contains(t.Ticket) Then heard.Add("stop loss of " & t.Ticket & ": " & v)
+        Dim onTarget As TradeTakeProfitSetEventHandler = Sub(t, v) If others.Contains(t.Ticket) Then heard.Add("take profit of " & t.Ticket & ": " & v)
+        AddHandler session.TradeStopLossSet, onStop
+        AddHandler session.TradeTakeProfitSet, onTarget
+        Try
+            For i = 1 To 10
+                Dim bid = fixture.Bid("USDJPY")
+                Dim order As New Order With {.Symbol = "USDJPY", .TradeType = Op.BUY, .Lots = 0.01, .SLPrice = Math.Round(bid - 0.5, 3), .TPPrice = Math.Round(bid + 1, 3)}
+                session.OpenOrder(order)
+                WaitFor(Function()
+                            SyncLock session.MetaTrader
+                                Return order.Ticket > 0 AndAlso session.TradeList.Any(Function(t) t.Ticket = order.Ticket AndAlso t.OrderTakeProfit > 0)
+                            End SyncLock
+                        End Function)
+            Next
+            Assert.Empty(heard)
+        Finally
+            RemoveHandler session.TradeStopLossSet, onStop
+            RemoveHandler session.TradeTakeProfitSet, onTarget
+        End Try
     End Sub
 
 #End Region
