@@ -56,7 +56,7 @@ Partial Public Class UC_ManuTrader
     Friend WithEvents pnlLeft As System.Windows.Forms.Panel
     Friend WithEvents pnlInfo As System.Windows.Forms.Panel
     Friend WithEvents pnlRight As System.Windows.Forms.Panel
-    Friend WithEvents pnlButtons As System.Windows.Forms.Panel
+    Friend WithEvents pnlButtons As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents lblBase As Telerik.WinControls.UI.RadLabel
     Friend WithEvents lblQuote As Telerik.WinControls.UI.RadLabel
 
@@ -77,7 +77,7 @@ Partial Public Class UC_ManuTrader
         Me.radlblSpread = New Telerik.WinControls.UI.RadLabel()
         Me.pnlRight = New System.Windows.Forms.Panel()
         Me.RadBtnRight = New Telerik.WinControls.UI.RadButton()
-        Me.pnlButtons = New System.Windows.Forms.Panel()
+        Me.pnlButtons = New System.Windows.Forms.TableLayoutPanel()
         Me.radbtnSell = New Telerik.WinControls.UI.RadButton()
         Me.radbtnBuy = New Telerik.WinControls.UI.RadButton()
         Me.lblBase = New Telerik.WinControls.UI.RadLabel()
@@ -99,7 +99,9 @@ Partial Public Class UC_ManuTrader
         Me.il45.ImageSize = New System.Drawing.Size(45, 45)
         Me.il24.ImageSize = New System.Drawing.Size(24, 24)
         '
-        'tlpHeader: "+" (sell), symbol, spread, "+" (buy)
+        'tlpHeader: "+" (sell) and symbol, spread, "+" (buy); the symbol's panel, which holds the sell
+        '"+", spans the first two columns, so the small layout, which hides the "+" buttons, has room
+        'for the whole symbol
         '
         Me.tlpHeader.ColumnCount = 4
         Me.tlpHeader.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 32.0!))
@@ -109,24 +111,27 @@ Partial Public Class UC_ManuTrader
         Me.tlpHeader.RowCount = 1
         Me.tlpHeader.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.tlpHeader.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.tlpHeader.Height = 40
+        Me.tlpHeader.Height = 36
         Me.tlpHeader.Margin = New System.Windows.Forms.Padding(0)
         Me.tlpHeader.Name = "tlpHeader"
-        Me.tlpHeader.Controls.Add(Me.pnlLeft, 0, 0)
-        Me.tlpHeader.Controls.Add(Me.pnlInfo, 1, 0)
+        Me.tlpHeader.Controls.Add(Me.pnlInfo, 0, 0)
+        Me.tlpHeader.SetColumnSpan(Me.pnlInfo, 2)
         Me.tlpHeader.Controls.Add(Me.pnlSpread, 2, 0)
         Me.tlpHeader.Controls.Add(Me.pnlRight, 3, 0)
-        Me.pnlLeft.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlLeft.Location = New System.Drawing.Point(0, 2)
+        Me.pnlLeft.Size = New System.Drawing.Size(30, 30)
         Me.pnlLeft.Name = "pnlLeft"
         Me.pnlLeft.Controls.Add(Me.RadBtnLeft)
         Me.RadBtnLeft.Dock = System.Windows.Forms.DockStyle.Fill
         Me.RadBtnLeft.Name = "RadBtnLeft"
         Me.RadBtnLeft.Text = "+"
         Me.pnlInfo.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlInfo.Margin = New System.Windows.Forms.Padding(0)
         Me.pnlInfo.Name = "pnlInfo"
+        Me.pnlInfo.Controls.Add(Me.pnlLeft)
         Me.pnlInfo.Controls.Add(Me.radlblSymbol)
         Me.radlblSymbol.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold)
-        Me.radlblSymbol.Location = New System.Drawing.Point(0, 8)
+        Me.radlblSymbol.Location = New System.Drawing.Point(32, 8)
         Me.radlblSymbol.Name = "radlblSymbol"
         Me.pnlSpread.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlSpread.Name = "pnlSpread"
@@ -140,30 +145,42 @@ Partial Public Class UC_ManuTrader
         Me.RadBtnRight.Name = "RadBtnRight"
         Me.RadBtnRight.Text = "+"
         '
-        'pnlButtons: sell (bid) on the left, buy (ask) on the right
+        'pnlButtons: sell (bid) on the left, buy (ask) on the right, each centred in its half over its
+        'label, whatever size the cube's layout gives them
         '
+        Me.pnlButtons.ColumnCount = 2
+        Me.pnlButtons.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.pnlButtons.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.pnlButtons.RowCount = 2
+        Me.pnlButtons.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.pnlButtons.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
         Me.pnlButtons.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlButtons.Margin = New System.Windows.Forms.Padding(0)
         Me.pnlButtons.Name = "pnlButtons"
-        Me.pnlButtons.Controls.Add(Me.radbtnSell)
-        Me.pnlButtons.Controls.Add(Me.radbtnBuy)
-        Me.pnlButtons.Controls.Add(Me.lblBase)
-        Me.pnlButtons.Controls.Add(Me.lblQuote)
+        Me.pnlButtons.Controls.Add(Me.radbtnSell, 0, 0)
+        Me.pnlButtons.Controls.Add(Me.radbtnBuy, 1, 0)
+        Me.pnlButtons.Controls.Add(Me.lblBase, 0, 1)
+        Me.pnlButtons.Controls.Add(Me.lblQuote, 1, 1)
         Me.radbtnSell.ImageList = Me.il80
-        Me.radbtnSell.Location = New System.Drawing.Point(5, 3)
+        Me.radbtnSell.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.radbtnSell.Margin = New System.Windows.Forms.Padding(0)
         Me.radbtnSell.Name = "radbtnSell"
         Me.radbtnSell.Size = New System.Drawing.Size(90, 81)
         Me.radbtnBuy.ImageList = Me.il80
-        Me.radbtnBuy.Location = New System.Drawing.Point(105, 3)
+        Me.radbtnBuy.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.radbtnBuy.Margin = New System.Windows.Forms.Padding(0)
         Me.radbtnBuy.Name = "radbtnBuy"
         Me.radbtnBuy.Size = New System.Drawing.Size(90, 81)
         Me.lblBase.AutoSize = False
-        Me.lblBase.Location = New System.Drawing.Point(5, 87)
+        Me.lblBase.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.lblBase.Margin = New System.Windows.Forms.Padding(0)
         Me.lblBase.Name = "lblBase"
         Me.lblBase.Size = New System.Drawing.Size(90, 37)
         Me.lblBase.Text = "Sell"
         Me.lblBase.TextAlign = System.Drawing.ContentAlignment.TopCenter
         Me.lblQuote.AutoSize = False
-        Me.lblQuote.Location = New System.Drawing.Point(105, 87)
+        Me.lblQuote.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.lblQuote.Margin = New System.Windows.Forms.Padding(0)
         Me.lblQuote.Name = "lblQuote"
         Me.lblQuote.Size = New System.Drawing.Size(90, 37)
         Me.lblQuote.Text = "Buy"
@@ -192,19 +209,23 @@ Partial Public Class UC_ManuTrader
         Me.RadLabel1.Name = "RadLabel1"
         Me.RadLabel1.Text = "Lots"
         '
-        'TableLayout: header (sized to itself until the large layout fixes it), buttons, lot size
+        'TableLayout: header, buttons, lot size. The header spans the first two rows: the large layout
+        'fixes the first at 40 pixels, the small one sets it to 0, and the second takes what the header
+        'needs beyond the first
         '
         Me.TableLayout.ColumnCount = 1
         Me.TableLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayout.RowCount = 3
+        Me.TableLayout.RowCount = 4
+        Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
         Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
         Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.TableLayout.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30.0!))
         Me.TableLayout.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayout.Name = "TableLayout"
         Me.TableLayout.Controls.Add(Me.tlpHeader, 0, 0)
-        Me.TableLayout.Controls.Add(Me.pnlButtons, 0, 1)
-        Me.TableLayout.Controls.Add(Me.pnlLotSize, 0, 2)
+        Me.TableLayout.SetRowSpan(Me.tlpHeader, 2)
+        Me.TableLayout.Controls.Add(Me.pnlButtons, 0, 2)
+        Me.TableLayout.Controls.Add(Me.pnlLotSize, 0, 3)
         '
         'UC_ManuTrader
         '

@@ -405,6 +405,7 @@ Namespace Telerik.WinControls.UI
         Private ReadOnly _commandCells As New Dictionary(Of Point, GridCommandCellElement)
         Private _boundSource As BindingSource
         Private _boundList As IBindingList
+        Private _horizontalScroll As Integer
         Friend EnableSorting As Boolean = True
 
         ''' <summary>A command cell was clicked: the sender is its GridCommandCellElement, e a GridViewCellEventArgs.</summary>
@@ -419,6 +420,7 @@ Namespace Telerik.WinControls.UI
             SelectionMode = DataGridViewSelectionMode.FullRowSelect
             MultiSelect = False
             BackgroundColor = SystemColors.Window
+            AddHandler HorizontalScrollBar.Scroll, Sub(sender, e) _horizontalScroll = e.NewValue
         End Sub
 
         Public ReadOnly Property MasterTemplate As MasterGridViewTemplate
@@ -456,10 +458,29 @@ Namespace Telerik.WinControls.UI
             _boundList = TryCast(DataSource, IBindingList)
             If _boundSource IsNot Nothing Then AddHandler _boundSource.DataSourceChanged, AddressOf Rebind
             If _boundList IsNot Nothing Then AddHandler _boundList.ListChanged, AddressOf List_Changed
+            KeepHorizontalScroll()
         End Sub
 
         Private Sub List_Changed(sender As Object, e As ListChangedEventArgs)
+            KeepHorizontalScroll()
             If e.ListChangedType = ListChangedType.ItemAdded OrElse e.ListChangedType = ListChangedType.ItemDeleted OrElse e.ListChangedType = ListChangedType.Reset Then OnRowsChanged()
+        End Sub
+
+        ''' <summary>
+        ''' Mono's grid answers a new list, a reset, an added or a removed row by making a cell of the
+        ''' first column current and scrolling back to it: the user's position comes back (a resize
+        ''' scrolls to the bar's value).
+        ''' </summary>
+        Private Sub KeepHorizontalScroll()
+            If HorizontalScrollBar.Value = _horizontalScroll Then Return
+            HorizontalScrollBar.Value = Math.Min(_horizontalScroll, HorizontalScrollBar.Maximum)
+            OnResize(EventArgs.Empty)
+        End Sub
+
+        ''' <summary>The horizontal position is the user's where the grid's own input or its scroll bar left it.</summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            MyBase.WndProc(m)
+            _horizontalScroll = HorizontalScrollBar.Value
         End Sub
 
         ''' <summary>
