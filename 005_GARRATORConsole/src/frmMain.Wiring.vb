@@ -429,12 +429,23 @@ Partial Public Class frmMain
         MyClient.CloseConnection(1000)
     End Sub
 
+    ''' <summary>
+    ''' The channel raises its events on the thread that connects (a logout thread while the window
+    ''' closes): a window whose handle is gone, also between the check and the call, shows nothing.
+    ''' </summary>
+    Private Sub InvokeWhileOpen(d As [Delegate])
+        Try
+            If IsHandleCreated Then BeginInvoke(d)
+        Catch ex As InvalidOperationException
+        End Try
+    End Sub
+
     Private Sub MyClient_Connected(sender As Object, e As EventArgs)
-        If IsHandleCreated Then BeginInvoke(myDelegate1)
+        InvokeWhileOpen(myDelegate1)
     End Sub
 
     Private Sub MyClient_Disconnected(sender As Object, e As EventArgs)
-        If mIsConnected AndAlso IsHandleCreated Then BeginInvoke(myDelegate)
+        If mIsConnected Then InvokeWhileOpen(myDelegate)
     End Sub
 
     Private Sub ShowDisconnected()
