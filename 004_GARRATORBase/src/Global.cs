@@ -115,7 +115,7 @@ namespace GARRATOR.Base
             string result;
 			// Cases 4 to 19 put spaces between groups in the first i characters. The lead group
 			// takes 1 to 3 characters and the rest take three each. Case 4 is one character then
-			// four; cases 17 and 18 end on a 1- or 2-character group.
+			// three; cases 17 and 18 end on a 1- or 2-character group.
 			switch (i)
 			{
 				// Single character: appends "." and then iDecPlaces - 2 zeros. With iDecPlaces of
@@ -142,9 +142,9 @@ namespace GARRATOR.Base
 					// gives "123 456.70". Larger values append pieces whose start index is
 					// iDecPlaces itself, each split with '.' after its third character.
 					if (iDecPlaces == 2)
-						result = text[0] + " " + text.Substring(1) + ".00";
+						result = text[0] + " " + text.Substring(1, 3) + ".00";
 					else
-						result = text[0] + " " + text.Substring(1, 3) + "." + text[3] + ((iDecPlaces == 3) ? "0" : (((iDecPlaces > 3 && iDecPlaces < 8) ? text.Substring(4, iDecPlaces - 4) : "") + ((text.Length - iDecPlaces == 4) ? text.Substring(iDecPlaces, 4).Substring(0, 3) + "." + text.Substring(iDecPlaces, 4).Substring(3) : ((text.Length - iDecPlaces == 5) ? text.Substring(iDecPlaces, 5).Substring(0, 3) + "." + text.Substring(iDecPlaces, 5).Substring(3) : ((text.Length - iDecPlaces != 6) ? (((text.Length - iDecPlaces > 6) ? text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(0, 3) + "." + text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(3) : text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1)) + ((text[iLast5Index] != '2') ? "" : "0")) : (text.Substring(iDecPlaces, 6).Substring(0, 3) + "." + text.Substring(iDecPlaces, 6).Substring(3)))))));
+						result = text[0] + " " + text.Substring(1, 3) + "." + text[4] + ((iDecPlaces == 3) ? "0" : (((iDecPlaces > 3 && iDecPlaces < 8) ? text.Substring(4, iDecPlaces - 4) : "") + ((text.Length - iDecPlaces == 4) ? text.Substring(iDecPlaces, 4).Substring(0, 3) + "." + text.Substring(iDecPlaces, 4).Substring(3) : ((text.Length - iDecPlaces == 5) ? text.Substring(iDecPlaces, 5).Substring(0, 3) + "." + text.Substring(iDecPlaces, 5).Substring(3) : ((text.Length - iDecPlaces != 6) ? (((text.Length - iDecPlaces > 6) ? text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(0, 3) + "." + text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(3) : text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1)) + ((text[iLast5Index] != '2') ? "" : "0")) : (text.Substring(iDecPlaces, 6).Substring(0, 3) + "." + text.Substring(iDecPlaces, 6).Substring(3)))))));
 					break;
 				case 5:
 					if (iDecPlaces == 2)
