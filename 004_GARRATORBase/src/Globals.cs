@@ -137,11 +137,13 @@ namespace GARRATOR.Base
         {
             try
             {
-                var file = new FileStream(fileName, FileMode.Open, FileAccess.Read);
-                byte[] bytes = null;
-                BinaryReader br = new BinaryReader(file);
-                bytes = br.ReadBytes(Convert.ToInt32(file.Length));
-                return bytes;
+                using (var file = new FileStream(fileName, FileMode.Open, FileAccess.Read))
+                {
+                    byte[] bytes = null;
+                    BinaryReader br = new BinaryReader(file);
+                    bytes = br.ReadBytes(Convert.ToInt32(file.Length));
+                    return bytes;
+                }
             }
             catch (Exception ex)
             {
@@ -839,7 +841,7 @@ namespace GARRATOR.Base
 
                 if (File.Exists(Profile))
                 {
-                    TradeManager = SA.DecryptAndDeserialize<TradeManager>(Profile);
+                    TradeManager = SA.DecryptAndDeserialize<TradeManager>(Profile) ?? new TradeManager();
                 }
                 else
                 {
