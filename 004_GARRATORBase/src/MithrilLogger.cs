@@ -179,12 +179,11 @@ namespace GARRATOR.Base
             // this returns null and the next line throws.
             ConnectionStringSettings connectionString = ConfigurationManager.ConnectionStrings["MithrilWeb_ConnectionString"];
             SqlConnection conn = new SqlConnection(connectionString.ConnectionString);
-            SqlCommand cmd = new SqlCommand("INSERT INTO `MT4_LOGS` (`Category`,`LogMessage`,`ID_ACCOUNT`) VALUES (@Category,@LogMessage,@IdAccount)", conn);
+            SqlCommand cmd = new SqlCommand("INSERT INTO MT4_LOGS (Category,LogMessage,ID_ACCOUNT) VALUES (@Category,@LogMessage,@IdAccount)", conn);
             cmd.Parameters.AddWithValue("@Category", Strings.Left(sCategory, 254));
             cmd.Parameters.AddWithValue("@LogMessage", Conversions.ToString(arrLog[0]));
-            // THIS_MT_INSTANCE must be non-null here, because this path has no "-1" fallback as
-            // WriteToDB does.
-            cmd.Parameters.AddWithValue("@IdAccount", MithrilLogger.THIS_MT_INSTANCE.ID_ACCOUNT);
+            // Uses "-1" as the account when no instance is set, as WriteToDB does.
+            cmd.Parameters.AddWithValue("@IdAccount", Conversions.ToString(ReferenceEquals(MithrilLogger.THIS_MT_INSTANCE, null) ? "-1" : MithrilLogger.THIS_MT_INSTANCE.ID_ACCOUNT));
             conn.Open();
             // All rows share one transaction. An exception before Commit leaves none of them
             // committed.
