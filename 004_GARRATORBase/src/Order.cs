@@ -56,6 +56,7 @@ namespace GARRATOR.Base
 
         public Order(ref MetaTraderApi.MetaTrader Instance, int Ticket)
         {
+            this.Ticket = Ticket;
             _BrokerInstance = Instance;
             if (_BrokerInstance.MarketInfo(Symbol, InfoMode.POINT) == 0.00001)
             {
