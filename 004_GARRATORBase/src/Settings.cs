@@ -25,8 +25,15 @@ namespace GARRATOR.Base
       _namespaces = new XmlSerializerNamespaces();
       _namespaces.Add("", "");
       // Runs once, the first time any static member is touched, so Instance is already loaded from
-      // Paths.SettingsFile before any caller can read it.
-      Settings.Load();
+      // Paths.SettingsFile before any caller can read it, or set to defaults if that file is unreadable.
+      try
+      {
+        Settings.Load();
+      }
+      catch (InvalidOperationException)
+      {
+        Settings.Instance = new Settings();
+      }
     }
 
     //functions
