@@ -129,8 +129,8 @@ namespace GARRATOR.Base
         }
 
         /// <summary>
-        /// Any exception from directory creation, merging or serialization is swallowed, so a
-        /// failed save gives the caller no signal.
+        /// Any exception from directory creation, merging or serialization is passed on to the
+        /// caller, so a failed save is reported.
         /// </summary>
         private void EncryptAndSerializeCore<T>(T obj, string dataFilePath, bool append)
         {
@@ -141,7 +141,7 @@ namespace GARRATOR.Base
             try
             {
                 // The path must contain Path.DirectorySeparatorChar. A bare file name makes
-                // LastIndexOf return -1, Substring throws, and the save is silently skipped.
+                // LastIndexOf return -1, Substring throws, and the save fails with that exception.
                 string directory = dataFilePath.Substring(0, dataFilePath.LastIndexOf(Path.DirectorySeparatorChar));
                 if (!Directory.Exists(directory))
                     Directory.CreateDirectory(directory);
@@ -192,7 +192,7 @@ namespace GARRATOR.Base
             }
             catch (Exception)
             {
-                obj = default(T);
+                throw;
             }
 
             finally
