@@ -145,7 +145,10 @@ namespace GARRATOR.Base
 
             catch (System.Exception ex)
             {
-
+                if (!(ex is ThreadAbortException) && (ErrorOccurred != null))
+                {
+                    ErrorOccurred("TickFeed.UpdateQuotes", ex);
+                }
             }
         }
 
