@@ -7,7 +7,7 @@ namespace GARRATOR.Base
 {
     /// <summary>
     /// Holds one TicketsBySymbolList per symbol; Process adds a group for a new symbol, and removal
-    /// drops the group when it has a single ticket left.
+    /// drops the group once its last ticket is gone.
     /// </summary>
     [Synchronization]    
     public class TicketBySymbolListCollection : BindingList<TicketsBySymbolList>
@@ -161,9 +161,9 @@ namespace GARRATOR.Base
             catch (Exception)
             {
             }
-            // A symbol that is not found returns 0, not -1, so callers then act on the first
-            // group; Process only calls this after Contains succeeds.
-            return 0;
+            // A symbol that is not found returns -1; Process only calls this after Contains
+            // succeeds.
+            return -1;
         }
 
         private delegate void TicketBySymbolCollectionRemoveHandler(int index);
@@ -210,17 +210,14 @@ namespace GARRATOR.Base
                     index = IndexOf(Symbol);
                 }
 
-                // When IndexOf falls back to 0 on an empty list, Items[0] throws and the catch
+                // When IndexOf finds no group it returns -1, so Items[-1] throws and the catch
                 // below ends the call quietly.
-                if (Items[index].Count == 1)
+                Items[index].Remove(Ticket, Symbol);
+                if (Items[index].Count == 0)
                 {
-                    // With a single ticket left the whole group is removed instead of leaving an
-                    // empty one bound to the screen.
+                    // Once its last ticket is gone the whole group is removed instead of leaving
+                    // an empty one bound to the screen.
                     RemoveAt(index);
-                }
-                else
-                {
-                    Items[index].Remove(Ticket, Symbol);
                 }
             }
             catch (Exception ex)
@@ -246,13 +243,10 @@ namespace GARRATOR.Base
                     index = IndexOf(Ticket.Symbol);
                 }
 
-                if (Items[index].Count == 1)
+                this.Items[index].Remove(Ticket);
+                if (Items[index].Count == 0)
                 {
                     RemoveAt(index);
-                }
-                else
-                {
-                    this.Items[index].Remove(Ticket);
                 }
             }
             catch (Exception ex)
@@ -261,11 +255,18 @@ namespace GARRATOR.Base
 
         
         /// <summary>
-        /// Not marshalled to the interface thread; adding and removing groups raise their events
-        /// through OnListChanged, which queues them itself.
+        /// Calls from other threads are queued onto the interface thread, where the removals also
+        /// run, so groups are only changed there.
         /// </summary>
         public void Process(Trade Trade)
         {            
+            if (SyncManager.Instance.InvokeRequired)
+            {
+                SyncManager.Instance.BeginInvoke(
+                    new TradeBySymbolCollectionProcessHandler(this.Process),
+                    new object[] { Trade });
+                return;
+            }
             if (Contains(Trade.Symbol))
             {
                 IndexProcess(Trade);
@@ -277,6 +278,8 @@ namespace GARRATOR.Base
         }
 
 
+
+        private delegate void TradeBySymbolCollectionProcessHandler(Trade Trade);
 
         private void IndexProcess(Trade Trade)
         {

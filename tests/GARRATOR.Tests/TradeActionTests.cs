@@ -221,7 +221,7 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
     [Fact]
     public void CloseBySymbol_ClosesThatSymbolOnly_AndCloseAllTheRest()
     {
-        Open("GBPUSD", Op.BUY, 0.1);
+        Trade closed = Open("GBPUSD", Op.BUY, 0.1);
         Open("GBPUSD", Op.SELL, 0.1);
         Trade other = Open("EURUSD", Op.BUY, 0.1);
         TicketsBySymbolList gbp = null;
@@ -232,6 +232,9 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
         Assert.True(bySymbol.IsSuccessful);
         BaseTestSetup.WaitFor(() => Trades().All(t => t.Symbol != "GBPUSD"));
         Assert.Contains(Trades(), t => t.Ticket == other.Ticket);
+        // A trade whose symbol has no group left takes no other symbol's group with it.
+        lock (session.MetaTrader) session.NewSymbolList.RemoveItemByTicket(closed);
+        Assert.Contains(session.NewSymbolList, l => l.Symbol == "EURUSD");
 
         Run(new CloseAllTradeAction(session.MetaTrader, Trades()));
         BaseTestSetup.WaitFor(() => Trades().Count == 0);
