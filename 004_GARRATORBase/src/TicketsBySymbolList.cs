@@ -135,8 +135,8 @@ namespace GARRATOR.Base
                     // Only the first entry with this ticket number is removed. If there is no
                     // match, the list is left unchanged.
                     RemoveAt(count);
-                    // The total is not recalculated here. It is refreshed on the next Process
-                    // call.
+                    // The total is recalculated here from the remaining entries.
+                    TotalProfitLoss = this.Sum(t => t.ProfitLoss);
                     OnPropertyChanged("Count");
                     break;
                 }
@@ -162,6 +162,7 @@ namespace GARRATOR.Base
                 if (this[count].TicketNumber == Ticket && this[count].Symbol == Symbol)
                 {
                     RemoveAt(count);
+                    TotalProfitLoss = this.Sum(t => t.ProfitLoss);
                     OnPropertyChanged("Count");
                     return;
                 }
