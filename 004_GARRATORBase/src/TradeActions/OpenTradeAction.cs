@@ -99,7 +99,8 @@ namespace GARRATOR.Base.TradeActions
 
             if (_metaTrader.IsTradeContextBusy())
             {
-               // Skips without the fail wait, so busy attempts are retried back to back.
+               // Waits the fail wait before retrying, so busy attempts are spaced out.
+               Thread.Sleep(Settings.Instance.MT4OperationFailWaitTimeMS);
                continue;
             }
 
@@ -117,7 +118,7 @@ namespace GARRATOR.Base.TradeActions
                      _order.TradeType == Op.SELLSTOP)
             {
                // A pending order carries a stop loss only when the take profit is zero, and a take
-               // profit only when the stop loss is zero; with both set, neither is sent.
+               // profit only when the stop loss is zero; otherwise both are sent as given.
                if (_order.SLPrice > 0 &
                    _order.TPPrice == 0)
                {
@@ -132,7 +133,7 @@ namespace GARRATOR.Base.TradeActions
 
                else
                {
-                  _ticket = _metaTrader.OrderSend(_order.Symbol, _order.TradeType, _order.Lots, _order.OpenPrice, Settings.Instance.Slippage, 0, 0, _order.OrderComment, _order.MagicNumber, Globals.NULL_EXPIRATION_DATE());
+                  _ticket = _metaTrader.OrderSend(_order.Symbol, _order.TradeType, _order.Lots, _order.OpenPrice, Settings.Instance.Slippage, _order.SLPrice, _order.TPPrice, _order.OrderComment, _order.MagicNumber, Globals.NULL_EXPIRATION_DATE());
                }
             }
 
