@@ -56,7 +56,7 @@ namespace GARRATOR.Base
         private int iHistoryOrdersTotal;
         private DateTime dtLastTrigger;
         private bool bClosingTrades;
-        // Storage of the events that DataManager.4 and DataManager.6 declare with add/remove accessors.
+        // Storage of the events that DataManager.Properties and DataManager.TradeHistory declare with add/remove accessors.
         private DataRefreshedEventHandler _DataRefreshed;
         private ClosedTradesLoadedEventHandler _ClosedTradesLoaded;
         private SignalTradeFollowedEventHandler _SignalTradeFollowed;
@@ -99,7 +99,7 @@ namespace GARRATOR.Base
             log4net.Config.XmlConfigurator.Configure();
             Logger.Info(Thread.CurrentThread.ManagedThreadId.ToString() + "");
 
-            // The trade-manager monitor (DataManager.11) runs beside the refresh pass.
+            // The trade-manager monitor (DataManager.TradeMonitorAndOpen) runs beside the refresh pass.
             new Thread(this.MonitorOpenTicketsThread) { Priority = ThreadPriority.Lowest, IsBackground = true }.Start();
 
             this.bReady = true;
