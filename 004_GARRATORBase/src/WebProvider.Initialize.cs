@@ -6,7 +6,7 @@ namespace GARRATOR.Base
         /// The instance initialiser the constructors call: a new entry has an empty name and
         /// address until they are set.
         /// </summary>
-        private static void eRUHXSiwkL7vqewKSHG(WebProvider provider)
+        private static void Initialize(WebProvider provider)
         {
             provider.name = string.Empty;
             provider.url = string.Empty;

@@ -28,14 +28,14 @@ namespace GARRATOR.Base
         {
             System.ComponentModel.LicenseManager.Validate(typeof(WebProvider));
             eo5pEK8aVaJp5UdIaf.eXYQTLjhImFaMRhqEl.SLV0fFIsptsZtjvFft17();
-            eRUHXSiwkL7vqewKSHG(this);
+            Initialize(this);
         }
 
         public WebProvider(string Name, string URL)
         {
             System.ComponentModel.LicenseManager.Validate(typeof(WebProvider));
             eo5pEK8aVaJp5UdIaf.eXYQTLjhImFaMRhqEl.SLV0fFIsptsZtjvFft17();
-            eRUHXSiwkL7vqewKSHG(this);
+            Initialize(this);
             this.name = Name;
             this.url = URL;
         }
