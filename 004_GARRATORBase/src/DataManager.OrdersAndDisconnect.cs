@@ -38,7 +38,7 @@ namespace GARRATOR.Base {
             switch (EventStatus) {
                 case enConnectionStatus.NotConnected:
                     if (this.MT4ConnectionStatusChanged != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.MT4ConnectionStatusChanged, new object[] { enConnectionStatus.NotConnected });
+                        SyncManager.Instance.BeginInvoke(this.MT4ConnectionStatusChanged, new object[] { enConnectionStatus.NotConnected });
                     break;
 
                 case enConnectionStatus.Connected:
@@ -49,11 +49,11 @@ namespace GARRATOR.Base {
                     ThisAccountEquity = this._MetaTrader.AccountEquity();
                     ThisFreeMargin = this._MetaTrader.AccountFreeMargin();
                     if (this.MT4ConnectionStatusChanged != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.MT4ConnectionStatusChanged, new object[] { enConnectionStatus.Connected });
+                        SyncManager.Instance.BeginInvoke(this.MT4ConnectionStatusChanged, new object[] { enConnectionStatus.Connected });
                     if (this.EquityChanged != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this.EquityChanged, new object[] { ThisAccountEquity, ThisFreeMargin });
+                        SyncManager.Instance.BeginInvoke(this.EquityChanged, new object[] { ThisAccountEquity, ThisFreeMargin });
                     if (this._FreeMarginChanged != null)
-                        ((SyncManager)SyncManager.Instance).BeginInvoke(this._FreeMarginChanged, new object[] { ThisFreeMargin });
+                        SyncManager.Instance.BeginInvoke(this._FreeMarginChanged, new object[] { ThisFreeMargin });
                     break;
             } // switch
         } // OnMT4ConnectionStatusChanged
@@ -143,7 +143,7 @@ namespace GARRATOR.Base {
             if (ThisTrade == null)
                 return;
             if ((SendOrder.P2PSignalID > 0) && (this._SignalTradeFollowed != null))
-                ((SyncManager)SyncManager.Instance).BeginInvoke(this._SignalTradeFollowed, new object[] { SendOrder.P2PSignalID, this._MetaTrader.AccountNumber(), this._MetaTrader.AccountName(), MT4TradeTicket, SendOrder.OpenPrice });
+                SyncManager.Instance.BeginInvoke(this._SignalTradeFollowed, new object[] { SendOrder.P2PSignalID, this._MetaTrader.AccountNumber(), this._MetaTrader.AccountName(), MT4TradeTicket, SendOrder.OpenPrice });
             // The pair is registered only after the new trade is found. If the ticket is not yet
             // in the trade collection, the method returns earlier and no pair is recorded.
             if (SendOrder.OCOTrade != null) {
@@ -178,7 +178,7 @@ namespace GARRATOR.Base {
                     lock (this._MetaTrader)
                     if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET)) {
                         if (this._OrderSelected != null)
-                            ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
+                            SyncManager.Instance.BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18840) });
                         // The take-profit currently on the order is passed back unchanged, so only
                         // the stop-loss moves.
                         Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), SendOrder.SLPrice, this._MetaTrader.OrderTakeProfit(), Globals.NULL_EXPIRATION_DATE());
@@ -200,7 +200,7 @@ namespace GARRATOR.Base {
                     lock (this._MetaTrader)
                     if (this._MetaTrader.OrderSelect(MT4TradeTicket, MetaTraderApi.SelectMode.BY_TICKET)) {
                         if (this._OrderSelected != null)
-                            ((SyncManager)SyncManager.Instance).BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
+                            SyncManager.Instance.BeginInvoke(this._OrderSelected, new object[] { MT4TradeTicket, this._MetaTrader.OrderType(), ePNbUdLGtAEgc8hZUk.e3b9FEvy1T9QUaaFef.eDE1WRLrG(18904) });
                         // The stop-loss currently on the order is passed back unchanged, so only
                         // the take-profit moves.
                         Success = this._MetaTrader.OrderModify(SendOrder.Ticket, this._MetaTrader.OrderOpenPrice(), this._MetaTrader.OrderStopLoss(), SendOrder.TPPrice, Globals.NULL_EXPIRATION_DATE());

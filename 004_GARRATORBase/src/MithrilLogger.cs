@@ -183,7 +183,7 @@ namespace GARRATOR.Base
             cmd.Parameters.AddWithValue("@Category", Strings.Left(sCategory, 254));
             cmd.Parameters.AddWithValue("@LogMessage", Conversions.ToString(arrLog[0]));
             // Uses "-1" as the account when no instance is set, as WriteToDB does.
-            cmd.Parameters.AddWithValue("@IdAccount", Conversions.ToString(ReferenceEquals(MithrilLogger.THIS_MT_INSTANCE, null) ? "-1" : MithrilLogger.THIS_MT_INSTANCE.ID_ACCOUNT));
+            cmd.Parameters.AddWithValue("@IdAccount", ReferenceEquals(MithrilLogger.THIS_MT_INSTANCE, null) ? "-1" : MithrilLogger.THIS_MT_INSTANCE.ID_ACCOUNT);
             conn.Open();
             // All rows share one transaction. An exception before Commit leaves none of them
             // committed.
