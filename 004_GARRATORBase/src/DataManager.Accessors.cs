@@ -255,9 +255,9 @@ namespace GARRATOR.Base
     [MethodImpl(MethodImplOptions.NoInlining)]
     internal static long DateDifference(DateInterval interval, DateTime start, DateTime end, FirstDayOfWeek dayOfWeek, FirstWeekOfYear weekOfYear)
     {
-      // DateDiff counts interval boundaries crossed, not whole elapsed periods. For example, 23:59
-      // to 00:01 on the next day is 1 in DateInterval.Day. The dayOfWeek and weekOfYear arguments
-      // only matter for week-based intervals.
+      // DateDiff counts whole elapsed seconds, minutes, hours and days (23:59 to 00:01 on the next
+      // day is 0 in DateInterval.Day), but calendar weeks, months, quarters and years crossed. The
+      // dayOfWeek and weekOfYear arguments only matter for week-based intervals.
       return DateAndTime.DateDiff(interval, start, end, dayOfWeek, weekOfYear);
     }
 

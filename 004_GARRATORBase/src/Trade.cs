@@ -1320,7 +1320,7 @@ namespace GARRATOR.Base
                 long days = Microsoft.VisualBasic.DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Day, this._OpenedDateTime, this._CurrentTime, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1);
                 long hours = Microsoft.VisualBasic.DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Hour, this._OpenedDateTime, this._CurrentTime, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1);
                 long minutes = Microsoft.VisualBasic.DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Minute, this._OpenedDateTime, this._CurrentTime, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1);
-                // DateDiff counts boundaries crossed in each unit, so the larger units are
+                // DateDiff gives whole elapsed days, hours and minutes, so the larger units are
                 // subtracted to leave remainders: 26h 5m gives days 1, hours 26 - 24 = 2, minutes
                 // 1565 - 1440 - 120 = 5.
                 if (days > 0L)
