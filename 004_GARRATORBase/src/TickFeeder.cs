@@ -157,9 +157,12 @@ namespace GARRATOR.Base
             try
             {
                 mEnabled = false;
+                // The loop ends after its pass: aborted inside a terminal call, the thread would
+                // leave that call's answer unread on the pooled remoting connection (Mono), and
+                // the next call there would read it.
                 if ((mThread != null))
                 {
-                    mThread.Abort();
+                    mThread.Join();
                 }
             }
             catch (System.Exception ex)
