@@ -437,7 +437,7 @@ Partial Public Class UC_AccountGrid
                 .DataType = GetType(Double)
                 .MinWidth = 60
                 .Width = 60
-                .MaxWidth = 50
+                .MaxWidth = 60
                 .TextAlignment = Drawing.ContentAlignment.MiddleLeft
             End With
             Me.RadGridView1.MasterTemplate.Columns.Add(colText16)
