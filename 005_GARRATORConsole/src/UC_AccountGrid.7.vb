@@ -147,6 +147,7 @@ Partial Class UC_AccountGrid
                 GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
 
             End If
+            frm.Dispose()
         Catch ex As Exception
             GARRATOR.Base.Log.Instance.LogError(ex, "onContextSLTPCustom() failed", "")
         End Try
@@ -175,6 +176,7 @@ Partial Class UC_AccountGrid
                 GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
 
             End If
+            frm.Dispose()
         Catch ex As Exception
             GARRATOR.Base.Log.Instance.LogError(ex, "onContextTPSLCustom() failed", "")
         End Try

@@ -197,6 +197,7 @@ Partial Public Class UC_AccountGrid
                     TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.FromOrderOpenPrice, form.StopLossPips, 0))
                 End If
             End If
+            form.Dispose()
 
         End If
 

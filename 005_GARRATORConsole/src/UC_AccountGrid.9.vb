@@ -61,6 +61,7 @@ Partial Public Class UC_AccountGrid
                     TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, r.StopLossPips, 0))
                 End If
             End If
+            r.Dispose()
         End If
 
     End Sub

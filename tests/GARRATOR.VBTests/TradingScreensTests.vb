@@ -244,11 +244,15 @@ Public Class TradingScreensTests
         Dim ticket = Buy("EURUSD", 0.5)
         Dim open = OpenPrice(ticket)
         SelectRow(ticket)
+        Dim dialog As frmSetTPSL = Nothing
         Answer(Of frmSetTPSL)(Sub(d)
+                                  dialog = d
                                   d.SLPrice = open - 40 * Pip
                                   d.TPPrice = open + 80 * Pip
                               End Sub)
         Press(Field(Field(form, "UC_AccountGrid1"), "RadMnuTP_DirectPrice"))
+        ' Each use of the menu releases its dialog.
+        Assert.True(dialog.IsDisposed)
         WaitFor(Function() TakeProfit(ticket) > 0)
         Assert.Equal(open - 40 * Pip, StopLoss(ticket), 5)
         Assert.Equal(open + 80 * Pip, TakeProfit(ticket), 5)
