@@ -214,6 +214,7 @@ Partial Public Class frmNewTrade
 
         Catch ex As MT4DisconnectedException
         Catch ex As Exception
+            Log.Instance.LogError(ex, MethodBase.GetCurrentMethod().Name, "")
         End Try
     End Sub
 
