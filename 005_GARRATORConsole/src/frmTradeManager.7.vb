@@ -116,13 +116,13 @@ Partial Public Class frmTradeManager
 
     ''' <summary>
     ''' Enables the stop-loss box only when the pips or the price text holds a positive number.
-    ''' Empty, non-numeric or overflowing text throws inside CInt and counts as 0.
+    ''' Empty, non-numeric or overflowing text throws inside CInt or CDbl and counts as 0.
     ''' </summary>
     Private Sub CheckStopLossEnabled()
         Dim blnPriceOk As Boolean = False
         Dim intPips As Integer = 0
         Dim blnPipsOk As Boolean = False
-        Dim intPrice As Integer
+        Dim dblPrice As Double
 
         blnPipsOk = False
         Try
@@ -134,18 +134,18 @@ Partial Public Class frmTradeManager
 
         blnPriceOk = False
         Try
-            ' CInt rounds a decimal price to a whole number using banker's rounding, so 0.4 and
-            ' 0.5 both give 0 and keep the box disabled, while 1.2345 gives 1 and enables it.
-            intPrice = CInt(txtSLPrice.Text)
+            ' CDbl keeps the decimal part of the price, so any positive price such as 0.4 or
+            ' 1.2345 enables the box.
+            dblPrice = CDbl(txtSLPrice.Text)
             blnPriceOk = True
         Catch ex As Exception
-            intPrice = 0
+            dblPrice = 0
         End Try
 
         ' And binds tighter than Or, so this reads (pips positive and parsed) Or (price positive
         ' and parsed). Either field alone enables the box. Both operators evaluate every operand,
         ' which is harmless here because all are plain values.
-        If intPips > 0 And blnPipsOk Or intPrice > 0 And blnPriceOk Then
+        If intPips > 0 And blnPipsOk Or dblPrice > 0 And blnPriceOk Then
             chkStopLoss.Enabled = True
         Else
             chkStopLoss.Enabled = False
@@ -169,7 +169,7 @@ Partial Public Class frmTradeManager
         Dim blnPriceOk As Boolean = False
         Dim intPips As Integer = 0
         Dim blnPipsOk As Boolean = False
-        Dim intPrice As Integer
+        Dim dblPrice As Double
 
         blnPipsOk = False
         Try
@@ -181,13 +181,13 @@ Partial Public Class frmTradeManager
 
         blnPriceOk = False
         Try
-            intPrice = CInt(txtTPPrice.Text)
+            dblPrice = CDbl(txtTPPrice.Text)
             blnPriceOk = True
         Catch ex As Exception
-            intPrice = 0
+            dblPrice = 0
         End Try
 
-        If intPips > 0 And blnPipsOk Or intPrice > 0 And blnPriceOk Then
+        If intPips > 0 And blnPipsOk Or dblPrice > 0 And blnPriceOk Then
             chkTakeProfit.Enabled = True
         Else
             chkTakeProfit.Enabled = False
