@@ -35,9 +35,12 @@ Public Class P2P_PublicationService_Proxy
     __msg.WriteAnsiString("AccountType", AccountType)
     __msg.WriteAnsiString("Currency", Currency)
     __msg.FinalizeMessage()
-    ' If Dispatch throws, the Clear below is skipped.
-    Me.__ClientChannel.Dispatch(__msg)
-    __msg.Clear()
+    ' The Clear below runs even if Dispatch throws.
+    Try
+      Me.__ClientChannel.Dispatch(__msg)
+    Finally
+      __msg.Clear()
+    End Try
   End Sub
 
   Public Overridable Sub PublishTrade(Username As String, AccountNumber As Double, BrokerName As String, Tickets As Ticket()) Implements IP2P_PublicationService.PublishTrade
@@ -52,8 +55,11 @@ Public Class P2P_PublicationService_Proxy
     ' call.
     __msg.Write("Tickets", Tickets, GetType(Ticket()), StreamingFormat.Default)
     __msg.FinalizeMessage()
-    Me.__ClientChannel.Dispatch(__msg)
-    __msg.Clear()
+    Try
+      Me.__ClientChannel.Dispatch(__msg)
+    Finally
+      __msg.Clear()
+    End Try
   End Sub
 
   Public Overridable Sub PublishClosedTrade(Username As String, AccountNumber As Double, BrokerName As String, Tickets As Ticket()) Implements IP2P_PublicationService.PublishClosedTrade
@@ -64,8 +70,11 @@ Public Class P2P_PublicationService_Proxy
     __msg.WriteAnsiString("BrokerName", BrokerName)
     __msg.Write("Tickets", Tickets, GetType(Ticket()), StreamingFormat.Default)
     __msg.FinalizeMessage()
-    Me.__ClientChannel.Dispatch(__msg)
-    __msg.Clear()
+    Try
+      Me.__ClientChannel.Dispatch(__msg)
+    Finally
+      __msg.Clear()
+    End Try
   End Sub
 End Class
 End Namespace
