@@ -24,7 +24,7 @@ Partial Public Class UC_AccountGrid
             Dim rowIndex As Integer = args.Row.Index
             Dim trd As Base.Trade = CType(args.Row.DataBoundItem, Base.Trade)
             If (args.Column.Name = colBreakEven.Name) Then
-                Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.BreakEvenTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd))
+                Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.BreakEvenTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd))
                 Return
             End If
             If (args.Column.Name = colSetTPSL.Name) Then
@@ -49,11 +49,11 @@ Partial Public Class UC_AccountGrid
                         ' Setting both sides is sent as one combined action rather than two
                         ' separate ones.
                         If (doSL And doTP) Then
-                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.StopLossTakeProfitTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.StopLossPipType.FromOrderOpenPrice, frm.StopLossPips, 0, Base.TakeProfitPipType.FromOrderOpenPrice, frm.TakeProfitPips, 0))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.StopLossTakeProfitTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd, Base.StopLossPipType.FromOrderOpenPrice, frm.StopLossPips, 0, Base.TakeProfitPipType.FromOrderOpenPrice, frm.TakeProfitPips, 0))
                         ElseIf (doTP And doSL = False) Then
-                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.TakeProfitTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.TakeProfitPipType.FromOrderOpenPrice, frm.TakeProfitPips, 0))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.TakeProfitTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd, Base.TakeProfitPipType.FromOrderOpenPrice, frm.TakeProfitPips, 0))
                         ElseIf (doTP = False And doSL) Then
-                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.StopLossTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, Base.StopLossPipType.FromOrderOpenPrice, frm.StopLossPips, 0))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.StopLossTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd, Base.StopLossPipType.FromOrderOpenPrice, frm.StopLossPips, 0))
                         End If
                     End If
                 Else
@@ -68,13 +68,13 @@ Partial Public Class UC_AccountGrid
                     ' dialog, leaves the order as it was.
                     Dim reply As DialogResult = newValues.ShowDialog(Me)
                     If (reply = Windows.Forms.DialogResult.Yes) Then
-                        Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.ModifyTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, trd.Symbol, newValues.Price, newValues.StopLoss, newValues.TakeProfit))
+                        Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.ModifyTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd, trd.Symbol, newValues.Price, newValues.StopLoss, newValues.TakeProfit))
                     End If
                 End If
                 Return
             End If
             If (args.Column.Name = colClose.Name) Then
-                Dim action As Base.TradeActions.CloseTradeAction = New Base.TradeActions.CloseTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd)
+                Dim action As Base.TradeActions.CloseTradeAction = New Base.TradeActions.CloseTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd)
                 ' The handler is attached before Execute, so a Completed raised while Execute
                 ' runs still reaches CloseAction_Completed.
                 AddHandler action.Completed, AddressOf Me.tm_TradeClosed
@@ -105,7 +105,7 @@ Partial Public Class UC_AccountGrid
                         ' A zero close size is rejected with a message box instead of being
                         ' sent.
                         If (act.CloseUnits > 0D) Then
-                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.PartialCloseTradeAction(CType(Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trd, CType(Base.RootManager.Instance.DataManager.Account, Base.MetaTraderAccount), act.CloseUnits, False, False, False, False))
+                            Base.TradeActions.TradeActionsManager.Instance.Enqueue(New Base.TradeActions.PartialCloseTradeAction(Base.RootManager.Instance.DataManager.MetaTrader, trd, CType(Base.RootManager.Instance.DataManager.Account, Base.MetaTraderAccount), act.CloseUnits, False, False, False, False))
                         Else
                             MessageBox.Show("", "", MessageBoxButtons.OK)
                         End If

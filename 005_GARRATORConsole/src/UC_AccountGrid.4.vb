@@ -174,7 +174,7 @@ Partial Public Class UC_AccountGrid
             If Not closeConfirmed Then Return
 
             Dim act As GARRATOR.Base.TradeActions.CloseBySymbolTradeAction = New GARRATOR.Base.TradeActions.CloseBySymbolTradeAction(
-                    CType(RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader),
+                    RootManager.Instance.DataManager.MetaTrader,
                     CType(RootManager.Instance.DataManager, DataManager).OpenTrades, symbolList)
             ' The handler is attached before queueing, so the action already has a subscriber
             ' whenever it completes.

@@ -144,7 +144,7 @@ Partial Class UC_AccountGrid
 
                 ' Both levels are set to the prices the user left in the dialog, which started
                 ' from the trade's current levels.
-                GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
+                GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
 
             End If
             frm.Dispose()
@@ -173,7 +173,7 @@ Partial Class UC_AccountGrid
 
             If result = Windows.Forms.DialogResult.Yes Then
 
-                GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
+                GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTakeProfitTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.DirectPrice, 0, frm.SLPrice, GARRATOR.Base.TakeProfitPipType.DirectPrice, 0, frm.TPPrice))
 
             End If
             frm.Dispose()
@@ -193,57 +193,57 @@ Partial Class UC_AccountGrid
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' StopLossPipType.FromOrderOpenPrice with 90 sets the stop-loss 90 pips from the open
         ' price. The take-profit is not changed.
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 90, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 90, 0))
     End Sub
 
     Private Sub OnContextSLTP80(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 80, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 80, 0))
     End Sub
 
     Private Sub OnContextSLTP70(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 70, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 70, 0))
     End Sub
 
     Private Sub OnContextSLTP60(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 60, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 60, 0))
     End Sub
 
     Private Sub OnContextSLTP50(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 50, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 50, 0))
     End Sub
 
     Private Sub OnContextSLTP40(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 40, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 40, 0))
     End Sub
 
     Private Sub OnContextSLTP30(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 30, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 30, 0))
     End Sub
 
 
     Private Sub OnContextSLTP20(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 20, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 20, 0))
     End Sub
 
 
     Private Sub onContextSLTP10(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
-        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(CType(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, MetaTraderApi.MetaTrader), trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 10, 0))
+        GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 10, 0))
     End Sub
 
 End Class
