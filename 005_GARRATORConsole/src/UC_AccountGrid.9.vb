@@ -13,7 +13,7 @@ Partial Public Class UC_AccountGrid
     ''' False while the constructor builds the grid and loads the layout; set True only once the
     ''' layout load has succeeded.
     ''' </summary>
-    Private eLvHNEOFoa As Boolean
+    Private _LayoutLoaded As Boolean
     ''' <summary>
     ''' Links each close-by-symbol ticket list to its command cell; an entry is dropped as soon as
     ''' its close request finishes.
@@ -106,7 +106,7 @@ Partial Public Class UC_AccountGrid
             Me.SetupGrid()
             Me.SetupAdditionalGrids()
 
-            Me.eLvHNEOFoa = False
+            Me._LayoutLoaded = False
             Me.ConfigureTSLIS(Me.RG_OpenPositions, Me.bndngOpenPositions)
 
             Me.SetupGridEvents()
@@ -118,7 +118,7 @@ Partial Public Class UC_AccountGrid
                 Me.RG_OpenPositions.LoadLayout(Paths.LayoutFile)
             End If
 
-            Me.eLvHNEOFoa = True
+            Me._LayoutLoaded = True
 
 
         Catch ex As System.Xml.XmlException

@@ -5,8 +5,8 @@ Partial Public Class UC_ManuTrader
 	Inherits System.Windows.Forms.UserControl
 
 	Private ejgHNAYJQ As String
-	Private ei3W5roZX As Double
-	Private e6hCNLuH2 As Boolean
+	Private _defaultLotSize As Double
+	Private _hasPrices As Boolean
 
 	Sub Feed(ByVal Bid As Double, ByVal Ask As Double, ByVal High As Double, ByVal Low As Double, ByVal Spread As Double)
 		' A zero bid, ask or spread counts as missing prices, so the panel is greyed out and the
@@ -20,7 +20,7 @@ Partial Public Class UC_ManuTrader
 			lblSizeLabel.Enabled = False
 			RadLabel1.Enabled = False
 			' While this is False, the buy and sell clicks open no order.
-			e6hCNLuH2 = False
+			_hasPrices = False
 			Exit Sub
 		End If
 		radlblSymbol.Text = Symbol
@@ -38,13 +38,13 @@ Partial Public Class UC_ManuTrader
 		' The spread is shown with one decimal, for example 2.37 becomes "2.4".
 		radlblSpread.Text = FormatNumber(Spread.ToString, 1)
 		' Set only after all three values are nonzero.
-		e6hCNLuH2 = True
+		_hasPrices = True
 	End Sub
 
 	Sub New(ByVal Symbol As String, ByVal DefaultLotSize As Double)
 		' Stored before InitializeComponent and copied into the lot-size box on Load. The
 		' parameterless constructor leaves it at 0.
-		ei3W5roZX = DefaultLotSize
+		_defaultLotSize = DefaultLotSize
 
 		' This call is required by the Windows Form Designer.
 		InitializeComponent()
@@ -60,12 +60,12 @@ Partial Public Class UC_ManuTrader
 	End Sub
 
 	Private Sub _OnSellClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-		If e6hCNLuH2 Then
+		If _hasPrices Then
 			_OpenNewPosition(Op.SELL)
 		End If
 	End Sub
 	Private Sub _OnBuyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-		If e6hCNLuH2 Then
+		If _hasPrices Then
 			_OpenNewPosition(Op.BUY)
 		End If
 	End Sub
@@ -114,7 +114,7 @@ Partial Public Class UC_ManuTrader
 	End Sub
 
 	Private Sub UC_ManuTrader_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		txtLotSize.Text = ei3W5roZX.ToString
+		txtLotSize.Text = _defaultLotSize.ToString
 	End Sub
 
 	Private Function _GetLotSize() As Double

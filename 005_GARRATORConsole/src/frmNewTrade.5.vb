@@ -8,7 +8,7 @@ Partial Public Class frmNewTrade
 
     Private eSCi1JTbFA As Boolean = True
     Private e2TiouhRMe As enNewTradeSetSizeMode
-    Private e6oiYrdncK As Boolean
+    Private _isUpdatingRisk As Boolean
 
     Public Sub New()
         MyBase.New()
@@ -71,7 +71,7 @@ Partial Public Class frmNewTrade
         Try
             ' While the flag is set, the risk value came from UpdateRiskPercent, so skip
             ' recalculating the lot size.
-            If e6oiYrdncK Then
+            If _isUpdatingRisk Then
                 If eSCi1JTbFA Then
                     Me.Text = ""
                 End If
@@ -235,9 +235,9 @@ Partial Public Class frmNewTrade
                 ' Raise this flag around the write below so spnRiskPercent_ValueChanged
                 ' returns early and does not recompute lot size from the risk value just
                 ' derived from it.
-                e6oiYrdncK = True
+                _isUpdatingRisk = True
                 numRisk.Value = CDec(riskPercent)
-                e6oiYrdncK = False
+                _isUpdatingRisk = False
             Else
                 If eSCi1JTbFA Then
                     Me.Text = ""
