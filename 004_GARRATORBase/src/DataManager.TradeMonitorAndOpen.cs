@@ -40,19 +40,17 @@ namespace GARRATOR.Base
                             int ticket = t.Ticket;
                             // Every open order is re-selected by ticket before it is read, because
                             // the Order* accessors that follow all read whichever order was
-                            // selected last. If any ticket cannot be selected, the whole pass
-                            // returns and the thread ends. The do/while loop is not re-entered
-                            // after that, so monitoring stops for good.
-                            if (!this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET)) return;
+                            // selected last. A ticket that cannot be selected is skipped, and the
+                            // trades after it are still managed.
+                            if (!this.MetaTrader.OrderSelect(ticket, SelectMode.BY_TICKET)) continue;
                             // A close time other than DateTime.MinValue marks the order as closed.
                             // The close time and close price are copied onto the Trade, and the
-                            // loop then breaks, so the trades after this one in TradeList are not
-                            // managed until the next pass.
+                            // loop goes on with the trades after this one in TradeList.
                             if (this.MetaTrader.OrderCloseTime() != DateTime.MinValue) // Processing closed orders
                             {
                                 t.ClosedDateTime = this.MetaTrader.OrderCloseTime();
                                 t.OrderClosePrice = this.MetaTrader.OrderClosePrice();
-                                break;
+                                continue;
                             }
 
                             // A trade without a manager has nothing to manage.
@@ -561,7 +559,7 @@ namespace GARRATOR.Base
                 }
                 } catch (Exception ex) { if (this.bConnected) HandleException(MethodBase.GetCurrentMethod(), ex, "", ""); }
                 // The pass repeats every 2 seconds for as long as this is the session's manager
-                // (RootManager's), or until the early return.
+                // (RootManager's).
                 Thread.Sleep(2000);
             } while (RootManager.Instance.DataManager == this);
         }
@@ -679,8 +677,8 @@ namespace GARRATOR.Base
 
         #region ExecuteSql
         /// <summary>
-        /// Runs the SQL text through LINQ to SQL ExecuteQuery with a null element type. The context
-        /// is disposed before the result is returned.
+        /// Runs the SQL text through LINQ to SQL ExecuteCommand and returns the number of rows it
+        /// changed, read before the context is disposed.
         /// </summary>
         public object ExecuteSql(StringBuilder sqlString)
         {
@@ -689,7 +687,7 @@ namespace GARRATOR.Base
             // Create DB connection
             using (var DataContext = new DataContext(Globals.ConnString()))
             {
-                obj = DataContext.ExecuteQuery(null, sqlString.ToString());
+                obj = DataContext.ExecuteCommand(sqlString.ToString());
             }
 
             return obj;
@@ -1089,12 +1087,11 @@ namespace GARRATOR.Base
                             entry.TickValue = Convert.ToDecimal(symbol.TickValue);
 
                             // Magic numbers from 100001000 upward carry manager data in the
-                            // comment. The text before the first space is treated as the
-                            // take-profit tag. A comment with no space makes IndexOf return -1 and
-                            // Substring throw.
+                            // comment. The text before the first space (the whole comment when it
+                            // has none) is treated as the take-profit tag.
                             if (this.MetaTrader.OrderMagicNumber() >= 100001000)
                             {
-                                string strTakeProfits = this.MetaTrader.OrderComment().Substring(0, this.MetaTrader.OrderComment().IndexOf(" "));
+                                string strTakeProfits = this.MetaTrader.OrderComment().Split(' ')[0];
 
                                 if (!string.IsNullOrEmpty(strTakeProfits))
                                 {

@@ -34,10 +34,10 @@ public class DatabaseTests : IClassFixture<MT4TerminalFixture>
         return new GarratorDataContext(Settings.Instance.ConnectionString);
     }
 
-    int CloseATrade()
+    int CloseATrade(string comment = "db", int magic = 7)
     {
         MetaTrader mt = session.MetaTrader;
-        int ticket = mt.OrderSend("EURUSD", Op.BUY, 0.1, mt.MarketInfo("EURUSD", InfoMode.ASK), 20, 0, 0, "db", 7, DateTime.MinValue);
+        int ticket = mt.OrderSend("EURUSD", Op.BUY, 0.1, mt.MarketInfo("EURUSD", InfoMode.ASK), 20, 0, 0, comment, magic, DateTime.MinValue);
         Assert.True(mt.OrderClose(ticket, 0.1, mt.MarketInfo("EURUSD", InfoMode.BID), 20));
         return ticket;
     }
@@ -108,6 +108,8 @@ public class DatabaseTests : IClassFixture<MT4TerminalFixture>
     public void InsertHistoryFindsTheTablesOnANewFileAndSkipsStoredTickets()
     {
         int ticket = CloseATrade();
+        // A managed order whose comment has no space (the broker may alter it) is stored too.
+        int managed = CloseATrade("p1.2500", 100001000);
         session.InsertHistory();
         session.InsertHistory();
         using (var db = Db())
@@ -115,6 +117,7 @@ public class DatabaseTests : IClassFixture<MT4TerminalFixture>
             TicketHistoryEntity row = db.TicketHistoryEntities.Single(t => t.TicketNumber == ticket);
             Assert.Equal((decimal)session.MetaTrader.AccountBalance(), row.AccountBalance);
             Assert.Equal(session.MetaTrader.AccountCurrency(), row.AccountCurrency);
+            Assert.Equal(1.25m, db.TicketHistoryEntities.Single(t => t.TicketNumber == managed).PrimaryTakeProfit);
         }
     }
 }

@@ -291,12 +291,28 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
     [Fact]
     public void TradeMonitor_SetsBreakEven_ThenClosesEachTakeProfitLevelOnce()
     {
+        Trade closed = Open("EURUSD", Op.BUY, 0.1);
         Trade trade = Open("EURUSD", Op.BUY, 0.3);
         var manager = new TradeManager { ProfileName = "Monitor", UseBE = true, BEAtPips = 10, UseTP1 = true, TP1PipsUpTrigger = 20, TP1LotSize = 0.1, UseTP2 = true, TP2PipsUpTrigger = 40, TP2LotSize = 0.1 };
         trade.Manager = manager; // as the console applies a profile to an open trade
         double open = trade.OrderOpenPrice;
 
+        // While the refresh pass stands still, an order closed at the terminal and one it doesn't
+        // know stay in the list ahead of the trade; the trade is still managed.
+        RootManager.Instance.Pause();
+        RootManager.Instance.DataManager = session; // waits for the running pass
+        var unknown = new Trade(999999, "USD") { Symbol = "EURUSD", Direction = TradeDirection.Buy, LotSize = 0.1 };
+        lock (session.MetaTrader)
+        {
+            Assert.True(session.MetaTrader.OrderClose(closed.Ticket, 0.1, terminal.Bid("EURUSD"), 20));
+            session.TradeList.Remove(closed);
+            session.TradeList.Insert(0, closed);
+            session.TradeList.Insert(0, unknown);
+        }
         terminal.Quote("EURUSD", open + 15 * Pip);
+        BaseTestSetup.WaitFor(() => { lock (session.MetaTrader) return session.MetaTrader.OrderSelect(trade.Ticket, SelectMode.BY_TICKET) && session.MetaTrader.OrderStopLoss() > 0; });
+        lock (session.MetaTrader) session.TradeList.Remove(unknown);
+        RootManager.Instance.Start();
         BaseTestSetup.WaitFor(() => trade.OrderStopLoss > 0);
         Assert.Equal(open + 10 * Pip, trade.OrderStopLoss, 5);
 
@@ -331,8 +347,10 @@ public class TradeActionTests : IClassFixture<MT4TickFileFixture>, IClassFixture
             Assert.Contains(messages, m => m.StartsWith("Close order failed: 999999"));
 
             Trade trade = Open("EURUSD", Op.BUY, 0.1);
-            Run(new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.DirectPrice, 0, trade.OrderOpenPrice + 50 * Pip));
+            var stopLoss = new StopLossTradeAction(session.MetaTrader, trade, StopLossPipType.DirectPrice, 0, trade.OrderOpenPrice + 50 * Pip);
+            Run(stopLoss);
             Assert.Equal(new[] { 130, 130 }, brokerErrors);
+            Assert.False(stopLoss.IsSuccessful);
 
             Assert.Null(Globals.ReadBinaryFile(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())));
             Assert.Contains("Globals.ReadBinaryFile", errors);
