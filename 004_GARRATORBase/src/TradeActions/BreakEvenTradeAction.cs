@@ -5,8 +5,8 @@ namespace GARRATOR.Base.TradeActions
 {
     /// <summary>
     /// Moves an open trade's stop loss to its open price, retrying up to
-    /// Settings.Instance.RetryCount times and logging collected errors only when no attempt
-    /// succeeds.
+    /// Settings.Instance.RetryCount times; when no attempt succeeds, the collected errors are
+    /// logged and the action fails.
     /// </summary>
     public class BreakEvenTradeAction : TradeAction
     {
@@ -135,6 +135,7 @@ namespace GARRATOR.Base.TradeActions
 
             // Reached only after all attempts fail.
             Log.Instance.LogBrokerError(Trade.Ticket, errors, "", "", "");
+            throw new System.Exception("Break even failed");
         }
     }
 }

@@ -174,6 +174,7 @@ namespace GARRATOR.Base.TradeActions
             if (!result)
             {
                 Log.Instance.LogBrokerError(_trade.Ticket, mt4ErrorList, Resources.Resources.IDS_Error_OrderModifyFailed, Resources.Resources.IDS_Message_ContactSupportCenter, Resources.Resources.IDS_Formatting_OrderModified);
+                throw new Exception("Stop loss and take profit modification failed");
             }
         }
     }

@@ -166,6 +166,7 @@ public class StopLossTradeAction : TradeAction
         if (!orderModifyResult)
         {
             Log.Instance.LogBrokerError(Trade.Ticket, mt4Errors, "Stop loss modification failed", string.Concat(new object[] { "Stop loss: ", Trade.OrderStopLoss, ", new stop loss: ", price }), "OrderModify");
+            throw new Exception("Stop loss modification failed");
         }
     }
 }

@@ -125,6 +125,7 @@ namespace GARRATOR.Base.TradeActions
             if (!b)
             {
                 Log.Instance.LogBrokerError(_trade.Ticket, mt4Errors, "", "", "");
+                throw new Exception("Take profit modification failed");
             }
         }
 
