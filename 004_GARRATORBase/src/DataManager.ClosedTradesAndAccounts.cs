@@ -238,8 +238,10 @@ namespace GARRATOR.Base
 
             string symsFilepath = string.Empty;
 
-            // An empty path here means no symbols file was located.
+            // An empty path here means no symbols file was located, and there are no symbols.
             symsFilepath = GetSymbolsFilePath();
+            if (symsFilepath == string.Empty)
+                return (symbols);
 
             FileInfo symbolsFile = null;
             symbolsFile = new FileInfo(symsFilepath);

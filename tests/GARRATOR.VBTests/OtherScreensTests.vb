@@ -82,6 +82,21 @@ Public Class OtherScreensTests
         ' Lower case is corrected by the terminal's answer; a symbol it doesn't know is dropped.
         Assert.Equal({"EURUSD", "GBPUSD"}, File.ReadAllLines(Paths.SymbolsFile))
         Assert.Equal({"EURUSD", "GBPUSD"}, Member(Of UC_ManualTrading)(mMain, "UC_ManualTrading1").Symbols)
+
+        ' A terminal without a symbols file offers none.
+        Dim mt = gateway.MetaTrader
+        Dim sel = Path.Combine(mt.TerminalPath(), "history", mt.AccountServer(), "symbols.sel")
+        File.Move(sel, sel & ".off")
+        Try
+            WhenShown(Of frmSymbols)(Sub(form)
+                                          available = Member(Of ListBox)(form, "lstAvailableSymbols").Items.Cast(Of String)().ToArray()
+                                          form.Close()
+                                      End Sub)
+            Click(mMain, "btnEditSymbols")
+            Assert.Empty(available)
+        Finally
+            File.Move(sel & ".off", sel)
+        End Try
     End Sub
 
     <Fact>
