@@ -188,6 +188,12 @@ namespace GARRATOR.Base
 					else
 						result = text.Substring(0, 2) + " " + text.Substring(2, 3) + " " + text.Substring(5, 3) + " " + text.Substring(8, 3) + "." + text[11] + ((iDecPlaces == 3) ? "0" : (((iDecPlaces > 3 && iDecPlaces < 8) ? text.Substring(12, iDecPlaces - 4) : "") + ((text.Length - iDecPlaces == 4) ? text.Substring(iDecPlaces, 4).Substring(0, 3) + "." + text.Substring(iDecPlaces, 4).Substring(3) : ((text.Length - iDecPlaces == 5) ? text.Substring(iDecPlaces, 5).Substring(0, 3) + "." + text.Substring(iDecPlaces, 5).Substring(3) : ((text.Length - iDecPlaces != 6) ? (((text.Length - iDecPlaces > 6) ? text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(0, 3) + "." + text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(3) : text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1)) + ((text[iLast5Index] != '2') ? "" : "0")) : (text.Substring(iDecPlaces, 6).Substring(0, 3) + "." + text.Substring(iDecPlaces, 6).Substring(3)))))));
 					break;
+				case 12:
+					if (iDecPlaces == 2)
+						result = text.Substring(0, 3) + " " + text.Substring(3, 3) + " " + text.Substring(6, 3) + " " + text.Substring(9, 3) + ".00";
+					else
+						result = text.Substring(0, 3) + " " + text.Substring(3, 3) + " " + text.Substring(6, 3) + " " + text.Substring(9, 3) + "." + text[12] + ((iDecPlaces == 3) ? "0" : (((iDecPlaces > 3 && iDecPlaces < 8) ? text.Substring(13, iDecPlaces - 4) : "") + ((text.Length - iDecPlaces == 4) ? text.Substring(iDecPlaces, 4).Substring(0, 3) + "." + text.Substring(iDecPlaces, 4).Substring(3) : ((text.Length - iDecPlaces == 5) ? text.Substring(iDecPlaces, 5).Substring(0, 3) + "." + text.Substring(iDecPlaces, 5).Substring(3) : ((text.Length - iDecPlaces != 6) ? (((text.Length - iDecPlaces > 6) ? text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(0, 3) + "." + text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(3) : text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1)) + ((text[iLast5Index] != '2') ? "" : "0")) : (text.Substring(iDecPlaces, 6).Substring(0, 3) + "." + text.Substring(iDecPlaces, 6).Substring(3)))))));
+					break;
 				case 13:
 					if (iDecPlaces == 2)
 						result = text.Substring(0, 1) + " " + text.Substring(1, 3) + " " + text.Substring(4, 3) + " " + text.Substring(7, 3) + " " + text.Substring(10, 3) + ".00";
@@ -230,7 +236,7 @@ namespace GARRATOR.Base
 					else
 						result = text.Substring(0, 2) + " " + text.Substring(2, 3) + " " + text.Substring(5, 3) + " " + text.Substring(8, 3) + " " + text.Substring(11, 3) + " " + text.Substring(14, 3) + " " + text.Substring(17, 3) + "." + text[19] + ((iDecPlaces == 3) ? "0" : (((iDecPlaces > 3 && iDecPlaces < 8) ? text.Substring(20, iDecPlaces - 4) : "") + ((text.Length - iDecPlaces == 4) ? text.Substring(iDecPlaces, 4).Substring(0, 3) + "." + text.Substring(iDecPlaces, 4).Substring(3) : ((text.Length - iDecPlaces == 5) ? text.Substring(iDecPlaces, 5).Substring(0, 3) + "." + text.Substring(iDecPlaces, 5).Substring(3) : ((text.Length - iDecPlaces != 6) ? (((text.Length - iDecPlaces > 6) ? text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(0, 3) + "." + text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1).Substring(3) : text.Substring(iDecPlaces, text.Length - 1 - 5 - (iDecPlaces - 1) + 1)) + ((text[iLast5Index] != '2') ? "" : "0")) : (text.Substring(iDecPlaces, 6).Substring(0, 3) + "." + text.Substring(iDecPlaces, 6).Substring(3)))))));
 					break;
-				// Lengths 4 and 13 map to no case and come back as the rounded string, unchanged.
+				// Length 4 maps to no case and comes back as the rounded string, unchanged.
 				default:
 					result = text;
 					break;

@@ -26,8 +26,6 @@ namespace GARRATOR.Base
 				Result = LocalFileSystem.GetTempPath() + "Log.txt";
 			// Loads log4net settings from the application configuration file.
 			XmlConfigurator.Configure();
-            // The returned path is always the current working directory plus Log.txt.
-            Result = FileSystem.CurDir() + @"\\Log.txt";
 			return Result;
 		}
 		public static string CreateLogFile()

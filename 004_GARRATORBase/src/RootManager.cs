@@ -18,8 +18,8 @@ namespace GARRATOR.Base
     public readonly static RootManager Instance = new RootManager();
     private Thread _coreThread;
     /// <summary>
-    /// Read by the worker and written by Stop without volatile or a lock; Stop relies on Join and
-    /// the Set before it for the worker to see it.
+    /// Read by the worker and written by Stop without volatile or a lock; Stop relies on the Set
+    /// after it for the worker to see it.
     /// </summary>
     private bool _done;
     private EventWaitHandle _mreStarted;
@@ -81,10 +81,10 @@ namespace GARRATOR.Base
     {
       if (_coreThread != null)
       {
-        // Wakes the worker if it is paused so it can reach the loop check and exit; without this
-        // Join would block for ever.
-        _mreStarted.Set();
+        // The flag is set first, then the worker is woken if it is paused so it can reach the loop
+        // check and exit; without this Join would block for ever.
         _done = true;
+        _mreStarted.Set();
         _coreThread.Join();
         _coreThread = null;
       }
