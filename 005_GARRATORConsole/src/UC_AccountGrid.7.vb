@@ -183,13 +183,13 @@ Partial Class UC_AccountGrid
     End Sub
 
     ''' <summary>
-    ''' Assumes at least one selected row and acts only on the first. With no selection,
-    ''' SelectedRows(0) throws, and with no Try here the exception leaves the handler. Handlers
+    ''' Acts only on the first selected row; with no selection it does nothing. Handlers
     ''' OnContextSLTP80 through onContextSLTP10 follow the same pattern and differ only in the fixed
     ''' pip value.
     ''' </summary>
     Private Sub OnContextSLTP90(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' StopLossPipType.FromOrderOpenPrice with 90 sets the stop-loss 90 pips from the open
         ' price. The take-profit is not changed.
@@ -198,36 +198,42 @@ Partial Class UC_AccountGrid
 
     Private Sub OnContextSLTP80(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 80, 0))
     End Sub
 
     Private Sub OnContextSLTP70(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 70, 0))
     End Sub
 
     Private Sub OnContextSLTP60(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 60, 0))
     End Sub
 
     Private Sub OnContextSLTP50(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 50, 0))
     End Sub
 
     Private Sub OnContextSLTP40(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 40, 0))
     End Sub
 
     Private Sub OnContextSLTP30(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 30, 0))
     End Sub
@@ -235,6 +241,7 @@ Partial Class UC_AccountGrid
 
     Private Sub OnContextSLTP20(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 20, 0))
     End Sub
@@ -242,6 +249,7 @@ Partial Class UC_AccountGrid
 
     Private Sub onContextSLTP10(ByVal e As Object, ByVal p As EventArgs)
         Dim trade As GARRATOR.Base.Trade
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         GARRATOR.Base.TradeActions.TradeActionsManager.Instance.Enqueue(New GARRATOR.Base.TradeActions.StopLossTradeAction(GARRATOR.Base.RootManager.Instance.DataManager.MetaTrader, trade, GARRATOR.Base.StopLossPipType.FromOrderOpenPrice, 10, 0))
     End Sub

@@ -10,7 +10,8 @@ Partial Public Class UC_AccountGrid
 
     'Modifie le stop loss des Trades sélectionnés.
     Private Sub UpdStoploss10ToolStripMenuItem_Click(sender As Object, e As EventArgs)
-        ' Assumes a row is selected; only the first selected row is acted on.
+        ' Only the first selected row is acted on; with none, nothing is.
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' 100 pips from the open price, unlike the next handlers, which measure from the take
         ' profit.
@@ -19,6 +20,7 @@ Partial Public Class UC_AccountGrid
     End Sub
 
     Private Sub UpdStoploss11ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' Handlers 11 to 20 measure the stop loss from the take profit, in steps of 10 pips, from
         ' 10 up to 100.
@@ -27,54 +29,63 @@ Partial Public Class UC_AccountGrid
     End Sub
 
     Private Sub UpdStoploss12ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 20, 0))
 
     End Sub
 
     Private Sub UpdStoploss13ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 30, 0))
 
     End Sub
 
     Private Sub UpdStoploss14ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 40, 0))
 
     End Sub
 
     Private Sub UpdStoploss15ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 50, 0))
 
     End Sub
 
     Private Sub UpdStoploss16ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 60, 0))
 
     End Sub
 
     Private Sub UpdStoploss17ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 70, 0))
 
     End Sub
 
     Private Sub UpdStoploss18ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 80, 0))
 
     End Sub
 
     Private Sub UpdStoploss19ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 90, 0))
 
     End Sub
 
     Private Sub UpdStoploss20ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New StopLossTradeAction(RootManager.Instance.DataManager.MetaTrader, t, StopLossPipType.BaseOnTP, 100, 0))
 
@@ -82,6 +93,7 @@ Partial Public Class UC_AccountGrid
 
 
     Private Sub UpdTakeProfit10ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' Handlers 10 to 19 set the take profit as an absolute offset, in steps of 10 pips, from
         ' 10 up to 100.
@@ -90,60 +102,70 @@ Partial Public Class UC_AccountGrid
     End Sub
 
     Private Sub UpdTakeProfit11ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 20, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit12ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 30, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit13ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 40, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit14ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 50, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit15ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 60, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit16ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 70, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit17ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 80, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit18ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 90, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit19ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 100, 0))
 
     End Sub
 
     Private Sub UpdTakeProfit20ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' 0 pips from the open price moves the take profit to break-even.
         TradeActionsManager.Instance.Enqueue(New TakeProfitTradeAction(RootManager.Instance.DataManager.MetaTrader, t, TakeProfitPipType.FromOrderOpenPrice, 0, 0))
@@ -151,6 +173,7 @@ Partial Public Class UC_AccountGrid
     End Sub
 
     Private Sub UpdTakeProfit21ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+        If RG_OpenPositions.SelectedRows.Count = 0 Then Exit Sub
         Dim t As Trade = CType(RG_OpenPositions.SelectedRows(0).DataBoundItem, GARRATOR.Base.Trade)
         ' With 0 pips measured from the stop loss, the take profit is moved onto the stop-loss
         ' level.
