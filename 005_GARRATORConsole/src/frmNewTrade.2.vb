@@ -85,8 +85,8 @@ Partial Public Class frmNewTrade
   End Sub
 
   ''' <summary>
-  ''' The timer is stopped and disposed on every submit, before any check, including one that then
-  ''' fails validation.
+  ''' The timer is stopped and disposed only once the checks pass and the order is taken; a submit
+  ''' that fails validation leaves the quotes refreshing.
   ''' </summary>
   Private Sub Submit(sender As Object, e As EventArgs)
     Dim sl As Double
@@ -94,9 +94,6 @@ Partial Public Class frmNewTrade
     Dim isSLValue As Boolean
     Dim isTPValue As Boolean
     Try
-      mInfoTimer.Stop()
-      mInfoTimer.Dispose()
-
       Dim res As Boolean = True
       ' An empty symbol fails validation silently; only the lots and pending-order checks show a
       ' message.
@@ -179,6 +176,8 @@ Partial Public Class frmNewTrade
           If .TradeType = Op.BUYLIMIT Or .TradeType = Op.BUYSTOP Or
           .TradeType = Op.SELLLIMIT Or .TradeType = Op.SELLSTOP Then .OpenPrice = CDbl(Me.txtPendingOrderPrice.Text)
         End With
+        mInfoTimer.Stop()
+        mInfoTimer.Dispose()
         ' DialogResult is set before closing so the caller can read Order.
         Me.DialogResult = DialogResult.Yes
         Me.Close()

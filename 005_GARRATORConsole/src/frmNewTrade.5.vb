@@ -229,7 +229,8 @@ Partial Public Class frmNewTrade
                 tickValue /= 0.1
                 riskPerPip = tickValue * lotSize
                 riskAmount = pipDistance * riskPerPip
-                ' A zero balance gives Infinity, and CDec then throws into the Catch below.
+                ' A zero balance gives Infinity, and CDec then throws into the Catch below,
+                ' which lowers the flag again.
                 riskPercent = riskAmount / RootManager.Instance.DataManager.MetaTrader.AccountBalance * 100
 
                 ' Raise this flag around the write below so spnRiskPercent_ValueChanged
@@ -244,6 +245,7 @@ Partial Public Class frmNewTrade
                 End If
             End If
         Catch ex As Exception
+            _isUpdatingRisk = False
             Log.Instance.LogError(ex, "frmNewTrade", "")
         End Try
     End Sub

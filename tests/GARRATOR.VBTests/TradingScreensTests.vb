@@ -237,6 +237,10 @@ Public Class TradingScreensTests
         Assert.Equal(OpenPrice(ticket) - 30 * Pip, StopLoss(ticket), 5)
         Press(Field(Field(form, "UC_AccountGrid1"), "RadMnuSLRemove"))
         WaitFor(Function() StopLoss(ticket) = 0)
+        ' With no row selected, the pips items set nothing.
+        OpenGrid().ClearSelection()
+        Press(CType(Field(Field(form, "UC_AccountGrid1"), "RadMnuSLFromOpen"), RadMenuItem).Items(2))
+        Press(CType(Field(Field(form, "UC_AccountGrid1"), "RadMnuTP_Pip"), RadMenuItem).Items(0))
     End Sub
 
     <Fact>
@@ -324,6 +328,14 @@ Public Class TradingScreensTests
     Public Sub PlusButton_NewTradeForm_OpensAMarketOrderWithItsStopAndTarget()
         Dim dialog = NewTradeFrom("EURUSD")
         Dim bid = fixture.Bid("EURUSD")
+        ' A submit that fails its checks leaves the dialog's quotes refreshing.
+        Dim lots = CType(Field(dialog, "txtLotSize"), TextBox).Text
+        SetText(dialog, "txtLotSize", "x")
+        Answer(Of Form)(Nothing, "OK", "MessageBoxForm")
+        ClickControl(Field(dialog, "btnSubmit"))
+        fixture.Quote("EURUSD", bid + 5 * Pip)
+        WaitFor(Function() CDbl(CType(Field(dialog, "txtBid"), TextBox).Text) = fixture.Bid("EURUSD"))
+        SetText(dialog, "txtLotSize", lots)
         SetText(dialog, "txtStopLoss", Math.Round(bid - 40 * Pip, 5))
         SetText(dialog, "txtTakeProfit", Math.Round(bid + 80 * Pip, 5))
         ClickControl(Field(dialog, "btnSubmit"))
@@ -356,6 +368,9 @@ Public Class TradingScreensTests
     <Fact>
     Public Sub NewTradeForm_SizedByRisk_OpensTheLotsThatRiskThatShareOfTheBalanceAtTheStop()
         Dim dialog = NewTradeFrom("EURUSD")
+        ' Lots and a stop that risk more than the spinner's 100% first.
+        SetText(dialog, "txtLotSize", 100)
+        SetText(dialog, "txtStopLoss", Math.Round(fixture.Bid("EURUSD") - 500 * Pip, 5))
         CType(Field(dialog, "cboStopLossPips"), ComboBox).Text = "50"
         CType(Field(dialog, "rdoRisk"), RadRadioButton).ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
         CType(Field(dialog, "numRisk"), NumericUpDown).Value = 2
