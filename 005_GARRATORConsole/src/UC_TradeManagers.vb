@@ -204,6 +204,7 @@ Public Class UC_TradeManagers
       End If
 
     Catch ex As Exception
+      GARRATOR.Base.Log.Instance.LogError(ex, "RG_ManagerProfiles_CommandCellClick", "")
     End Try
 
   End Sub

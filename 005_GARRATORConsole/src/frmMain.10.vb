@@ -108,7 +108,7 @@ Partial Public Class frmMain
             RootManager.Instance.Start()
             ConnectToServer()
         Catch ex As Exception
-
+            Log.Instance.LogError(ex, "BindRootEvents", "")
         End Try
     End Sub
 
